@@ -1,0 +1,56 @@
+Partial Class CmmSideMenuHome
+    Inherits CmmSideMenuPageBase
+
+    Friend WithEvents pnlLeft As Framework.UI.JalnorexPanel
+    Friend WithEvents btnHiroba As Framework.UI.JalnorexButton
+    Friend WithEvents pnlHiroba As Framework.UI.JalnorexPanel
+    Friend WithEvents btnePap As Framework.UI.JalnorexButton
+    Friend WithEvents btnLink As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoi As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuri As Framework.UI.JalnorexButton
+    Friend WithEvents lblTitle As Framework.UI.JalnorexLabel
+    Friend WithEvents pnlYuri As Framework.UI.JalnorexPanel
+    Friend WithEvents pnlTsudoi As Framework.UI.JalnorexPanel
+    Friend WithEvents pnlLink As Framework.UI.JalnorexPanel
+    Friend WithEvents pnlePap As Framework.UI.JalnorexPanel
+    Friend WithEvents flmContents As Framework.UI.JalnorexFlowLayoutManager
+    Friend WithEvents btnHirobaJohoTokkyubin As Framework.UI.JalnorexButton
+    Friend WithEvents btnHirobaZaiseki As Framework.UI.JalnorexButton
+    Friend WithEvents btnHirobaSchedule As Framework.UI.JalnorexButton
+    Friend WithEvents btnHirobaTopPage As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuriZeimuDB As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuriJimushoNippo As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuriTodokede As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuriTopPage As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiCloudKyuyo As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiKomonsakiBox As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiTopPage As Framework.UI.JalnorexButton
+    Friend WithEvents btnLinkPlaza As Framework.UI.JalnorexButton
+    Friend WithEvents btnePapSystemSettei As Framework.UI.JalnorexButton
+    Friend WithEvents btnHirobaZeimuDB As Framework.UI.JalnorexButton
+    Friend WithEvents flmCategory As Framework.UI.JalnorexFlowLayoutManager
+    Friend WithEvents JalnorexLine1 As Framework.UI.JalnorexLine
+    Friend WithEvents JalnorexLine2 As Framework.UI.JalnorexLine
+    Friend WithEvents btnTsudoiSchedule As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiZaiseki As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiJohoTokkyubin As Framework.UI.JalnorexButton
+    Friend WithEvents btnLounge As Framework.UI.JalnorexButton
+    Friend WithEvents pnlLounge As Framework.UI.JalnorexPanel
+    Friend WithEvents btnLoungeFAQ As Framework.UI.JalnorexButton
+    Friend WithEvents btnLoungeLecture As Framework.UI.JalnorexButton
+    Friend WithEvents btnLoungeTecKawara As Framework.UI.JalnorexButton
+    Friend WithEvents btnLoungeTecNews As Framework.UI.JalnorexButton
+    Friend WithEvents btnLoungeVideo As Framework.UI.JalnorexButton
+    Friend WithEvents btnLoungeOnePoint As Framework.UI.JalnorexButton
+    Friend WithEvents btnePapKeieiJikoShindanCRD As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiFreeTools As Framework.UI.JalnorexButton
+    Friend WithEvents btnTsudoiRiyoshaCSVEditor As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuriKodaichi As Framework.UI.JalnorexButton
+    Friend WithEvents btnYuriKakuzuke As Framework.UI.JalnorexButton
+    Friend WithEvents btnHirobaKeieiKakushin As Framework.UI.JalnorexButton
+    Friend WithEvents btnLoungeTopPage As Framework.UI.JalnorexButton
+    Friend WithEvents btnePapRiyoLicence As Framework.UI.JalnorexButton
+    Friend WithEvents btnePapTsuikaLicence As Framework.UI.JalnorexButton
+    Friend WithEvents pnlLoungeSearch As Framework.UI.JalnorexPanel
+    Friend WithEvents uclLoungeSearch As CmmSideMenuLoungeSearch
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmCmmTransferShorichu
+    Inherits System.Windows.Forms.Form
+
+End Class
