@@ -1,0 +1,27 @@
+#!/usr/bin/env bash
+# Builds every project of Ixvorio.sln and runs all xunit test assemblies (bin/*.Tests.dll) under Mono,
+# GUI tests on a virtual display, database tests against the SQL Server stand-in (started if needed).
+# Ends with the line "N passed, N failed"; exits non-zero on a build or test failure.
+set -uo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build Ixvorio.sln -nologo -v q -clp:NoSummary || { echo "0 passed, 1 failed"; exit 1; }
+[ -x stubs/SqlServer/start.sh ] && bash stubs/SqlServer/start.sh
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+rm -rf TestResults && mkdir -p TestResults
+status=0
+shopt -s nullglob
+for dll in bin/*.Tests.dll; do
+  name=$(basename "$dll" .dll)
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -xml "TestResults/$name.xml" || status=1
+done
+python3 - <<'PY' || status=1
+import glob, xml.etree.ElementTree as ET
+p = f = 0
+for x in glob.glob('TestResults/*.xml'):
+    for a in ET.parse(x).getroot().iter('assembly'):
+        p += int(a.get('passed', 0)); f += int(a.get('failed', 0)) + int(a.get('errors', 0) or 0)
+print(f'{p} passed, {f} failed')
+raise SystemExit(1 if f else 0)
+PY
+exit $status
