@@ -1,0 +1,121 @@
+Imports System.IO
+
+Namespace Library
+
+    ''' <summary>DataSet helpers (a Module: the code calls SetCaseSensitive unqualified).</summary>
+    Public Module DataSetUtil
+
+        ''' <summary>Sets CaseSensitive on the DataSet and on each of its tables.</summary>
+        Public Sub SetCaseSensitive(ByVal ds As DataSet, ByVal caseSensitive As Boolean)
+            ds.CaseSensitive = caseSensitive
+            For Each table As DataTable In ds.Tables
+                table.CaseSensitive = caseSensitive
+            Next
+        End Sub
+
+    End Module
+
+    ''' <summary>Month counts between dates.</summary>
+    Public NotInheritable Class TsukisuUtil
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' The number of whole months from fromDate to toDate, both days included, rounded down:
+        ''' 1 April to 31 March is 12.
+        ''' </summary>
+        Public Shared Function TsukisuCalcDown(ByVal fromDate As DateTime, ByVal toDate As DateTime) As Integer
+            Dim months As Integer = (toDate.Year - fromDate.Year) * 12 + toDate.Month - fromDate.Month + 1
+            While months > 0 AndAlso fromDate.Date.AddMonths(months).AddDays(-1) > toDate.Date
+                months -= 1
+            End While
+            Return Math.Max(months, 0)
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' Encoded settings and files. Stand-in: the settings and files this program ships and
+    ''' exchanges are plain (the password bytes are the text itself, custody files are plain zip
+    ''' files), so decoding hands them on unchanged and the key is not used.
+    ''' </summary>
+    Public NotInheritable Class FileEncoder
+
+        ''' <summary>The text of the bytes (UTF-8); "" for Nothing.</summary>
+        Public Shared Function DecodeString(ByVal data As Byte(), ByVal key As String) As String
+            If data Is Nothing Then Return ""
+            Return Text.Encoding.UTF8.GetString(data)
+        End Function
+
+        ''' <summary>Writes inFile to outFile.</summary>
+        Public Shared Sub Decode(ByVal inFile As String, ByVal outFile As String, ByVal key As String)
+            File.Copy(inFile, outFile, True)
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Files of the cloud service. Stand-in: this build has no cloud service to reach (the
+    ''' program runs in local mode), so each call ends in an exception that the callers report.
+    ''' </summary>
+    Public Class CloudUtil
+
+        ''' <summary>Downloads the cloud file at path and returns the local copy's path.</summary>
+        Public Function FileDownload(ByVal path As String) As String
+            Throw New Pap05InvalidOperationException("クラウドサービスに接続できません。[" & path & "]")
+        End Function
+
+        ''' <summary>Uploads a zip file; returns the service's file list (a FileListModel).</summary>
+        Public Function ZipFileUpload(ByVal authKey As Object, ByVal zipPath As String) As Object
+            Throw New Pap05InvalidOperationException("クラウドサービスに接続できません。[" & zipPath & "]")
+        End Function
+
+    End Class
+
+    ''' <summary>Urgent notices from the download service (filled by the UI's download library).</summary>
+    Public Class InfoResultModel
+
+        Public Class JuyoInfo
+            Public Property PublicDateFrom As String
+            Public Property Title As String
+            Public Property URL As String
+        End Class
+
+        Public Property JuyoInfoList As New List(Of JuyoInfo)
+        ''' <summary>True while a service failure is announced.</summary>
+        Public Property ShogaiKbn As Boolean
+    End Class
+
+    ''' <summary>Imported by 007 frmCmmKojinMenu.7; none of its members is used.</summary>
+    Public Module AssemblyVersion
+    End Module
+
+    ''' <summary>String functions that the code calls unqualified (frmCmmZaiSelect: MidB$(...)).</summary>
+    Public Module StringUtil
+
+        ''' <summary>Strings.MidB: bytes start..start+length-1 of the Shift_JIS form.</summary>
+        Public Function MidB(ByVal str As String, ByVal start As Integer, ByVal length As Integer) As String
+            Return Strings.MidB(str, start, length)
+        End Function
+
+    End Module
+
+    ''' <summary>
+    ''' The DocuWorks desktop program (frmCmmOutputInitChkSettei). Stand-in: DocuWorks is a
+    ''' Windows program and none is installed where this runs, so its kind is None and it has no path.
+    ''' </summary>
+    Public Class DocuworksUtil
+
+        Public Enum DocuworksShurui
+            None = 0
+        End Enum
+
+        Public ReadOnly Property Shurui As DocuworksShurui = DocuworksShurui.None
+
+        ''' <summary>The path of the DocuWorks Desk program; "" when it is not installed.</summary>
+        Public ReadOnly Property DwdeskExePath As String = ""
+
+    End Class
+
+End Namespace
