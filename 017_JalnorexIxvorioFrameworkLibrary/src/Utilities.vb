@@ -91,8 +91,16 @@ Namespace Library
     Public Module AssemblyVersion
     End Module
 
-    ''' <summary>String functions that the code calls unqualified (frmCmmZaiSelect: MidB$(...)).</summary>
+    ''' <summary>
+    ''' String functions that the code calls unqualified (frmCmmZaiSelect MidB$(...),
+    ''' CmmImportExportLogic RemoveSpace(...)).
+    ''' </summary>
     Public Module StringUtil
+
+        ''' <summary>Strings.RemoveSpace: removes half- and full-width spaces.</summary>
+        Public Function RemoveSpace(ByVal str As Object) As String
+            Return Strings.RemoveSpace(str)
+        End Function
 
         ''' <summary>Strings.MidB: bytes start..start+length-1 of the Shift_JIS form.</summary>
         Public Function MidB(ByVal str As String, ByVal start As Integer, ByVal length As Integer) As String
