@@ -11,6 +11,7 @@ sealed partial class Session : IDisposable
     internal readonly SqliteConnection Conn;
     public string Database, LoginDatabase;
     int tranCount;
+    TranLog tranLog;
     long rowCount;
     long identity;
     readonly Dictionary<string, long> attached = new(StringComparer.OrdinalIgnoreCase);
@@ -32,7 +33,7 @@ sealed partial class Session : IDisposable
         Attach(Database);
     }
 
-    public void Dispose() { try { if (tranCount > 0) Exec("ROLLBACK"); } catch { } Conn.Dispose(); }
+    public void Dispose() { try { if (tranCount > 0) Undo(); } catch { } Conn.Dispose(); }
 
     volatile bool cancelled;
 
@@ -78,6 +79,7 @@ sealed partial class Session : IDisposable
             cmd.ExecuteNonQuery();
         }
         Exec($"PRAGMA \"{name}\".journal_mode = WAL");
+        Exec($"PRAGMA \"{name}\".synchronous = NORMAL");
         attached[name] = gen;
     }
 
@@ -106,7 +108,7 @@ sealed partial class Session : IDisposable
 
     public void Reset(TokenWriter w)
     {
-        if (tranCount > 0) { tranCount = 0; Exec("ROLLBACK"); }
+        if (tranCount > 0) Undo();
         var temps = new List<string>();
         using (var cmd = Conn.CreateCommand())
         {
@@ -130,7 +132,7 @@ sealed partial class Session : IDisposable
     {
         if (tranCount++ == 0)
         {
-            Exec("BEGIN IMMEDIATE");
+            tranLog = new TranLog(Conn, attached.Keys);
             tranId = Environment.TickCount64;
             w.EnvBytes(8, Descriptor(tranId), Array.Empty<byte>());
         }
@@ -141,7 +143,8 @@ sealed partial class Session : IDisposable
         if (tranCount == 0) throw new SqlError(3902, "The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.");
         if (--tranCount == 0)
         {
-            Exec("COMMIT");
+            tranLog.Commit();
+            tranLog = null;
             w.EnvBytes(9, Array.Empty<byte>(), Descriptor(tranId));
         }
     }
@@ -149,9 +152,16 @@ sealed partial class Session : IDisposable
     public void RollbackTran(TokenWriter w)
     {
         if (tranCount == 0) throw new SqlError(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.");
-        tranCount = 0;
-        Exec("ROLLBACK");
+        Undo();
         w.EnvBytes(10, Array.Empty<byte>(), Descriptor(tranId));
+    }
+
+    void Undo()
+    {
+        tranCount = 0;
+        var log = tranLog;
+        tranLog = null;
+        log?.Rollback(settings);
     }
 
     // ---- entry points ----

@@ -124,7 +124,7 @@ sealed partial class Session
                 }
             case "COMMIT": case "ROLLBACK":
                 {
-                    i = StmtEnd(t, i + 1, end);
+                    i = i + 1 < end ? StmtEnd(t, i + 1, end) : end;
                     if (u == "COMMIT") CommitTran(output); else RollbackTran(output);
                     return;
                 }

@@ -50,6 +50,13 @@ Public Class DacBaseTests
                               Params(key), AddressOf Counters, 0)
         End Function
 
+        ''' <summary>The backup DAC's BACKUP DATABASE form for a file that does not exist yet.</summary>
+        Public Sub Backup(ByVal path As String)
+            Dim p As New ParameterCollection
+            p.Add("@name", "h13")
+            ExecUpdate("BACKUP DATABASE Pap05DB TO DISK = '" & Replace(path, "'", "''") & "' WITH COPY_ONLY ,name = @name ", p, 0)
+        End Sub
+
         Private Function Counters() As DataSet
             Dim ds As New DataSet
             ds.Tables.Add("Counter")
@@ -103,6 +110,65 @@ Public Class DacBaseTests
             Assert.Equal(42, CInt(dac.Number(Nothing, Nothing, "Saiban")))
         Finally
             dac.Delete(Nothing, Nothing, "Saiban")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Numbering on its own connection while another connection's transaction holds a written row, as
+    ''' the transfer and backup logics do: both go on, and the number stays taken when that transaction
+    ''' rolls back.
+    ''' </summary>
+    <Fact>
+    Public Sub NumberingGoesOnBesideAnotherConnectionsOpenTransaction()
+        Dim dac As New CounterDac
+        dac.Delete(Nothing, Nothing, "Outer")
+        dac.Delete(Nothing, Nothing, "Inner")
+        Try
+            Assert.Equal(1, WriteAndNumber(dac, True))
+            Assert.Equal(1, CInt(dac.Number(Nothing, Nothing, "Outer")))
+            dac.Delete(Nothing, Nothing, "Outer")
+            Assert.Equal(2, WriteAndNumber(dac, False))
+            Assert.Null(dac.Number(Nothing, Nothing, "Outer"))
+            Assert.Equal(2, CInt(dac.Number(Nothing, Nothing, "Inner")))
+        Finally
+            dac.Delete(Nothing, Nothing, "Outer")
+            dac.Delete(Nothing, Nothing, "Inner")
+        End Try
+    End Sub
+
+    Private Shared Function WriteAndNumber(ByVal dac As CounterDac, ByVal commit As Boolean) As Integer
+        Dim user As New UserContextData With {.JimushoID = Office}
+        user.User.UserID = "h13"
+        Using con As SqlConnection = Connection.Create("Pap05DB")
+            con.Open()
+            Dim tr As SqlTransaction = con.BeginTransaction()
+            dac.Insert(con, tr, "Outer", 0)
+            Dim number As Integer = New FwkSaibanLogic().GetNumber(user, "Inner")
+            dac.Update(con, tr, "Outer", number)
+            If commit Then tr.Commit() Else tr.Rollback()
+            Return number
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub RestoreOfABackupBringsTheRowAsItWas()
+        Dim dac As New CounterDac
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "h13-" & Guid.NewGuid().ToString("N") & ".bak")
+        dac.Delete(Nothing, Nothing, "Backup")
+        dac.Insert(Nothing, Nothing, "Backup", 3)
+        Try
+            dac.Backup(path)
+            dac.Update(Nothing, Nothing, "Backup", 4)
+            Assert.True(dac.TempDBRestore(Connection.Create("Pap05DB"), "PAP05DB", "Pap05TempDB", path))
+            Dim temp As New SqlConnectionStringBuilder(Connection.Create("Pap05DB").ConnectionString) With {.InitialCatalog = "Pap05TempDB"}
+            Using con As New SqlConnection(temp.ConnectionString)
+                con.Open()
+                Assert.Equal(3, CInt(dac.Number(con, Nothing, "Backup")))
+            End Using
+            Assert.Equal(4, CInt(dac.Number(Nothing, Nothing, "Backup")))
+        Finally
+            dac.Delete(Nothing, Nothing, "Backup")
+            IO.File.Delete(path)
         End Try
     End Sub
 
