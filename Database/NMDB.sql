@@ -31,3 +31,11 @@ CREATE TABLE M_CmmNumberSaibanList (
   LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, KomonsakiID))
 GO
+-- My Number access log (FwkMyNumberUtilLogic.LogRegist): one row per logged action.
+CREATE TABLE T_CmmNumberLog (
+  LogGuid varchar(50) NOT NULL, JimushoID varchar(10) NOT NULL, Shoribi datetime NULL,
+  Shori nvarchar(50) NULL, AccountName nvarchar(100) NULL, KomonsakiID varchar(5) NULL,
+  KomonsakiName nvarchar(100) NULL, Naiyo nvarchar(400) NULL, Biko nvarchar(1000) NULL,
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (LogGuid))
+GO

@@ -51,6 +51,7 @@ CREATE TABLE T_FwkFuncPermission (
 GO
 CREATE TABLE M_FwkFuncList (
   FuncID varchar(20) NOT NULL, FuncName nvarchar(50) NULL, SortNumber int NULL,
+  ManagerFlg bit NOT NULL DEFAULT 0,
   PRIMARY KEY (FuncID))
 GO
 -- Subsystem list. ToKigen/TrialFlg/LicenseCount are licence columns: left empty here.
@@ -137,6 +138,62 @@ CREATE TABLE M_FwkMessage (
   MessageID varchar(100) NOT NULL, MessageLevel int NOT NULL DEFAULT 1,
   MessageTitle nvarchar(100) NULL, MessageContents nvarchar(2000) NULL,
   PRIMARY KEY (MessageID))
+GO
+-- Fixed guide texts of forms (FwkFixGuideLogic.GetGuideData); none ship.
+CREATE TABLE M_FwkFixGuide (
+  FormID varchar(100) NOT NULL, GuideText nvarchar(2000) NULL,
+  PRIMARY KEY (FormID))
+GO
+-- Per-user settings of the framework gateways: sign-ins of the online custody service (Dorvera),
+-- the portal (Hiroba) and the freee API, the supply-order app, print-item setting kind ('1' per
+-- user), the update-navigator flag. Passwords are stored as the screens hand them over.
+CREATE TABLE M_FwkUserServiceSetting (
+  JimushoID varchar(10) NOT NULL, UserID varchar(15) NOT NULL,
+  DorveraMemberSetting int NOT NULL DEFAULT 0, DorveraUserID nvarchar(100) NULL, DorveraPassword nvarchar(200) NULL,
+  HirobaMemberSetting int NOT NULL DEFAULT 0, HirobaUserID nvarchar(100) NULL, HirobaPassword nvarchar(200) NULL,
+  KomonsakiBoxMember bit NOT NULL DEFAULT 0,
+  FreeeMailAddress nvarchar(200) NULL, FreeePassword nvarchar(200) NULL, FreeeAppID nvarchar(200) NULL,
+  FreeeSecret nvarchar(200) NULL, FreeeRefreshToken nvarchar(1000) NULL,
+  SupplyOrderDisplayFlg bit NOT NULL DEFAULT 0, SupplyOrderID nvarchar(100) NULL, SupplyOrderPassword nvarchar(200) NULL,
+  PrintItemSettingKbn varchar(1) NULL, NetNaviShowFlg bit NOT NULL DEFAULT 0,
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID, UserID))
+GO
+-- The office's client link with the online custody service (FwkConst.JimushoRenkeiKbn) and the
+-- link state of each client (FwkConst.KomonsakiRenkeiStatus / KomonsakiRenkeiUpdateKbn).
+CREATE TABLE M_FwkDorveraJimushoInfo (
+  JimushoID varchar(10) NOT NULL, KomonsakiRenkeiKbn int NULL,
+  KomonsakiRenkeiID nvarchar(100) NULL, KomonsakiRenkeiPassword nvarchar(200) NULL,
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID))
+GO
+CREATE TABLE T_FwkKomonsakiRenkei (
+  JimushoID varchar(10) NOT NULL, KomonsakiID varchar(5) NOT NULL, DorveraClientNo varchar(50) NULL,
+  KomonsakiRenkeiStatus int NOT NULL DEFAULT 0, UpdateKbn int NULL, UpdateTime datetime NULL,
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID, KomonsakiID))
+GO
+-- Finger-vein templates and their comments per user (slot 1 unsuffixed, slots 2-10 suffixed).
+CREATE TABLE T_FwkJomon (
+  JimushoID varchar(10) NOT NULL, UserID varchar(15) NOT NULL,
+  Informationfingerveins nvarchar(4000) NULL, Informationfingerveins2 nvarchar(4000) NULL,
+  Informationfingerveins3 nvarchar(4000) NULL, Informationfingerveins4 nvarchar(4000) NULL,
+  Informationfingerveins5 nvarchar(4000) NULL, Informationfingerveins6 nvarchar(4000) NULL,
+  Informationfingerveins7 nvarchar(4000) NULL, Informationfingerveins8 nvarchar(4000) NULL,
+  Informationfingerveins9 nvarchar(4000) NULL, Informationfingerveins10 nvarchar(4000) NULL,
+  Comments nvarchar(100) NULL, Comments2 nvarchar(100) NULL, Comments3 nvarchar(100) NULL,
+  Comments4 nvarchar(100) NULL, Comments5 nvarchar(100) NULL, Comments6 nvarchar(100) NULL,
+  Comments7 nvarchar(100) NULL, Comments8 nvarchar(100) NULL, Comments9 nvarchar(100) NULL,
+  Comments10 nvarchar(100) NULL,
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID, UserID))
+GO
+-- Password of a subsystem's data of a client (FrmCmmSubsystemPasswordSetti).
+CREATE TABLE T_FwkSubSystemPassword (
+  JimushoID varchar(10) NOT NULL, KomonsakiID varchar(5) NOT NULL, SubSystemID varchar(3) NOT NULL,
+  Password nvarchar(50) NULL, LastUpdateUserName nvarchar(50) NULL,
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID, KomonsakiID, SubSystemID))
 GO
 ------------------------------------------------------------------------------------------------
 -- Common (Cmm) tables
