@@ -626,7 +626,8 @@ GO
 CREATE TABLE M_ZaiBasicInfo (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, KamokuTaikeiID int NULL,
   KamokuTaikeiSubID int NULL, ProjectKanriShiyoKbn int NULL, JikkouKbn int NULL,
-  KeisanKikankbn int NULL, ProjectCalcKbn int NULL, RowVersion rowversion,
+  KeisanKikankbn int NULL, ProjectCalcKbn int NULL, ShiwakeInputKaishiTsuki int NULL,
+  MenzeiShohizeiCalcKbn int NULL, ShiwakeKazeiCheckLevelKbn varchar(1) NULL, RowVersion rowversion,
   LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID))
 GO
@@ -649,8 +650,8 @@ CREATE TABLE M_ZaiKanjoKamoku (
   InputKbn int NULL, SeikyuKbn int NULL, ShukeisakiNaibuID int NULL, SortNumber int NULL,
   TotalGyoKbn int NULL, TotalHyoKbn int NULL, TotalLevelKbn int NULL, TotalSeifuKbn int NULL,
   GokeiTenkiKbn int NULL, GuideDispKbn int NULL, HojoNameTenkiKbn int NULL, KubunHenkoKbn int NULL,
-  ShuyoChangeKbn int NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL,
-  LastUpdateTime datetime NULL,
+  ShuyoChangeKbn int NULL, YosoShikibetsuID varchar(50) NULL, ProjectShiyoKbn int NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, KamokuNaibuID))
 GO
 CREATE TABLE M_ZaiHojoKamoku (
@@ -664,7 +665,8 @@ GO
 CREATE TABLE M_CmmZaiKomonsakiBumonInfo (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, BumonNaibuID int NULL,
   BumonCode varchar(10) NOT NULL, BumonName nvarchar(50) NULL, KyotsuhiBumon int NULL,
-  SortNumber int NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL,
+  SortNumber int NULL, Furigana nvarchar(50) NULL, ParentBumonNaibuID int NULL, BumonLevel int NULL,
+  HaifuGakuKbn int NULL, JigyoKbn int NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL,
   LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, BumonCode))
 GO
@@ -676,6 +678,12 @@ CREATE TABLE M_ZaiKazeiKbn (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, KazeiKbn int NOT NULL,
   ShiwakeKazeiName nvarchar(50) NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL,
   LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID, NaibuID, KazeiKbn))
+GO
+-- Which tax classes the client uses in journals (ShiyoKbn 0: not used).
+CREATE TABLE M_ZaiKazeiKbnSettei (
+  JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, KazeiKbn int NOT NULL, ShiyoKbn int NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, KazeiKbn))
 GO
 CREATE TABLE M_ZaiZeiritsu (
@@ -702,6 +710,14 @@ CREATE TABLE M_ZaiShiwakeDenpyo (
   PRIMARY KEY (JimushoID, NaibuID, SerialNumber))
 GO
 CREATE VIEW V_ZaiShiwakeDenpyo AS SELECT JimushoID, NaibuID, SerialNumber, DeleteKbn, KessanKbn, NaibuTorihikiKbn, ModeKbn, DenpyoDate, DenpyoNumber, InputSortNumber, InputStyleKbn, KariKamokuNaibuID, KariHojoNaibuID, KariBumonNaibuID, KariInputKbn, KariKazeiKbn, KariZeiritsuKbn, KariSeikyuKbn, KariKingaku, KashiKamokuNaibuID, KashiHojoNaibuID, KashiBumonNaibuID, KashiInputKbn, KashiKazeiKbn, KashiZeiritsuKbn, KashiSeikyuKbn, KashiKingaku, Kingaku, Tekiyo, KakuninMarkNaibuID, RowVersion, LastUpdateUserID, LastUpdateTime FROM M_ZaiShiwakeDenpyo
+GO
+-- Monthly debit/credit totals per account and sub-account (ZaiFw2ZandakaCalcLogic): KiKbn 1 the
+-- fiscal year, 0 the three months after it; Tsukisu the month's place in its period.
+CREATE TABLE M_ZaiZandaka (
+  JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, KiKbn int NOT NULL, Tsukisu int NOT NULL,
+  KamokuNaibuID int NOT NULL, HojoNaibuID int NOT NULL, KariKingaku decimal(15,0) NULL,
+  KashiKingaku decimal(15,0) NULL, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  PRIMARY KEY (JimushoID, NaibuID, KiKbn, Tsukisu, KamokuNaibuID, HojoNaibuID))
 GO
 CREATE TABLE T_ZaiShiwakeDenpyoTemp (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, DenpyoKanriNumber int NOT NULL,
@@ -773,6 +789,46 @@ GO
 INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, SubSystemName, SortNumber, ToKigen, TrialFlg, LicenseCount) VALUES ('Jalnorex00', 'Cmm', N'共通', 1, NULL, 0, 0);
 INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Fwk', 1, '1.0.0', '1.0.0');
 INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Cmm', 1, '1.0.0', '1.0.0');
+GO
+-- ePAP journal layout (ShiwakeKbn 1) of the conversion: column types follow PckaikeiShiwakeDefBase.GetColumnType
+-- (3 date; 5, 15, 20, 30, 35 number); InputType 1 marks the columns a journal row needs.
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 1, N'削除フラグ', 2, 1, 1);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 2, N'顧問先番号', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 3, N'年月日', 1, 3, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 4, N'決算', 2, 1, 1);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 5, N'伝票番号', 2, 2, 6);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 6, N'借方勘定科目コード', 1, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 7, N'借方勘定科目名称', 2, 1, 30);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 8, N'借方補助コード', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 9, N'借方補助名称', 2, 1, 30);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 10, N'借方部門コード', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 11, N'借方部門名称', 2, 1, 20);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 12, N'借方入力区分', 2, 1, 1);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 13, N'借方入力区分名称', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 14, N'借方税率区分', 2, 1, 2);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 15, N'借方税率', 2, 2, 3);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 16, N'借方課税区分', 2, 1, 4);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 17, N'借方課税区分名称', 2, 1, 20);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 18, N'借方請求区分', 2, 1, 1);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 19, N'借方請求区分名称', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 20, N'借方金額', 1, 2, 15);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 21, N'貸方勘定科目コード', 1, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 22, N'貸方勘定科目名称', 2, 1, 30);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 23, N'貸方補助コード', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 24, N'貸方補助名称', 2, 1, 30);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 25, N'貸方部門コード', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 26, N'貸方部門名称', 2, 1, 20);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 27, N'貸方入力区分', 2, 1, 1);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 28, N'貸方入力区分名称', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 29, N'貸方税率区分', 2, 1, 2);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 30, N'貸方税率', 2, 2, 3);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 31, N'貸方課税区分', 2, 1, 4);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 32, N'貸方課税区分名称', 2, 1, 20);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 33, N'貸方請求区分', 2, 1, 1);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 34, N'貸方請求区分名称', 2, 1, 10);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 35, N'貸方金額', 1, 2, 15);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 36, N'摘要', 2, 1, 100);
+INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 37, N'確認マーク', 2, 1, 20);
 GO
 -- Numbering (FwkSaibanLogic.GetNumber); the log numbers live in PAP05LOGDB.M_FwkSaibanList.
 INSERT INTO M_FwkSaibanList (JimushoID, NumberKey, CurrentNumber) VALUES ('Jalnorex00', 'NaibuID', 0);

@@ -156,7 +156,7 @@ Public Class CmmZeirishiho332ConvDac
         pCol.Add("@JimushoID", JimushoID)
         pCol.Add("@NaibuID", NaibuID)
 
-        ExecDelete(strSQL, pCol, 0)
+        ExecDelete(con, trans, strSQL, pCol, 0)
     End Sub
 
 #End Region

@@ -195,10 +195,10 @@ Imports Jalnorex.Ixvorio.Framework.DataAccess
                     If idx <> -1 Then
                         GamenInfo(SubSystemPermissionList.Tables("SubsystemPermissionList").Rows(i)("UserID").ToString) = True
                     End If
-                    i += 1
                     Exit For
                 End If
             Next
+            i += 1
 
         Next
 

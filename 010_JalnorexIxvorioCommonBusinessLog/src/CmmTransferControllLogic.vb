@@ -149,7 +149,7 @@ Public Class CmmTransferControllLogic
                         Dim user3 As New UserContextData
                         Dim targetInfoDs3 As New SubSystemKomonSearchData
 
-                        user2 = user
+                        user2 = fwKomonsakiUtilLogic.Copy2NewUserContext(user)
                         user2.Komonsaki.NaibuID = syoriNendo
                         user2.SubSystemID = SubSystemID(i)
                         ' Starts as the source data version from
@@ -174,13 +174,13 @@ Public Class CmmTransferControllLogic
                         ' this resolved source ID.
                         Dim zennenNaibuID As Integer = user2.Komonsaki.NaibuID
 
-                        user3 = user
+                        user3 = fwKomonsakiUtilLogic.Copy2NewUserContext(user)
                         user3.Komonsaki.NaibuID = syoriNendo
                         user3.SubSystemID = SubSystemID(i)
                         user3.SubSystemVersion = Data.TransferKomonsakiShoriKbnList.GetShoriKbnData(SubSystemID(i)).DataVersion
 
 
-                        targetInfoDs3 = fwKomonsakiUtilLogic.GetSubSystemKomonDataInfoUsingTransferWithGetValid(user2, con, trans)
+                        targetInfoDs3 = fwKomonsakiUtilLogic.GetSubSystemKomonDataInfoUsingTransferWithGetValid(user3, con, trans)
 
                         ' seiriSelectData takes the period data of the second lookup plus the
                         ' code, name and kind from Data. It is what the subsystem's

@@ -94,7 +94,7 @@ Namespace UI
         Public ReadOnly Property BCPExists As Boolean
             Get
                 Dim folders As New List(Of String) From {PathInfo.GetProgramFolder()}
-                folders.AddRange(Environment.GetEnvironmentVariable("PATH").Split(IO.Path.PathSeparator))
+                folders.AddRange(If(Environment.GetEnvironmentVariable("PATH"), "").Split(IO.Path.PathSeparator))
                 Return folders.Any(Function(f) IO.File.Exists(IO.Path.Combine(f, "bcp")) OrElse IO.File.Exists(IO.Path.Combine(f, "bcp.exe")))
             End Get
         End Property

@@ -77,7 +77,7 @@ Namespace UI
             End Set
         End Property
 
-        ''' <summary>The help topic of the screen (the form ID unless set).</summary>
+        ''' <summary>The help topic of the screen (HelpController takes the form ID when it is empty).</summary>
         Public Property HelpID As String
 
         ''' <summary>True when the screen is shown as a modal dialogue.</summary>
