@@ -41,10 +41,11 @@ Namespace Library
 
         ''' <summary>
         ''' An instance of className (full or simple name) from assemblyFileName in the program
-        ''' folder, made with args for its constructor. Nothing when the assembly has no such class;
-        ''' a missing assembly file throws FileNotFoundException.
+        ''' folder, made with args for its constructor. Nothing when the assembly file or the class
+        ''' is missing (another program of the suite that is not installed): the callers test for Nothing.
         ''' </summary>
         Public Shared Function CreateInstance(ByVal assemblyFileName As String, ByVal className As String, ByVal ParamArray args As Object()) As Object
+            If Not File.Exists(Path.Combine(PathInfo.GetProgramFolder(), assemblyFileName)) Then Return Nothing
             Return Create(PathInfo.GetProgramFolder(), assemblyFileName, className, args)
         End Function
 

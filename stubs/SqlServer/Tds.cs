@@ -382,7 +382,6 @@ sealed class TdsReader
             case 0x63: case 0x23: case 0x22:
                 {
                     I32(); byte[] coll = t == 0x22 ? null : Bytes(5);
-                    if (t != 0x22) { int parts = U8(); for (int i = 0; i < parts; i++) Chars(U16()); }
                     int n = I32(); if (n == -1) return null;
                     var data = Bytes(n);
                     return t == 0x63 ? Encoding.Unicode.GetString(data) : t == 0x23 ? CollationEncoding(coll).GetString(data) : data;

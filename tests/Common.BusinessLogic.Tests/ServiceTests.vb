@@ -33,7 +33,7 @@ Public Class ServiceTests
         Assert.False(gw.HasAllKomonsakiPermission(Db.Ctx()))
     End Sub
 
-    <Fact(Skip:="The stand-in misreads the ntext parameter that carries this long statement (stubs/SqlServer/Tds.cs TypedValue 0x63).")>
+    <Fact>
     Public Sub KomonsakiListListsTheOfficesClients()
         Db.Client(1101, "11011", #4/1/2023#, #3/31/2024#)
         Db.Client(1102, "11012", #4/1/2024#, #3/31/2025#, kojin:=True)
@@ -354,7 +354,7 @@ Public Class ServiceTests
     End Sub
 
     ' 14 (delete): a deleted user loses the master row and every permission row.
-    <Fact(Skip:="Framework.Library InstanceUtil.CreateInstance throws for the missing GyomuShoribo.BusinessLogic.dll, where CmmUserSetteiBusinessLogic expects Nothing.")>
+    <Fact>
     Public Sub UserSetteiDeleteRemovesTheUserAndPermissions()
         Db.Exec("INSERT INTO M_FwkUser (JimushoID, UserID, UserName) VALUES (@p0, 'h11del', N'削除')", Office)
         Db.Exec("INSERT INTO T_FwkSubSystemPermission (JimushoID, UserID, SubSystemID) VALUES (@p0, 'h11del', 'Zai')", Office)

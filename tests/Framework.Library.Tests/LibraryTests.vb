@@ -166,7 +166,7 @@ Public Class InstanceUtilTests
     Public Sub MissingAssemblyOrClassGivesNothing()
         Assert.Null(InstanceUtil.CreateInstance2("Common2.UI.dll", "frmCmmKomonsakiNew"))
         Assert.Null(InstanceUtil.CreateInstance("Framework.Library.dll", "NoSuchClass", Nothing))
-        Assert.Throws(Of FileNotFoundException)(Function() InstanceUtil.CreateInstance("Common2.UI.dll", "frmCmmKomonsakiInfo"))
+        Assert.Null(InstanceUtil.CreateInstance("Common2.UI.dll", "frmCmmKomonsakiInfo"))
     End Sub
 
 End Class

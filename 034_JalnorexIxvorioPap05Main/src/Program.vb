@@ -1,0 +1,146 @@
+Imports Microsoft.Win32
+Imports Jalnorex.Ixvorio.Framework.Data
+Imports Jalnorex.Ixvorio.Framework.DataAccess
+Imports Jalnorex.Ixvorio.Framework.Library
+Imports Jalnorex.Ixvorio.Framework.UI
+
+''' <summary>
+''' The program's start (this program has no sign-in screen): signs in the office and user that
+''' the settings name (appSettings JimushoID and UserID of Pap05.exe.config), opens the top menu
+''' frmCmmTopMenu by its form ID, raises Pap05Main.ShowTopMenu and runs until the top menu closes.
+''' Arguments: "--registry FILE" first loads a .reg file into the registry (HKCU); "--open FormID
+''' [--client NaibuID]" opens that screen instead of the top menu, with the client chosen, as
+''' another subsystem's menu would.
+''' </summary>
+Public Module Program
+
+    Public Const TopMenuFormID As String = "frmCmmTopMenu"
+
+    <STAThread()>
+    Public Function Main(ByVal args As String()) As Integer
+        Dim formID As String = TopMenuFormID
+        Dim naibuID As Integer = 0
+        For i As Integer = 0 To args.Length - 2 Step 2
+            Select Case args(i)
+                Case "--registry" : ImportRegistry(args(i + 1))
+                Case "--open" : formID = args(i + 1)
+                Case "--client" : naibuID = CInt(args(i + 1))
+            End Select
+        Next
+        Application.EnableVisualStyles()
+        Application.SetCompatibleTextRenderingDefault(False)
+
+        Dim ctx As UserContextData
+        Try
+            ctx = SignIn(ConfigUtil.GetAppSettingsProperty("JimushoID", ""), ConfigUtil.GetAppSettingsProperty("UserID", ""))
+        Catch ex As Exception
+            UIUtil.ShowErrorMessage("データベースに接続できません。", ex)
+            Return 1
+        End Try
+        If ctx Is Nothing Then
+            UIUtil.ShowErrorMessage("設定のユーザーが登録されていません。")
+            Return 1
+        End If
+        Try
+            If naibuID <> 0 Then ChooseClient(ctx, naibuID)
+            Dim frm As Form = If(formID = TopMenuFormID, ShowTopMenu(ctx), OpenForm(formID, ctx))
+            If frm IsNot Nothing Then Application.Run(frm)
+        Catch ex As Pap05InvalidOperationException
+            UIUtil.ShowErrorMessage(ex.Message)
+            Return 1
+        Finally
+            AccessController.Instance.SetLogOffInfo(ctx)
+        End Try
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Signs the user of the office in: Nothing when M_FwkUser has no such user; otherwise the
+    ''' context of the office's staff (GroupKbn "0"), the sign-in recorded in T_FwkLoginUser
+    ''' under this run's terminal ID and AccessController initialised with it.
+    ''' </summary>
+    Public Function SignIn(ByVal jimushoID As String, ByVal userID As String) As UserContextData
+        Dim user As UserSetteiData = New UserInfoDac().GetUserEntry(jimushoID, userID)
+        If user.UserID Is Nothing Then Return Nothing
+        Dim ctx As New UserContextData With {.JimushoID = jimushoID, .SubSystemID = "Cmm"}
+        ctx.User.UserID = user.UserID
+        ctx.User.GroupKbn = "0"
+        ctx.User.IsKomonsakiUser = user.KomonsakiUserKbn
+        Call New SignInDac().InsertLoginUser(ctx, Environment.UserName, LoginController.Instance.TerminalGuid)
+        AccessController.Instance.Initialize(ctx)
+        Return ctx
+    End Function
+
+    ''' <summary>Opens the top menu with the context and raises Pap05Main.ShowTopMenu (its start-up checks).</summary>
+    Public Function ShowTopMenu(ByVal ctx As UserContextData) As Form
+        Dim frm As Form = OpenForm(TopMenuFormID, ctx)
+        If frm IsNot Nothing Then Framework.UI.Pap05Main.RaiseShowTopMenu()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' Opens the screen formID through FormController with a copy of ctx, handed over by an opener
+    ''' that is never shown (the framework's not-found path when the program has no such screen);
+    ''' Nothing when the screen closed while opening.
+    ''' </summary>
+    Public Function OpenForm(ByVal formID As String, ByVal ctx As UserContextData) As Form
+        Using opener As New FormBase With {.UserContext = ctx}
+            FormController.Instance.Open(formID, opener, Nothing)
+        End Using
+        Return FormController.Instance.OpenForms.LastOrDefault(
+            Function(f) String.Equals(f.GetType().Name, formID, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    ''' <summary>Chooses the client-year naibuID (M_CmmKomonsakiInfo) in ctx, as the client selection does.</summary>
+    Public Sub ChooseClient(ByVal ctx As UserContextData, ByVal naibuID As Integer)
+        Dim row As DataRow = New KomonsakiUtilDac().GetKomonsakiInfo(ctx.JimushoID, naibuID, Nothing, Nothing)
+        If row Is Nothing Then Throw New Pap05InvalidOperationException("顧問先 " & naibuID & " が見つかりません。")
+        With ctx.Komonsaki
+            .NaibuID = naibuID
+            .KomonsakiID = NullReplace.NStr(row("KomonsakiID"))
+            .Name = NullReplace.NStr(row("KomonsakiName"))
+            .Kubun = If(NullReplace.NBool(row("HojinKojinKbn")), 1, 0)
+            If Not IsDBNull(row("FromJigyoNendo")) Then .FromBasicJigyoNendo = CDate(row("FromJigyoNendo"))
+            If Not IsDBNull(row("ToJigyoNendo")) Then .ToBasicJigyoNendo = CDate(row("ToJigyoNendo"))
+            .FromJigyoNendo = .FromBasicJigyoNendo
+            .ToJigyoNendo = .ToBasicJigyoNendo
+        End With
+    End Sub
+
+    ''' <summary>Loads the string and hex values of a .reg file's HKEY_CURRENT_USER keys into the registry.</summary>
+    Private Sub ImportRegistry(ByVal file As String)
+        Dim key As RegistryKey = Nothing
+        For Each line As String In IO.File.ReadAllLines(file).Select(Function(l) l.Trim())
+            If line.StartsWith("[HKEY_CURRENT_USER\") Then
+                If key IsNot Nothing Then key.Close()
+                key = Registry.CurrentUser.CreateSubKey(line.Substring(19).TrimEnd("]"c))
+            ElseIf key IsNot Nothing AndAlso line.StartsWith("""") Then
+                Dim i As Integer = line.IndexOf("""=")
+                Dim name As String = line.Substring(1, i - 1)
+                Dim value As String = line.Substring(i + 2)
+                If value.StartsWith("hex:") Then
+                    key.SetValue(name, value.Substring(4).Split(","c).Select(Function(b) Convert.ToByte(b, 16)).ToArray(), RegistryValueKind.Binary)
+                Else
+                    key.SetValue(name, value.Substring(1, value.Length - 2).Replace("\\", "\"))
+                End If
+            End If
+        Next
+        If key IsNot Nothing Then key.Close()
+    End Sub
+
+    ''' <summary>The sign-in row of this run (T_FwkLoginUser; AccessController.SetLogOffInfo deletes it).</summary>
+    Private Class SignInDac
+        Inherits DacBase
+
+        Public Sub InsertLoginUser(ByVal ctx As UserContextData, ByVal loginAccount As String, ByVal terminalGuid As String)
+            Dim p As New ParameterCollection
+            p.Add("@JimushoID", ctx.JimushoID)
+            p.Add("@UserID", ctx.User.UserID)
+            p.Add("@LoginAccount", loginAccount)
+            p.Add("@TerminalGuid", terminalGuid)
+            ExecInsert("INSERT INTO T_FwkLoginUser (JimushoID, UserID, LoginAccount, TerminalGuid, LastUpdateUserID, LastUpdateTime) " &
+                       "VALUES (@JimushoID, @UserID, @LoginAccount, @TerminalGuid, @UserID, GETDATE())", p)
+        End Sub
+    End Class
+
+End Module

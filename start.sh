@@ -1,0 +1,30 @@
+#!/usr/bin/env bash
+# Starts the program (after `bash test.sh` has built it): the SQL Server stand-in if it is not running,
+# the settings put in place (settings/README.md), the sign-in user loaded once, then Pap05.exe under
+# the current display. Arguments go to Pap05.exe, e.g. `--open <FormID> --client <NaibuID>`.
+set -uo pipefail
+cd "$(dirname "$0")"
+root=$PWD
+bin=$root/bin/${BUILD_TAG:+$BUILD_TAG/}
+export MONO_IOMAP=all NTLM_USER_FILE=$root/stubs/SqlServer/ntlm-user PATH=$root/stubs/SqlServer:$PATH
+DB_SERVER=${DB_SERVER:-127.0.0.1,14330}
+EPAP_DIR=${EPAP_DIR:-$HOME/ePAP/}
+mkdir -p "$EPAP_DIR"
+bash stubs/SqlServer/start.sh || exit 1
+
+# Placeholders of the settings; the loopback services without a stand-in yet stay empty.
+fill() {
+  sed -e "s|\${DB_SERVER}|$DB_SERVER|g" -e "s|\${EPAP_DIR}|$EPAP_DIR|g" -e "s|\${BIN_DIR}|$bin|g" \
+      -e "s|\${FORMPROVIDER_URL}|${FORMPROVIDER_URL:-}|g" -e "s|\${CLOUD_URL}|${CLOUD_URL:-}|g" \
+      -e "s|\${LOUNGE_SEARCH_URL}|${LOUNGE_SEARCH_URL:-}|g" "$1"
+}
+for exe in Pap05 AutoBackupData DBRestore; do
+  [ -f "$bin$exe.exe" ] && fill settings/app.config > "$bin$exe.exe.config"
+done
+fill settings/registry.reg > "${bin}registry.reg"
+
+# The sign-in user (app.config JimushoID/UserID) of Database/seed-user.sql, loaded when missing.
+bcp "SELECT UserID FROM M_FwkUser WHERE JimushoID = 'Jalnorex00' AND UserID = 'admin'" queryout /tmp/pap05-user.bcp \
+  -d Pap05DB -U sa -P Pap05Pass -n | grep -q "^0 rows" && stubs/SqlServer/run script Pap05DB Database/seed-user.sql
+
+exec mono "${bin}Pap05.exe" --registry "${bin}registry.reg" "$@"
