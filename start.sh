@@ -11,13 +11,11 @@ DB_SERVER=${DB_SERVER:-127.0.0.1,14330}
 EPAP_DIR=${EPAP_DIR:-$HOME/ePAP/}
 mkdir -p "$EPAP_DIR"
 bash stubs/SqlServer/start.sh || exit 1
+bash stubs/WebServices/start.sh || exit 1
+bash stubs/Programs/install.sh "$EPAP_DIR" "$bin"
 
-# Placeholders of the settings; the loopback services without a stand-in yet stay empty.
-fill() {
-  sed -e "s|\${DB_SERVER}|$DB_SERVER|g" -e "s|\${EPAP_DIR}|$EPAP_DIR|g" -e "s|\${BIN_DIR}|$bin|g" \
-      -e "s|\${FORMPROVIDER_URL}|${FORMPROVIDER_URL:-}|g" -e "s|\${CLOUD_URL}|${CLOUD_URL:-}|g" \
-      -e "s|\${LOUNGE_SEARCH_URL}|${LOUNGE_SEARCH_URL:-}|g" "$1"
-}
+# Placeholders of the settings.
+fill() { sed -e "s|\${DB_SERVER}|$DB_SERVER|g" -e "s|\${EPAP_DIR}|$EPAP_DIR|g" -e "s|\${BIN_DIR}|$bin|g" "$1"; }
 for exe in Pap05 AutoBackupData DBRestore; do
   [ -f "$bin$exe.exe" ] && fill settings/app.config > "$bin$exe.exe.config"
 done
