@@ -478,6 +478,11 @@ CREATE TABLE M_CmmOptionLicenceInfo (
   LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, SubSystemID, OptionLicenceID))
 GO
+-- Electronic filing licences per package (PackageID 'Hojin', 'Zaimu', ...): ships empty.
+CREATE TABLE M_DssLicenceInfo (
+  JimushoID varchar(10) NOT NULL, PackageID varchar(20) NOT NULL, DataVersion int NOT NULL,
+  PRIMARY KEY (JimushoID, PackageID, DataVersion))
+GO
 CREATE TABLE M_CmmTodokedeCategoryInfo (
   Category1 int NOT NULL, Category2 int NOT NULL, Category3 int NOT NULL,
   CategoryName nvarchar(100) NULL, SortNumber int NULL,

@@ -34,6 +34,35 @@ Namespace Data
         End Sub
     End Class
 
+    ''' <summary>Settings of the cloud news service, in the same folder (CloudDwldService.xml).</summary>
+    Public Class CloudDwldServiceData
+        Private Shared s_Instance As CloudDwldServiceData
+
+        ''' <summary>Notify the user of new notices (True until the user turns it off).</summary>
+        Public Property UseNoticeFlg As Boolean = True
+
+        Public Shared ReadOnly Property Instance As CloudDwldServiceData
+            Get
+                If s_Instance Is Nothing Then
+                    s_Instance = New CloudDwldServiceData()
+                    Dim ds As DataSet = DwldFile.Load("CloudDwldService.xml")
+                    If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+                        s_Instance.UseNoticeFlg = CBool(ds.Tables(0).Rows(0)("UseNoticeFlg"))
+                    End If
+                End If
+                Return s_Instance
+            End Get
+        End Property
+
+        Public Sub Save()
+            Dim ds As New DataSet("CloudDwldService")
+            Dim table As DataTable = ds.Tables.Add("CloudDwldService")
+            table.Columns.Add("UseNoticeFlg", GetType(Boolean))
+            table.Rows.Add(UseNoticeFlg)
+            DwldFile.Save(ds, "CloudDwldService.xml")
+        End Sub
+    End Class
+
     ''' <summary>The notices the user has read: table 0 with NoticeKbn, NoticeID, UpdateTime.</summary>
     Public Class DwldNoticeCancelData
         Private Shared s_Instance As DwldNoticeCancelData

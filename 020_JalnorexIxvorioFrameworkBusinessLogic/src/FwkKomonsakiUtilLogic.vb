@@ -92,9 +92,11 @@ Namespace BusinessLogic
             Return naibuID
         End Function
 
-        ''' <summary>The NaibuID of the year after naibuID (the rollover's target), 0 when it has none yet.</summary>
+        ''' <summary>The NaibuID of the year after naibuID (the rollover's target); naibuID itself when it has none yet,
+        ''' as the rollover then numbers a fresh NaibuID and copies the client's row from this one.</summary>
         Public Function GetTransferTargetNaibuID2(ByVal user As UserContextData, ByVal naibuID As Integer, ByVal subSystemID As String, ByVal con As SqlConnection, ByVal trans As SqlTransaction) As Integer
-            Return New KomonsakiUtilDac().GetNextNaibuID(user.JimushoID, naibuID, con, trans)
+            Dim nextID As Integer = New KomonsakiUtilDac().GetNextNaibuID(user.JimushoID, naibuID, con, trans)
+            Return If(nextID = 0, naibuID, nextID)
         End Function
 
         ''' <summary>A copy of the context on the year before naibuID; Nothing when there is none.</summary>

@@ -24,7 +24,7 @@ Namespace UI.ServiceGateway
         End Sub
 
         ''' <summary>
-        ''' Creates the logic class and calls its public method methodName with userContext first,
+        ''' Creates the logic class and calls its public method methodName with a copy of userContext first,
         ''' then args in order; returns the method's result (Nothing for a Sub). The overload is
         ''' chosen by the number and types of the arguments (a single Nothing passed for args is one
         ''' Nothing argument). A logic method without the context parameter gets args alone. An
@@ -35,7 +35,8 @@ Namespace UI.ServiceGateway
             If args Is Nothing Then args = New Object() {Nothing}
             Dim logicType As Type = GetLogicType()
             Dim withContext As Object() = New Object(args.Length) {}
-            withContext(0) = userContext
+            ' The logic works on a copy, as across the service boundary this gateway stands for.
+            withContext(0) = If(userContext Is Nothing, Nothing, userContext.Clone())
             Array.Copy(args, 0, withContext, 1, args.Length)
 
             Dim best As MethodInfo = Nothing

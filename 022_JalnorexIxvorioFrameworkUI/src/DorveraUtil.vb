@@ -166,9 +166,11 @@ Namespace UI
             Return FirstValue(CallService(ctx, "GetFormUpdate"))
         End Function
 
-        ''' <summary>The folder the filing-form updates are downloaded to ([ePAPFolder]Todokede\).</summary>
+        ''' <summary>Where the filing-form update files are fetched from: [DorveraServiceUrl]/Todokede/ when
+        ''' the online service is set, otherwise the folder [ePAPFolder]Todokede\.</summary>
         Public ReadOnly Property GettodokedeFormUpdateFolder As String
             Get
+                If Setting("DorveraServiceUrl") <> "" Then Return Setting("DorveraServiceUrl") & "/Todokede/"
                 Dim folder As String = Path.Combine(RegUtil.GetSettingString("ePAPFolder", "SystemInfo"), "Todokede")
                 Directory.CreateDirectory(folder)
                 Return folder & Path.DirectorySeparatorChar

@@ -23,6 +23,9 @@ namespace Infragistics.Win
 
         public Appearance Appearance { get; set; }
 
+        // The item's own check mark (an option set tells its choice by CheckedIndex).
+        public System.Windows.Forms.CheckState CheckState { get; set; }
+
         public override string ToString()
         {
             return DisplayText ?? (DataValue == null ? string.Empty : DataValue.ToString());

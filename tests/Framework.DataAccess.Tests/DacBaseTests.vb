@@ -172,4 +172,22 @@ Public Class DacBaseTests
         End Try
     End Sub
 
+    ''' <summary>The rollover's target: the next year where there is one, else the year itself (the rollover copies it to a new year).</summary>
+    <Fact>
+    Public Sub TransferTargetIsTheNextYearOrTheYearItself()
+        Dim user As New UserContextData With {.JimushoID = Office}
+        Dim logic As New FwkKomonsakiUtilLogic
+        Using con As SqlConnection = Connection.Create("Pap05DB")
+            con.Open()
+            Dim tr As SqlTransaction = con.BeginTransaction()
+            Assert.Equal(990001, logic.GetTransferTargetNaibuID2(user, 990001, "Zai", con, tr))
+            Using cmd As New SqlCommand("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, ZennenNaibuID) VALUES (@J, 990002, '99001', 990001)", con, tr)
+                cmd.Parameters.AddWithValue("@J", Office)
+                cmd.ExecuteNonQuery()
+            End Using
+            Assert.Equal(990002, logic.GetTransferTargetNaibuID2(user, 990001, "Zai", con, tr))
+            tr.Rollback()
+        End Using
+    End Sub
+
 End Class

@@ -18,6 +18,11 @@ Namespace Probe.BusinessLogic
         Public Sub Fail(ByVal user As UserContextData)
             Throw New InvalidOperationException("probe")
         End Sub
+
+        Public Function Touch(ByVal user As UserContextData) As String
+            user.Komonsaki.NaibuID = 99
+            Return user.JimushoID
+        End Function
     End Class
 End Namespace
 
@@ -47,6 +52,13 @@ Public Class GatewayTests
         Assert.Throws(Of MissingMethodException)(Function() gw.Invoke(Ctx(), "Join", "a", 2, 3))
         Dim ex As InvalidOperationException = Assert.Throws(Of InvalidOperationException)(Function() gw.Invoke(Ctx(), "Fail"))
         Assert.Equal("probe", ex.Message)
+    End Sub
+
+    <Fact>
+    Public Sub TheLogicWorksOnACopyOfTheContext()
+        Dim user As UserContextData = Ctx()
+        Assert.Equal("Jalnorex00", New ProbeLogicGW().Invoke(user, "Touch"))
+        Assert.Equal(0, user.Komonsaki.NaibuID)
     End Sub
 
     <Fact>

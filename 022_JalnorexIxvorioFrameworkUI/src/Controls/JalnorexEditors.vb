@@ -83,9 +83,18 @@ Namespace UI
                 _items.AddRange(items)
             End Sub
 
+            Public Sub Remove(ByVal item As ComboItem)
+                _items.Remove(item)
+            End Sub
+
             Public Sub Clear()
                 _items.Clear()
             End Sub
+
+            ''' <summary>The combo's own InputMan item list (Dim items As ListItemCollectionBase = cbo.Items).</summary>
+            Public Shared Widening Operator CType(ByVal items As ItemCollection) As ListItemCollectionBase
+                Return items._items
+            End Operator
 
             Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
                 Return _items.GetEnumerator()
@@ -104,14 +113,14 @@ Namespace UI
             End Get
         End Property
 
-        ''' <summary>The chosen item's value (its content where it has none); Nothing when none is chosen.</summary>
-        Public Shadows Property Value As Object
+        ''' <summary>The chosen item's value as text (its content where it has none); the typed text when none is chosen.</summary>
+        Public Shadows Property Value As String
             Get
                 Dim item As ComboItem = Me.SelectedItem
-                If item Is Nothing Then Return Nothing
-                Return If(item.Value, item.Content)
+                If item Is Nothing OrElse item.Value Is Nothing Then Return MyBase.Value
+                Return Convert.ToString(item.Value)
             End Get
-            Set(ByVal value As Object)
+            Set(ByVal value As String)
                 MyBase.Value = value
             End Set
         End Property

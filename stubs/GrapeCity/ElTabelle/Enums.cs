@@ -8,6 +8,9 @@ namespace GrapeCity.Win.ElTabelle
 
     public enum AlignVertical { Top = 0, Middle = 1, Bottom = 2 }
 
+    // Where PlaceCell brings the cell (Focus: into view).
+    public enum CellLocation { Focus }
+
     // 0 and 2 are cast by the callers: 0 for cell blocks, 2 for row blocks.
     public enum BlocksType
     {

@@ -73,9 +73,17 @@ namespace GrapeCity.Win.ElTabelle
 
     public class RowInsertedEventArgs : EventArgs
     {
-        public RowInsertedEventArgs(int row, int span) { Row = row; Span = span; }
+        public RowInsertedEventArgs(int row, int span) { Row = row; Span = new LineSpan(row, span); }
         public int Row { get; }
-        public int Span { get; }
+        // The inserted lines: the first (Start) and how many.
+        public LineSpan Span { get; }
+    }
+
+    public class LineSpan
+    {
+        public LineSpan(int start, int count) { Start = start; Count = count; }
+        public int Start { get; }
+        public int Count { get; }
     }
 
     public class ValueChangedEventArgs : EventArgs

@@ -59,6 +59,9 @@ namespace GrapeCity.Win.Input
             for (int i = 0; i < keys.Length && i < actions.Length; i++) map[ParseKeys(keys[i])] = actions[i];
         }
 
+        // The key then does what it does in a plain text box.
+        public void Remove(Keys keys) { map.Remove(keys); }
+
         internal bool TryGet(Keys keyData, out KeyActions action)
         {
             object found = map[keyData];
