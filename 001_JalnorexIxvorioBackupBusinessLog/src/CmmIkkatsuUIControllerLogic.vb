@@ -9,7 +9,7 @@ Imports Jalnorex.Ixvorio.Framework.Library.Attribute
 ''' CmmDataShoriSelectLogic, without opening a connection or transaction here.
 ''' </summary>
 <ClassVersionAttribute("1.0.0")> _
-Public Class CmmIkkatsuUIControllerLogic
+Partial Public Class ClassIkkatsuUIControllerLogic
     Inherits BusinessLogicBase
 
     'バックアップ情報取得

@@ -305,10 +305,7 @@ Public Class CmmImportExportLogic
                     If txtFile.Length > 0 Then
                         For Loop_j As Integer = 0 To txtFile.Length - 1
                             ' テーブル名称を取得
-                            tableName = txtFile(Loop_j).Substring( _
-                                        txtFile(Loop_j).LastIndexOf("\") + 1, _
-                                        txtFile(Loop_j).LastIndexOf(".") - txtFile(Loop_j).LastIndexOf("\") - 1 _
-                                        )
+                            tableName = Path.GetFileNameWithoutExtension(txtFile(Loop_j))
 
                             'Cloud対応
                             If blnCloud Then

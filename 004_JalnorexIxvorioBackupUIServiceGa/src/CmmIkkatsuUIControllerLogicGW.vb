@@ -5,7 +5,7 @@ Imports Jalnorex.Ixvorio.Backup.Data
 ''' <summary>
 ''' Gateway for the batch upload screen. It has only a read and a write of backup information.
 ''' </summary>
-Public Class CmmIkkatsuUIControllerLogicGW
+Partial Public Class ClassIkkatsuUIControllerLogicGW
     Inherits ServiceGatewayBase
 
     '******************************************************************************

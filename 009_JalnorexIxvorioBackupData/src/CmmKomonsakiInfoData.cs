@@ -15,7 +15,7 @@ namespace Jalnorex.Ixvorio.Backup.Data
     /// 備　考：なし
     /// </remarks>
     [ClassVersionAttribute("1.0.0")]
-    public class CmmKomonsakiInfoData : ResultData
+    public partial class CmmKomonsakiInfoData : ResultData
     {
 
         #region フィールド

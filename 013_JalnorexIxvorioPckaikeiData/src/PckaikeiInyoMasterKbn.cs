@@ -19,6 +19,22 @@ namespace Jalnorex.Ixvorio.Pckaikei.Data
 		/// </summary>
 		KazeiKbn=2,
 		/// <summary>
+		/// 部門
+		/// </summary>
+		Bumon=3,
+		/// <summary>
+		/// 製造原価情報
+		/// </summary>
+		SeizoGenkaJoho=4,
+		/// <summary>
+		/// 全マスタ(会計パッケージ選択で選んだパッケージのすべての定義)
+		/// </summary>
+		All=8,
+		/// <summary>
+		/// 未選択
+		/// </summary>
+		None=-1,
+		/// <summary>
 		/// その他
 		/// </summary>
 		Other=9

@@ -8,7 +8,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
     using Jalnorex.Ixvorio.Framework.DataAccess;
     using Jalnorex.Ixvorio.Framework.Library;
     using Jalnorex.Ixvorio.Pckaikei.Data;
-    using Jalnorex.Ixvorio.Pckaikei.Data.PckaikeiShiwakeDataProperty;
+    using static Jalnorex.Ixvorio.Pckaikei.Data.PckaikeiShiwakeDataProperty;
 
     /// <summary>
     /// M_CmmPckaikeiEPAPShiwakeDataDefデータアクセスクラスです

@@ -5,7 +5,7 @@ using System.Text;
 using System.Data.SqlClient;
 
 using Jalnorex.Ixvorio.Framework.Library.Attribute;
-using Jalnorex.Ixvorio.Framework.DataAccess.DacBase;
+using static Jalnorex.Ixvorio.Framework.DataAccess.DacBase;
 using Jalnorex.Ixvorio.Framework.Library;
 using Jalnorex.Ixvorio.Framework.Data;
 using Jalnorex.Ixvorio.Pckaikei.Data;

@@ -4,7 +4,7 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Text;
 using Jalnorex.Ixvorio.Framework.Data;
-using Jalnorex.Ixvorio.Framework.DataAccess.DacBase;
+using static Jalnorex.Ixvorio.Framework.DataAccess.DacBase;
 using Jalnorex.Ixvorio.Pckaikei.Data;
 
 namespace Jalnorex.Ixvorio.Pckaikei.DataAccess

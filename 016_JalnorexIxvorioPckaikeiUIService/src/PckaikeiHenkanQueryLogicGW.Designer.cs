@@ -78,7 +78,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI.ServiceGateway
         /// </example>
         public DataSet SelectHenkanDef(UserContextData userContext, int packageID)
         {
-            return (DataSet)Invoke(userContext, "SelectHenkanDef");
+            return (DataSet)Invoke(userContext, "SelectHenkanDef", packageID);
         }
 
         /// <summary>

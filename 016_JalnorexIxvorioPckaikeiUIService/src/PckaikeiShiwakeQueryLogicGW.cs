@@ -30,7 +30,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI.ServiceGateway
             // The result is cast to DataSet, so a null reply from the server comes back as null
             // rather than as an empty set.
             return (DataSet)this.Invoke(userContext,
-                            "SelectShiwakeCol");
+                            "SelectShiwakeCol", packageID);
         }
 
         /// <summary>
