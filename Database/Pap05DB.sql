@@ -835,6 +835,21 @@ INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber
 INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 36, N'摘要', 2, 1, 100);
 INSERT INTO M_CmmPckaikeiEPAPShiwakeDataDef (JimushoID, ShiwakeKbn, ColumnNumber, ColumnName, InputType, Type, LengthB) VALUES ('Jalnorex00', 1, 37, N'確認マーク', 2, 1, 20);
 GO
+-- One editable package (ID above 1000) so that the package editor opens on a fresh install: a plain
+-- journal CSV layout with a header row.
+INSERT INTO M_CmmPckaikeiPackageDef (JimushoID, PackageID, PackageName, TorikomiFileColumnCount, TorikomiKaishiRowNumber, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, N'汎用仕訳CSV', 11, 2, 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 1, N'日付', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 2, N'伝票番号', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 3, N'借方勘定科目', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 4, N'借方補助科目', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 5, N'借方部門', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 6, N'借方金額', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 7, N'貸方勘定科目', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 8, N'貸方補助科目', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 9, N'貸方部門', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 10, N'貸方金額', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 11, N'摘要', 'admin', GETDATE());
+GO
 -- Numbering (FwkSaibanLogic.GetNumber); the log numbers live in PAP05LOGDB.M_FwkSaibanList.
 INSERT INTO M_FwkSaibanList (JimushoID, NumberKey, CurrentNumber) VALUES ('Jalnorex00', 'NaibuID', 0);
 GO

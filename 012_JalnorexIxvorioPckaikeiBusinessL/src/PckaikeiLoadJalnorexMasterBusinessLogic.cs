@@ -16,7 +16,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.BusinessLogic
     {
         /// <summary>
         /// 引用できるマスタの一覧です。科目体系内部IDを渡すとその原本(勘定科目・課税区分)、
-        /// 渡さないと顧問先のマスタ(勘定科目・補助科目・部門・課税区分・確認マーク・税率)です。
+        /// 渡さないと顧問先のマスタ(勘定科目・部門・課税区分・確認マーク・税率)です。補助科目マスタは
+        /// 呼出元(frmPckaikeiSetting)が SelectEPAPHojoKamoku で加えるので含めません。
         /// </summary>
         public DataSet SelectOtherJalnorexMaster(UserContextData userContext, params int[] kamokuTaikeiNaibuID)
         {
@@ -29,7 +30,6 @@ namespace Jalnorex.Ixvorio.Pckaikei.BusinessLogic
                 return ds;
             }
             AddMaster(ds, dac.SelectKanjoKamokuInfo(userContext), "勘定科目マスタ", PckaikeiInyoMasterKbn.KanjoKamoku);
-            AddMaster(ds, dac.SelectHojoKamokuInfo(userContext), "補助科目マスタ", PckaikeiInyoMasterKbn.HojoKamoku);
             AddMaster(ds, dac.SelectBumonInfo(userContext), "部門マスタ", PckaikeiInyoMasterKbn.Bumon);
             AddMaster(ds, dac.SelectKazeiKbn(userContext), "課税区分マスタ", PckaikeiInyoMasterKbn.KazeiKbn);
             AddMaster(ds, dac.SelectKakuninMarkInfo(userContext), "確認マークマスタ", PckaikeiInyoMasterKbn.Other);

@@ -492,7 +492,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 
         private void btnDelete_Click(object sender, EventArgs e) {
             try {
-                if (PckaikeiUIUtil.ShowMessage("C002", MessageState.Question, "仕訳伝票列設定") != System.Windows.Forms.DialogResult.Yes) {
+                if (PckaikeiUIUtil.ShowMessage("C002", MessageState.Confirm, "仕訳伝票列設定") != System.Windows.Forms.DialogResult.Yes) {
                     return;
                 }
                 //明細をクリア

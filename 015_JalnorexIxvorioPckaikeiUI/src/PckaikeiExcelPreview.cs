@@ -21,7 +21,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
     /// Excelプレビュー
     /// </summary>
     [ClassVersion("1.2.0")]
-    public class PckaikeiExcelPreview
+    public partial class PckaikeiExcelPreview
     {
 
         /// <summary>
@@ -302,7 +302,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         public bool Validate()
         {
             // Excelがインストールされているかのチェック
-            if (Type.GetTypeFromProgID("Excel.Application") == null)
+            if (!ExcelInstalled())
             {
                 PckaikeiLog.Instance.WriteLog(
                     LogLevel.ERROR,
@@ -350,7 +350,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         /// <param name="obj">開放する対象（オブジェクト</param>
         private void ReleaseObject(object obj)
         {
-            if (obj != null)
+            if (obj != null && Marshal.IsComObject(obj))
             {
                 Marshal.ReleaseComObject(obj);
                 obj = null;

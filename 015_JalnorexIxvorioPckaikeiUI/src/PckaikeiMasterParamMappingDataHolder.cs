@@ -41,7 +41,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         {
             // This is the counterpart of ShowKanjoKamoku and is derived from the same field, so
             // the two can never both be true.
-            get { return this.masterKbn == PckaikeiInyoMasterKbn.Hojokamoku; }
+            get { return this.masterKbn == PckaikeiInyoMasterKbn.HojoKamoku; }
         }
 
         /// <summary>

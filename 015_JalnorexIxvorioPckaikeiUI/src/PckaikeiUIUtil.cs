@@ -33,7 +33,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
     /// UI用共通メソッド
     /// </summary>
     [ClassVersion("1.3.0")]
-    public class PckaikeiUIUtil
+    public partial class PckaikeiUIUtil
     {
         #region 変換定義のマッピング用の色の定義
         /// <summary>

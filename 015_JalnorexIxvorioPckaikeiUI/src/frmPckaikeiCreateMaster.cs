@@ -138,7 +138,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 (PckaikeiInyoMasterKbn)(table.ExtendedProperties["InyoMasterKbn"]);
 
             //取込情報引用設定に引用しない[9]がセットされている場合
-            if (inyoMasterKbn == PckaikeiInyoMasterKbn.JalnorexMasterHikyouNo)
+            if (inyoMasterKbn == PckaikeiInyoMasterKbn.Other)
             {
                 // The "not quoted" kind never counts as used, so that entry is always listed.
                 return false;
@@ -271,7 +271,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 {
                     // The empty check runs first, so an empty name gets E006 rather than the
                     // blank-only message E011.
-                    PckaikeiUIUtil.ShowMessage("E006", MessageState.None, "マスタ取込情報名称");
+                    PckaikeiUIUtil.ShowMessage("E006", MessageState.Error, "マスタ取込情報名称");
                     this.txtMasterName.Focus();
                     return;
                 }
@@ -279,7 +279,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 //空白のみチェック
                 if (PckaikeiUIUtil.IsWhiteSpaceOnly(this.txtMasterName.Text))
                 {
-                    PckaikeiUIUtil.ShowMessage("E011", MessageState.None, "マスタ取込情報名称");
+                    PckaikeiUIUtil.ShowMessage("E011", MessageState.Error, "マスタ取込情報名称");
                     this.txtMasterName.Focus();
                     return;
                 }
@@ -291,7 +291,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                     // Surrounding spaces also make a name distinct.
                     if (def.HenkanName == this.txtMasterName.Text)
                     {
-                        PckaikeiUIUtil.ShowMessage("E008", MessageState.None, "マスタ取込情報名称");
+                        PckaikeiUIUtil.ShowMessage("E008", MessageState.Error, "マスタ取込情報名称");
                         this.txtMasterName.Focus();
                         return;
                     }
@@ -311,7 +311,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                             if (this.cboJalnorexMaster.SelectedIndex < 0)
                             {
                                 //引用先のマスタ取込情報名称必須チェック
-                                PckaikeiUIUtil.ShowMessage("E007", MessageState.None, "引用先のマスタ取込情報");
+                                PckaikeiUIUtil.ShowMessage("E007", MessageState.Error, "引用先のマスタ取込情報");
                                 // Quoting is checked but nothing is selected. Focus returns to the
                                 // combo and nothing is created.
                                 this.cboJalnorexMaster.Focus();
@@ -324,18 +324,18 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                                 (PckaikeiInyoMasterKbn)(((DataTable)this.cboJalnorexMaster.SelectedItem.Value).ExtendedProperties["InyoMasterKbn"]);
 
                             //取込EPAP定義IDの設定値は、EPAPマスタ定義IDによって異なる
-                            if (inyoMasterKbn == PckaikeiInyoMasterKbn.KamokuMaster)
+                            if (inyoMasterKbn == PckaikeiInyoMasterKbn.KanjoKamoku)
                             {
                                 // Quoting a kamoku, hojo or bumon master replaces the new code
                                 // with the fixed values 1, 2 or 3. Any other kind keeps the code
                                 // from GetNewHenkanCode, which is fetched either way.
                                 henkanCode = 1;
                             }
-                            else if (inyoMasterKbn == PckaikeiInyoMasterKbn.HojoKamokuMaster)
+                            else if (inyoMasterKbn == PckaikeiInyoMasterKbn.HojoKamoku)
                             {
                                 henkanCode = 2;
                             }
-                            else if (inyoMasterKbn == PckaikeiInyoMasterKbn.BumonMaster)
+                            else if (inyoMasterKbn == PckaikeiInyoMasterKbn.Bumon)
                             {
                                 henkanCode = 3;
                             }
@@ -346,7 +346,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                         }
                         else
                         {
-                            def2 = new PckaikeiHenkanDef(this.henkanDefList.PackageID, henkanCode, this.txtMasterName.Text, PckaikeiInyoMasterKbn.JalnorexMasterHikyouNo);
+                            def2 = new PckaikeiHenkanDef(this.henkanDefList.PackageID, henkanCode, this.txtMasterName.Text, PckaikeiInyoMasterKbn.Other);
                             //引用しない場合
                             def2.DataSource = new DataTable();
                             //引用しない場合、以降の変換定義データ検索で不備が出ないように必要最低限のスキーマを追加

@@ -178,7 +178,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 string msgCode = "C002";
 
                 //メッセージタイプを作成します
-                MessageState msgState = MessageState.QUESTION | MessageState.YESNO;
+                MessageState msgState = MessageState.Confirm;
 
                 var param = new string[] { "フォーマット" };
 

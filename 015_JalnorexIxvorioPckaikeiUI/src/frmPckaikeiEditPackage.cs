@@ -1138,7 +1138,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
             // A new package is inserted whole, so the per-row delete and insert path below is only
             // taken for a package that already exists.
-            if (editingPackageDef.DataState == PckaikeiDataStateEnum.New)
+            if (editingPackageDef.DataState == PckaikeiDataStateEnum.Insert)
             {
                 // 新規作成または複写作成時は取込会計パッケージ情報を新規に登録する
                 PackageGW.InsertPackageAll(UserContext, editingPackageDef);
@@ -1186,7 +1186,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 dt.EndLoadData();
 
                 // 取込会計パッケージ情報を更新
-                if (editingPackageDef.DataState == PckaikeiDataStateEnum.Changed)
+                if (editingPackageDef.DataState == PckaikeiDataStateEnum.Update)
                 {
                     PackageGW.UpdatePackageDef(UserContext, editingPackageDef);
                 }

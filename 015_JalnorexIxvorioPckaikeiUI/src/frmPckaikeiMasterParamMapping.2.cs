@@ -56,7 +56,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             // When both the sub-account and account flags are set, only the sub-account master is
             // loaded.
             DataTable tmpDt = this.JalnorexMasterGW.SelectEPAPHojoKamoku(this.UserContext);
-            tmpDef = new PckaikeiHenkanDef(targetPackageID, (Int32)JalnorexJigyoType.HOJO_KAMOKU, tmpDt.TableName, PckaikeiInyoMasterKbn.HOJO_KAMOKU);
+            tmpDef = new PckaikeiHenkanDef(targetPackageID, (Int32)JalnorexJigyoType.HOJO_KAMOKU, tmpDt.TableName, PckaikeiInyoMasterKbn.HojoKamoku);
             // Clone copies the schema only, so each source row is added again by its values.
             tmpDef.DataSource = tmpDt.Clone();
 
@@ -69,7 +69,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
           else if (this.DataHolder.ShowKanjoKamoku)
           {
             DataTable tmpDt = this.JalnorexMasterGW.SelectEPAPKanjoKamoku(this.UserContext);
-            tmpDef = new PckaikeiHenkanDef(targetPackageID, (Int32)JalnorexJigyoType.KANJO_KAMOKU, tmpDt.TableName, PckaikeiInyoMasterKbn.KANJO_KAMOKU);
+            tmpDef = new PckaikeiHenkanDef(targetPackageID, (Int32)JalnorexJigyoType.KANJO_KAMOKU, tmpDt.TableName, PckaikeiInyoMasterKbn.KanjoKamoku);
             tmpDef.DataSource = tmpDt.Clone();
 
             foreach (DataRow tmpDr in tmpDt.Rows)
@@ -87,7 +87,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
           // それでも中身が無い場合、エラーを表示
           if (this.henkanDefList.Count == 0)
           {
-            PckaikeiUIUtil.ShowMessage("E010", MessageState.Failure, "マスタ取込情報");
+            PckaikeiUIUtil.ShowMessage("E010", MessageState.Error, "マスタ取込情報");
             // Returning here still runs the finally block, so the sheets are unlocked and the base
             // handler is called.
             return;

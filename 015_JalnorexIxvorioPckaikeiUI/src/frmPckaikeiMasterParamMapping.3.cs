@@ -168,16 +168,16 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
 				switch (DataHolder.MasterKbn)
 				{
-					case PckaikeiInyoMasterKbn.KamokuMaster:
+					case PckaikeiInyoMasterKbn.KanjoKamoku:
 						frm.HenkanCode = 1;
 						break;
-					case PckaikeiInyoMasterKbn.HojoMaster:
+					case PckaikeiInyoMasterKbn.HojoKamoku:
 						frm.HenkanCode = 2;
 						break;
-					case PckaikeiInyoMasterKbn.UkeireKensakuKamokuMaster:
+					case PckaikeiInyoMasterKbn.KazeiKbn:
 						frm.HenkanCode = 3;
 						break;
-					case PckaikeiInyoMasterKbn.AllMaster:
+					case PckaikeiInyoMasterKbn.All:
 						if (cboMaster.SelectedItem != null &&
 							cboMaster.SelectedItem.Value != null)
 						{

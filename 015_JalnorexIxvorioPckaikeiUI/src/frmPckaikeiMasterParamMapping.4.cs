@@ -41,7 +41,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             {
                 return;
             }
-            if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KamokuInyo &&
+            if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamoku &&
                 this.DataHolder.KanjoKamokuHenkanDef == null)
             {
                 return;
@@ -75,8 +75,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // on live rows. The working copy is separate from the bound table, which is
                 // rebuilt only after mapping finishes.
                 DataTable masterMappingTable = ((DataTable)this.shtMasterMapping.DataSource).GetChanges(targetRowState).Copy();
-                if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KanjoKamokuInyo ||
-                    this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KamokuInyo)
+                if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KanjoKamoku ||
+                    this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamoku)
                 {
                     // Sorting both tables by the same keys makes the working copy and the final
                     // output line up in the same order.
@@ -145,8 +145,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                         }
                     }
                 }
-                if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KanjoKamokuInyo ||
-                    this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KamokuInyo)
+                if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KanjoKamoku ||
+                    this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamoku)
                 {
                     PckaikeiUIUtil.SortTable(outputTable, "EPAPCode", "HenkanMotoCode");
                 }

@@ -135,14 +135,14 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // other master kind leaves without changes.
                 switch (DataHolder.MasterKbn)
                 {
-                    case PckaikeiInyoMasterKbn.Kamoku:
+                    case PckaikeiInyoMasterKbn.HojoKamoku:
                         // Sub-account mappings are saved under master kind 2. The same value is
                         // used later when a fallback definition is built from the sub-account
                         // master.
                         henkanMasterKbn = 2;
 
                         // 確認メッセージ表示
-                        if (PckaikeiUIUtil.ShowMessage("C014", MessageState.Yes, TEXT_F7KEY_HOJO_KAMOKU) !=
+                        if (PckaikeiUIUtil.ShowMessage("C014", MessageState.Confirm, TEXT_F7KEY_HOJO_KAMOKU) !=
                             DialogResult.Yes)
                         {
                             return;
@@ -662,7 +662,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                         henkanMasterKbn = ((PckaikeiHenkanDef)this.cboMaster.SelectedItem.Value).HenkanCode;
 
                         // 確認メッセージ表示
-                        if (PckaikeiUIUtil.ShowMessage("C014", MessageState.Yes, "部門") !=
+                        if (PckaikeiUIUtil.ShowMessage("C014", MessageState.Confirm, "部門") !=
                             DialogResult.Yes)
                         {
                             return;
@@ -908,7 +908,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                         // 基本科目マスタの取得
                         DataTable dtb = JalnorexMasterGW.SelectEPAPHojoKamoku(this.UserContext);
                         PckaikeiHenkanDef henkanDef = new PckaikeiHenkanDef(targetHenkanID,
-                            2, dtb.TableName, PckaikeiInyoMasterKbn.Kamoku);
+                            2, dtb.TableName, PckaikeiInyoMasterKbn.HojoKamoku);
                         henkanDef.DataSource = dtb.Clone();
                         // ADO.Netの仕様変更に対応
                         foreach (DataRow item in dtb.Rows)

@@ -43,14 +43,14 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 					return;
 				}
 				// 変更の結果を確認
-				if (PckaikeiUIUtil.ShowMessage("C013", MessageState.Warning, editingHenkanDef.HenkanName) != DialogResult.Yes) {
+				if (PckaikeiUIUtil.ShowMessage("C013", MessageState.Confirm, editingHenkanDef.HenkanName) != DialogResult.Yes) {
 					return;
 				}
 
 				// An existing definition with no rows left on the sheet is about to be deleted, so
 				// the user must confirm before the checks run.
 				if (shtMasterMapping.MaxRows == 0 &&
-						editingHenkanDef.DataState != PckaikeiDataStateEnum.New) {
+						editingHenkanDef.DataState != PckaikeiDataStateEnum.Insert) {
 					if (!ConfirmArrowEdit(editingHenkanDef)) {
 						e.Cancel = true;
 						return;
@@ -126,7 +126,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				return false;
 			}
 			// 新規作成の場合
-			if (editingHenkanDef.DataState == PckaikeiDataStateEnum.New) {
+			if (editingHenkanDef.DataState == PckaikeiDataStateEnum.Insert) {
 				bool ret = false;
 				// 新規作成後の何かしらの入力がされていたら編集中
 				for (int i = 0; i < editingHenkanDef.DataSource.Rows.Count; i++) {
@@ -702,7 +702,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				if (((DataRow)errorData[1]).RowState == DataRowState.Modified) {
 					operation = "更新";
 				}
-				if (PckaikeiUIUtil.ShowMessage("C005", MessageState.Warning,
+				if (PckaikeiUIUtil.ShowMessage("C005", MessageState.Confirm,
 						errorData[2].ToString(), errorData[2].ToString(), operation) != DialogResult.Yes) {
 					shtMasterMapping.ActivePosition = errorPosition;
 					return false;
@@ -748,7 +748,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				}
 				// 登録済みの行は削除、追加中の行は単純に削除する
 				if (dtMotoCodeEmpty[i].RowState != DataRowState.Deleted) {
-					if (henkanDef.DataState == PckaikeiDataStateEnum.New
+					if (henkanDef.DataState == PckaikeiDataStateEnum.Insert
 							|| dtMotoCodeEmpty[i].RowState == DataRowState.Added) {
 						dtMotoCodeEmpty[i].Delete();
 					} else if (dtMotoCodeEmpty[i].RowState == DataRowState.Modified) {
@@ -761,7 +761,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 			DataRow[] dtMotoNameEmpty = henkanDef.DataSource.Select(String.Format(sql, "HenkanMotoName"));
 			for (int i = 0; i < dtMotoNameEmpty.Length; i++) {
 				if (dtMotoNameEmpty[i].RowState != DataRowState.Deleted) {
-					if (henkanDef.DataState == PckaikeiDataStateEnum.New
+					if (henkanDef.DataState == PckaikeiDataStateEnum.Insert
 							|| dtMotoNameEmpty[i].RowState == DataRowState.Added) {
 						dtMotoNameEmpty[i].Delete();
 					} else if (dtMotoNameEmpty[i].RowState == DataRowState.Modified) {
@@ -772,7 +772,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 			// A new definition has nothing stored yet, so deleted rows are left out of its change
 			// set.
 			DataRowState flag = DataRowState.Added | DataRowState.Modified;
-			if (henkanDef.DataState != PckaikeiDataStateEnum.New) {
+			if (henkanDef.DataState != PckaikeiDataStateEnum.Insert) {
 				flag |= DataRowState.Deleted;
 			}
 			DataTable transResult = henkanDef.DataSource.GetChanges(flag);
@@ -800,7 +800,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 					henkanGW.InsertHenkanDtl(this.UserContext, henkanDef.PackageID, henkanDef.HenkanCode, row);
 					row.AcceptChanges();
 				} else if (row.RowState == DataRowState.Modified) {
-					if (henkanDef.DataState == PckaikeiDataStateEnum.New) {
+					if (henkanDef.DataState == PckaikeiDataStateEnum.Insert) {
 						henkanGW.InsertHenkanDtl(this.UserContext, henkanDef.PackageID, henkanDef.HenkanCode, row);
 					} else {
 						// UpdateHenkanDtlでの処理の関係で１行要素のデータを準備する必要がある
@@ -815,10 +815,10 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				}
 			}
 			// 新規だったら定義の登録
-			if (henkanDef.DataState == PckaikeiDataStateEnum.New) {
+			if (henkanDef.DataState == PckaikeiDataStateEnum.Insert) {
 				henkanGW.InsertHenkanDef(this.UserContext, henkanDef);
 			} else if (shtMasterMapping.MaxRows == 0 &&
-					henkanDef.DataState != PckaikeiDataStateEnum.New) {
+					henkanDef.DataState != PckaikeiDataStateEnum.Insert) {
 				// 変換マスタを削除するのは事業区分フォーム内で変換マスタを更新していないとき
 				// これが動作するとき必ず行数が0になのでそのタイミングで変換定義セットを削除する
 				if (isDeleteHenkan) {

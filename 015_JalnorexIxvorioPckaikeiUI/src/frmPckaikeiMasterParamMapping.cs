@@ -175,7 +175,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
             get {
                 // The top menu and the manufacturing cost master always use the combo-box layout,
                 // whatever the other flags are.
-                if (this.IsTopMenuCall || this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.SeizoGenkaJohoMaster) {
+                if (this.IsTopMenuCall || this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.SeizoGenkaJoho) {
                     return FormMode.ComboBoxMode;
                 }
                 // FocusMode needs the sub-account view and a base account YosoKbn. It shows only
@@ -333,7 +333,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                     // area, and the other layouts drop the selection area.
                     this.gpbFixedArea.Dispose();
                     foreach (PckaikeiHenkanDef henkanDef in this.HenkanDefList) {
-                        if (henkanDef.InyoKamokuKbn == PckaikeiInyoMasterKbn.KanjoKamokuMaster) {
+                        if (henkanDef.InyoKamokuKbn == PckaikeiInyoMasterKbn.KanjoKamoku) {
                             DataTable table = henkanDef.DataSource;
                             this.MargeEPAPMasterData(ref table);
                             henkanDef.DataSource = table;
@@ -414,7 +414,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                 if (this.Mode != FormMode.FocusMode) {
                     this.exclusion.ReleaseExclusion();
                 }
-                _ = PckaikeiUIUtil.ShowMessageWithWriteLog("E018", ex);
+                PckaikeiUIUtil.ShowMessageWithWriteLog("E018", ex);
                 base.CloseMe();
             }
         }
@@ -471,7 +471,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                 base.Text = frmPckaikeiMasterParamMapping.FORMTITLE_ZAIMU_KANJO;
             } else if (this.DataHolder.ShowHojoKamoku) {
                 base.Text = frmPckaikeiMasterParamMapping.FORMTITLE_ZAIMU_HOJO;
-            } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KazeiKbnMaster) {
+            } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KazeiKbn) {
                 base.Text = frmPckaikeiMasterParamMapping.FORMTITLE_ZAIMU_KAZEI;
             } else {
                 base.Text = frmPckaikeiMasterParamMapping.FORMTITLE_ZAIMU_OTHER;
@@ -498,7 +498,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                 PckaikeiHenkanDef henkanDef = null;
                 if (this.DataHolder.ShowHojoKamoku) {
                     DataTable hojoKamokuTable = this.JalnorexMasterGW.SelectEPAPHojoKamoku(base.UserContext);
-                    henkanDef = new PckaikeiHenkanDef(packageID, 2, hojoKamokuTable.TableName, PckaikeiInyoMasterKbn.HojoKamokuMaster);
+                    henkanDef = new PckaikeiHenkanDef(packageID, 2, hojoKamokuTable.TableName, PckaikeiInyoMasterKbn.HojoKamoku);
                     henkanDef.DataSource = hojoKamokuTable.Clone();
                     foreach (DataRow dr in hojoKamokuTable.Rows) {
                         henkanDef.DataSource.Rows.Add(dr.ItemArray);
@@ -508,14 +508,14 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                     this.henkanDefList.Add(henkanDef);
                 } else if (this.DataHolder.ShowKanjoKamoku) {
                     DataTable kanjoKamokuTable = this.JalnorexMasterGW.SelectEPAPKanjoKamoku(base.UserContext);
-                    henkanDef = new PckaikeiHenkanDef(packageID, 1, kanjoKamokuTable.TableName, PckaikeiInyoMasterKbn.KanjoKamokuMaster);
+                    henkanDef = new PckaikeiHenkanDef(packageID, 1, kanjoKamokuTable.TableName, PckaikeiInyoMasterKbn.KanjoKamoku);
                     henkanDef.DataSource = kanjoKamokuTable.Clone();
                     foreach (DataRow dr in kanjoKamokuTable.Rows) {
                         henkanDef.DataSource.Rows.Add(dr.ItemArray);
                     }
-                } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KazeiKbnMaster) {
+                } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KazeiKbn) {
                     DataTable kazeiKbnTable = this.JalnorexMasterGW.SelectEPAPKazeiKbn(base.UserContext);
-                    henkanDef = new PckaikeiHenkanDef(packageID, 3, kazeiKbnTable.TableName, PckaikeiInyoMasterKbn.KazeiKbnMaster);
+                    henkanDef = new PckaikeiHenkanDef(packageID, 3, kazeiKbnTable.TableName, PckaikeiInyoMasterKbn.KazeiKbn);
                     henkanDef.DataSource = kazeiKbnTable.Clone();
                     foreach (DataRow dr in kazeiKbnTable.Rows) {
                         henkanDef.DataSource.Rows.Add(dr.ItemArray);
@@ -533,7 +533,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 
             // 財務13 add ここから
             if (this.DataHolder.ShowHojoKamoku) {
-                PckaikeiHenkanDefCollection kanjoKamokuHenkanDefList = this.HenkanGW.BuildHenkanDataCollection(base.UserContext, packageID, new PckaikeiInyoMasterKbn[] { PckaikeiInyoMasterKbn.KanjoKamokuMaster });
+                PckaikeiHenkanDefCollection kanjoKamokuHenkanDefList = this.HenkanGW.BuildHenkanDataCollection(base.UserContext, packageID, new PckaikeiInyoMasterKbn[] { PckaikeiInyoMasterKbn.KanjoKamoku });
                 // The account definition is kept so that sub-account codes can be prefixed with
                 // their parent code. Without it, the join steps do nothing.
                 if (kanjoKamokuHenkanDefList.Count > 0) {
@@ -708,9 +708,9 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
             DataTable JalnorexKanjoKamoku = null;
             if (this.IsTopMenuCall) {
                 JalnorexKanjoKamoku = this.JalnorexMasterGW.SelectEPAPKanjoKamokuGenpon(base.UserContext, this.DataHolder.SelectKamokuTaikeiNaibuID);
-            } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KanjoKamokuMaster) {
+            } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.KanjoKamoku) {
                 JalnorexKanjoKamoku = this.JalnorexMasterGW.SelectEPAPKanjoKamoku(base.UserContext);
-            } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamokuMaster) {
+            } else if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamoku) {
                 JalnorexKanjoKamoku = this.JalnorexMasterGW.SelectEPAPHojoKamoku(base.UserContext);
             }
 
@@ -730,7 +730,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                 if (rows.Length > 0) {
                     // YosoKbnの行を見つけたら
                     foreach (DataRow k in rows) {
-                        if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamokuMaster) {
+                        if (this.DataHolder.MasterKbn == PckaikeiInyoMasterKbn.HojoKamoku) {
                             // 補助科目の場合、勘定科目EPAPコードを結合
                             this.SetHojoMasterEPAPCode(k);
                             // After the parent code is joined, AcceptChanges is called so that the

@@ -112,7 +112,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 				this.packageDef = DataHolder.PackageDef ;
 			
 				this.Text = DataHolder.Title;
-				PckaikeiShiwakeDataDictionary shiwakeDictionary = PckaikeiBLUtil.CreateShiwakeDataDictionary(this.UserContext,PckaikeiShiwakeDataProperty.ShiwakeKbn.T1);
+				PckaikeiShiwakeDataDictionary shiwakeDictionary = PckaikeiBLUtil.CreateShiwakeDataDictionary(this.UserContext,PckaikeiShiwakeDataProperty.ShiwakeKbn.EPAPShiwake);
 
 				this.itemCombo = new ComboBoxEditor();
 				this.itemCombo.MaxDropDownItems = 15;

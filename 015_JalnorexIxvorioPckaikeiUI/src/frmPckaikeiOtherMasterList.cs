@@ -221,7 +221,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 }
 
                 this.henkanList = HenkanGW.BuildHenkanDataCollection(
-                    this.UserContext, packageID, PckaikeiInyoMasterKbn.INYOMASTERKBN_OTHER);
+                    this.UserContext, packageID, PckaikeiInyoMasterKbn.Other);
                 this.RefreshSheet();
 
                 // The handler is attached only after a successful load, so a form closed early
@@ -339,7 +339,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // same index from both.
                 PckaikeiHenkanDef henkanDef = henkanList[rowIndex];
 
-                DialogResult dr = PckaikeiUIUtil.ShowMessage("C002", MessageState.Caution, new string[] { henkanDef.HenkanName });
+                DialogResult dr = PckaikeiUIUtil.ShowMessage("C002", MessageState.Confirm, new string[] { henkanDef.HenkanName });
                 if (dr != DialogResult.Yes) 
                 {
                     return;
@@ -381,7 +381,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             // confirmation, so the user confirms journal removal at most once per screen session.
             if (deleteShiwakePackageID == 0 && HenkanGW.UseHenkanDef(this.UserContext, henkanDef))
             {
-                DialogResult dr = PckaikeiUIUtil.ShowMessage("C011", MessageState.Caution, new string[] { "マスタ取込情報", "削除", "削除", "仕訳情報" });
+                DialogResult dr = PckaikeiUIUtil.ShowMessage("C011", MessageState.Confirm, new string[] { "マスタ取込情報", "削除", "削除", "仕訳情報" });
                 if (dr != DialogResult.Yes)
                 {
                     return false;

@@ -486,7 +486,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             {
                 // [メッセージ][E007]メッセージ表示
                 // 会計パッケージ名の指定確認を求めるメッセージの表示
-                PckaikeiUIUtil.ShowMessage("E007", MessageState.WARN, "会計パッケージ");
+                PckaikeiUIUtil.ShowMessage("E007", MessageState.Warning, "会計パッケージ");
 
                 // フォーカスを会計パッケージ名称シートに合わせる
                 this.shtPackage.Focus();
@@ -500,7 +500,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             {
                 // [メッセージ][E007]メッセージ表示
                 // 科目体系名の指定確認を求めるメッセージの表示
-                PckaikeiUIUtil.ShowMessage("E007", MessageState.WARN, "科目体系");
+                PckaikeiUIUtil.ShowMessage("E007", MessageState.Warning, "科目体系");
 
                 // フォーカスを科目体系名称シートに合わせる
                 this.shtKamokuTaikei.Focus();
@@ -528,7 +528,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // so it is not null here.
                 dataHolder.SelectPackageID = selectPackageDef.PackageID;
                 dataHolder.SelectKamokuTaikeiNaibuID = selectKamokuTaikeiNaibuID;
-                dataHolder.MasterKbn = PckaikeiInyoMasterKbn.会計パッケージ選択;
+                dataHolder.MasterKbn = PckaikeiInyoMasterKbn.All;
                 // DataHolder must be assigned before Close, because the calling screen reads the
                 // choices from it after this form closes.
                 base.DataHolder = dataHolder;

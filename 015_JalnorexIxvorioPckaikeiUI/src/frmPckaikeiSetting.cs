@@ -258,7 +258,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             if (txtPackage.Text.Length == 0)
             {
                 DialogResult result = PckaikeiUIUtil.ShowMessage("E006",
-                                                                 MessageState.OKCancel,
+                                                                 MessageState.Confirm,
                                                                  "会計パッケージ");
                 // Yes sends the user back to the package field, and No closes the form without
                 // saving.

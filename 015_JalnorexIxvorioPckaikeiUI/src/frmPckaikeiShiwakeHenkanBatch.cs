@@ -1236,7 +1236,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 					// The user confirms the row count before conversion. The count is shown with
 					// thousands separators, for example 12,345. Declining returns false, and the
 					// finally block still closes the progress display.
-					if(PckaikeiUIUtil.ShowMessage("C015", MessageState.Question, csvBaseData.Tables[0].Rows.Count.ToString("#,0")) != System.Windows.Forms.DialogResult.Yes) {
+					if(PckaikeiUIUtil.ShowMessage("C015", MessageState.Confirm, csvBaseData.Tables[0].Rows.Count.ToString("#,0")) != System.Windows.Forms.DialogResult.Yes) {
 						return false;
 					}
 				}
@@ -2342,7 +2342,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				}
 
 				// 行削除確認メッセージ
-				if(PckaikeiUIUtil.ShowMessage("C002", MessageState.Question, "仕訳データ") != System.Windows.Forms.DialogResult.Yes) {
+				if(PckaikeiUIUtil.ShowMessage("C002", MessageState.Confirm, "仕訳データ") != System.Windows.Forms.DialogResult.Yes) {
 					return;
 				}
 				

@@ -60,7 +60,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
 		public PckaikeiSettingDataHolder DataHolder
 		{
-			get{return (PckaikeiSettingDataHolder)base.DataHolder;}
+			get{return base.DataHolder as PckaikeiSettingDataHolder;}
 			set{base.DataHolder = value;}
 		}
 
@@ -137,7 +137,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 					return;
 				}
 
-				this.shiwakeDictionary = PckaikeiBLUtil.CreateShiwakeDataDictionary(base.UserContext, PckaikeiShiwakeDataProperty.ShiwakeKbn.Shiwake);
+				this.shiwakeDictionary = PckaikeiBLUtil.CreateShiwakeDataDictionary(base.UserContext, PckaikeiShiwakeDataProperty.ShiwakeKbn.EPAPShiwake);
 
 				// コンボボックスの初期化
 				if(this.IsTopMenuCall) 
@@ -1017,12 +1017,12 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 			foreach (PckaikeiShiwakeDefBase holder in this.currentShiwakeList)
 			{
 				// 新規
-				if((holder.DataState & PckaikeiDataStateEnum.Add) > 0)
+				if((holder.DataState & PckaikeiDataStateEnum.Insert) > 0)
 				{
 					this.ShiwakeGW.InsertShiwakeCol(base.UserContext, holder);
 				}
 				// 更新
-				else if(holder.DataState == PckaikeiDataStateEnum.Modify)
+				else if(holder.DataState == PckaikeiDataStateEnum.Update)
 				{
 					this.ShiwakeGW.UpdateShiwakeCol(base.UserContext, holder);
 				}
@@ -1041,12 +1041,12 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 				foreach (PckaikeiShiwakeDtl item in holder.DtlList)
 				{
 					// 新規
-					if(item.DataState == PckaikeiDataStateEnum.Add)
+					if(item.DataState == PckaikeiDataStateEnum.Insert)
 					{
 						this.ShiwakeGW.InsertShiwakeColDtl(base.UserContext, item);
 					}
 					// 更新
-					else if(item.DataState == PckaikeiDataStateEnum.Modify)
+					else if(item.DataState == PckaikeiDataStateEnum.Update)
 					{
 						this.ShiwakeGW.UpdateShiwakeColDtl(base.UserContext, item);
 					}
@@ -1123,7 +1123,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 				if(this.currentShiwakeList != null)
 				{
 					// 追加・変更チェック（現在表示されているパッケージ）
-					if(PckaikeiUIUtil.ShowMessage("C003", MessageState.Warning, e.Result ) != DialogResult.Yes) 
+					if(PckaikeiUIUtil.ShowMessage("C003", MessageState.Confirm, e.Result ) != DialogResult.Yes) 
 					{
 						// On No, the combo is put back on the item whose text matches the current
 						// selection before the change is cancelled.
@@ -1144,7 +1144,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 				if((dateFormatChanges != null) || ((this.currentShiwakeList != null) && (this.currentShiwakeList.IsEditing)))
 				{
 					// 追加・変更チェック（以前A段表示したパッケージ）
-					if(PckaikeiUIUtil.ShowMessage("C009", MessageState.Warning, this.packageDef.PackageName) != DialogResult.Yes)
+					if(PckaikeiUIUtil.ShowMessage("C009", MessageState.Confirm, this.packageDef.PackageName) != DialogResult.Yes)
 					{
 						e.Cancel = true;
 						return;
@@ -1224,7 +1224,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
 			if((dateFormatChanges != null) || ((this.currentShiwakeList != null) && (this.currentShiwakeList.IsEditing)))
 			{
-				if(PckaikeiUIUtil.ShowMessage("C012", MessageState.Warning, "仕訳情報") != DialogResult.Yes)
+				if(PckaikeiUIUtil.ShowMessage("C012", MessageState.Confirm, "仕訳情報") != DialogResult.Yes)
 				{
 					return;
 				}

@@ -342,7 +342,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // row's column cell so the user can fill it in.
                 if (shtSetting[0, i].Value.ToString() == "0" && shtSetting[1, i].Text.Length == 0)
                 {
-                    PckaikeiUIUtil.ShowMessage("E007", MessageState.Normal, "入力項目");
+                    PckaikeiUIUtil.ShowMessage("E007", MessageState.Error, "入力項目");
                     shtSetting.ActivePosition = new GrapeCity.Win.ElTabelle.Position(1, i);
                     return false;
                 }
@@ -351,20 +351,20 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             {
                 if (txtFromPlace.Text.Length == 0)
                 {
-                    PckaikeiUIUtil.ShowMessage("E006", MessageState.Normal, "出力開始桁");
+                    PckaikeiUIUtil.ShowMessage("E006", MessageState.Error, "出力開始桁");
                     txtFromPlace.Focus();
                     return false;
                 }
                 // The start digit must be at least 1; the editor itself allows 0 to 80.
                 if (txtFromPlace.Text == "0")
                 {
-                    PckaikeiUIUtil.ShowMessage("E011", MessageState.Normal, "出力開始桁");
+                    PckaikeiUIUtil.ShowMessage("E011", MessageState.Error, "出力開始桁");
                     txtFromPlace.Focus();
                     return false;
                 }
                 if (txtToPlace.Text.Length == 0)
                 {
-                    PckaikeiUIUtil.ShowMessage("E006", MessageState.Normal, "出力終了桁");
+                    PckaikeiUIUtil.ShowMessage("E006", MessageState.Error, "出力終了桁");
                     txtToPlace.Focus();
                     return false;
                 }
@@ -372,7 +372,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // rejected.
                 if (NullReplace.NInt(txtFromPlace.Text) >= NullReplace.NInt(txtToPlace.Text))
                 {
-                    PckaikeiUIUtil.ShowMessage("E011", MessageState.Normal, "出力終了桁");
+                    PckaikeiUIUtil.ShowMessage("E011", MessageState.Error, "出力終了桁");
 
                     txtToPlace.Focus();
                     return false;
@@ -384,7 +384,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // selected item's value to int.
                 if ((ComboItem)cboMaster.SelectedItem == null)
                 {
-                    PckaikeiUIUtil.ShowMessage("E007", MessageState.Normal, "マスタ取込情報");
+                    PckaikeiUIUtil.ShowMessage("E007", MessageState.Error, "マスタ取込情報");
                     cboMaster.Focus();
                     return false;
                 }
