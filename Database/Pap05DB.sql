@@ -1051,6 +1051,10 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_MenuNmbSettingInfo01', 1, N'情報', N'次の番号IDを再設定しました。{1}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_MenuNmbSettingInfo02', 4, N'エラー', N'他のユーザーがマイナンバーを使用中のため実行できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_NmbExclusionCheckErr', 4, N'エラー', N'{1}を使用中のユーザーがいます。{2}');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Exclusion_Err_Jimusho', 3, N'警告', N'他のユーザーが事業所のデータを使用中のため、処理できません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Exclusion_Err_Komonsaki', 3, N'警告', N'他のユーザーが顧問先のデータを使用中のため、処理できません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Exclusion_Err_JimushoOrKomonsaki', 3, N'警告', N'他のユーザーが事業所または顧問先のデータを使用中のため、処理できません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Exclusion_Err_UserID', 3, N'警告', N'他の端末で同じユーザーが使用中のため、処理できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_PermissionChangeCon', 1, N'情報', N'モバイルユーザーの権限を変更しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Todokede_AfterUpdate', 1, N'情報', N'届出フォーム情報は最新です。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Todokede_Invalid', 4, N'エラー', N'届出フォームのIDが正しくありません。');

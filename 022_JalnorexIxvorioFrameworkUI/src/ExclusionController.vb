@@ -7,18 +7,19 @@ Namespace UI
     ''' office, client or function at once. A lock is held by a sign-in (user and terminal); the
     ''' level says what of the lock's key must match for two locks to meet: always the office,
     ''' NaibuID the client, UserID the user, KAIKEINENDO overlapping fiscal years, and the
-    ''' subsystem and function when the parameters name them. A sign-in's own locks never stop it.
+    ''' subsystem and function when the parameters name them. A sign-in's own locks stop it only in
+    ''' ExclusionCheck with includeOwn (Pckaikei checks so for its own lock before releasing it).
     ''' </summary>
     Public Class ExclusionController
 
-        ''' <summary>The locks of other sign-ins that meet p at level (CheckResult False when there are any).</summary>
+        ''' <summary>The locks of other sign-ins (with includeOwn, this one's too) that meet p at level (CheckResult False when there are any).</summary>
         Public Function ExclusionCheck(ByVal ctx As UserContextData, ByVal p As ExclusionResultData.ExclusionParameters,
-                                       ByVal level As ExclusionResultData.ExclusionLevel, Optional ByVal isWait As Boolean = False) As ExclusionResultData
+                                       ByVal level As ExclusionResultData.ExclusionLevel, Optional ByVal includeOwn As Boolean = False) As ExclusionResultData
             Complete(ctx, p)
             Dim others As New List(Of ExclusionResultData.ExclusionParameters)
             For Each row As DataRow In New UIDac().SelectLocks(p.JimushoID).Rows
                 Dim held As ExclusionResultData.ExclusionParameters = ToParameters(row)
-                If IsOwn(ctx, row) Then Continue For
+                If Not includeOwn AndAlso IsOwn(ctx, row) Then Continue For
                 If Meets(p, held, level) Then others.Add(held)
             Next
             Return New ExclusionResultData With {.CheckResult = others.Count = 0, .Record = others.ToArray()}
@@ -27,7 +28,7 @@ Namespace UI
         ''' <summary>Takes the lock p unless another sign-in's lock meets it (then CheckResult is False).</summary>
         Public Function ExclusionRegister(ByVal ctx As UserContextData, ByVal p As ExclusionResultData.ExclusionParameters,
                                           ByVal level As ExclusionResultData.ExclusionLevel, Optional ByVal isWait As Boolean = False) As ExclusionResultData
-            Dim result As ExclusionResultData = ExclusionCheck(ctx, p, level, isWait)
+            Dim result As ExclusionResultData = ExclusionCheck(ctx, p, level)
             If Not result.CheckResult Then Return result
             Complete(ctx, p)
             If String.IsNullOrEmpty(p.ExclusionGuid) Then p.ExclusionGuid = Guid.NewGuid().ToString()
