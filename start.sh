@@ -9,7 +9,9 @@ bin=$root/bin/${BUILD_TAG:+$BUILD_TAG/}
 export MONO_IOMAP=all NTLM_USER_FILE=$root/stubs/SqlServer/ntlm-user PATH=$root/stubs/SqlServer:$PATH
 DB_SERVER=${DB_SERVER:-127.0.0.1,14330}
 EPAP_DIR=${EPAP_DIR:-$HOME/ePAP/}
-mkdir -p "$EPAP_DIR"
+mkdir -p "$EPAP_DIR/Application2/Zai"
+# Report templates that the screens open from [ePAPFolder]Application2\<subsystem>\.
+cp 015_JalnorexIxvorioPckaikeiUI/Application2/Zai/*.xls "$EPAP_DIR/Application2/Zai/"
 bash stubs/SqlServer/start.sh || exit 1
 bash stubs/WebServices/start.sh || exit 1
 bash stubs/Programs/install.sh "$EPAP_DIR" "$bin"
