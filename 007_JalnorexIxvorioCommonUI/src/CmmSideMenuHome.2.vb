@@ -495,7 +495,7 @@ Partial Public Class CmmSideMenuHome
     ''' <param name="siteShurui"></param>
     ''' <param name="isEntryOnly"></param>
     ''' <remarks>ブラウザーにてのメニュー表示モード</remarks>
-    Private Sub OnPageChange(ByVal isShowContext As Boolean, ByVal showContextMenuShurui As CmmSideMenuEnum.ContextMenuShurui, _
+    Private Overloads Sub OnPageChange(ByVal isShowContext As Boolean, ByVal showContextMenuShurui As CmmSideMenuEnum.ContextMenuShurui, _
                              ByVal siteShurui As DorveraUtil.siteShuruiEnum, ByVal isEntryOnly As Boolean, _
                              ByVal urlInfoCategory As String, ByVal urlInfoItem As String, _
                              ByVal clickButton As JalnorexButton)

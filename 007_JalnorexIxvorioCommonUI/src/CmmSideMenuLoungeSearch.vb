@@ -259,7 +259,7 @@ Public Class CmmSideMenuLoungeSearch
 
         End If
 
-        If formId.ToLower() = "frmcmmtopmenu" OrElse formId.ToLower() = "frmcmmcloudkigyotopmenu" Then
+        If formId.ToLower() = "frmcmmtopmenu" OrElse formId.ToLower() = "frmcmmcloudkigyomenu" Then
             cboCategory.SelectedIndex = selectIndex
             Return
         End If

@@ -5,7 +5,7 @@ Imports Jalnorex.Ixvorio.Framework.Data
 ''' makes its own controller. The Add methods return False when the lock is held elsewhere and
 ''' wrap unexpected errors in Pap05CommonUIException.
 ''' </summary>
-Public Class CommonExclusionUtil
+Partial Public Class CommonExclusionUtil
 
     ''業務レベル排他追加
     Public Shared Function GyomeMenuExclusionAdd(ByVal userContext As UserContextData, _

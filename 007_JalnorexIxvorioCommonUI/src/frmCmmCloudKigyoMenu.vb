@@ -935,7 +935,7 @@ Public Class frmCmmCloudKigyoMenu
             LocalSettings.Instance.Save()
             If Not FormController.Instance.IsCloudClose = True Then
                 Dim result As System.Windows.Forms.DialogResult _
-                    = CommonUIUtil.ShowMessageByKillButton(Me.UserContext, "Cmm_Wrn_KigyoMenu_EndCheck")
+                    = CommonUIUtil.ShowMessageByKillButton(Me.UserContext, "Cmm_Wrn_KigyoMenu_EndCheck", Nothing)
                 ' An OK result from this prompt abandons the logoff. When IsCloudClose is True, no
                 ' prompt is shown.
                 If result = System.Windows.Forms.DialogResult.OK Then

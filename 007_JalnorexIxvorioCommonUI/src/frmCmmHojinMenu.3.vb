@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
+Imports Jalnorex.Ixvorio.Common.UI.CommonUIUtil
 Imports Jalnorex.Ixvorio.Common.Data
 Imports Jalnorex.Ixvorio.Common.ServiceGateway
 Imports Jalnorex.Ixvorio.Framework.Data

@@ -219,7 +219,7 @@ Partial Public Class frmCmmKomonsakiSelect
                     btnDssRirekiKakunin.Enabled = False
                 ElseIf m_isKigyoUser AndAlso Not AccessController.Instance.HasPermission(UserContext, accCtrlInfo).Valid Then
                     btnDssRirekiKakunin.Enabled = False
-                ElseIf UCase(Owner.Name) <> "FRMCMMTOPMENU" AndAlso UCase(Owner.Name) <> "FRMCMMCLOUDKIGYOTOPMENU" Then
+                ElseIf UCase(Owner.Name) <> "FRMCMMTOPMENU" AndAlso UCase(Owner.Name) <> "FRMCMMCLOUDKIGYOMENU" Then
                     btnDssRirekiKakunin.Enabled = False
                 End If
             Else

@@ -253,7 +253,7 @@ Public Class frmCmmSideMenu
     '   @Param None
     '   @Return None
     '------------------------------------------------------------------------------
-    Private Sub frmCmmSideMenu_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmCmmSideMenu_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' isFormLoaded becomes True only at the end of InitializeSideMenu, so resizes during
         ' startup are not recorded.
         If Not isFormLoaded Then Return
@@ -281,7 +281,7 @@ Public Class frmCmmSideMenu
     '   @Param None
     '   @Return None
     '------------------------------------------------------------------------------
-    Private Sub frmCmmSideMenu_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmCmmSideMenu_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '   クローズイベント中であれば終了
         If isClosing Then
             ' Cancels a nested close request that arrives while this handler is still saving or

@@ -505,7 +505,7 @@ Partial Public Class frmCmmTransferWizard
 
             ElseIf m_Kbn = "N" Then
                 '年末調整
-                form = DirectCast(InstanceUtil.CreateInstance2(dstsubsystemName, "frmCmmTransferSetteiNencho", InstanceUtil.PathType.ExecutePath, False, False), FormBase)
+                form = DirectCast(InstanceUtil.CreateInstance2("Common.UI.dll", "frmTransferSetteiNencho", InstanceUtil.PathType.ExecutePath, False, False), FormBase)
 
                 ' 初期設定値コピー
                 ' 年末調整の場合、主キーのコピーは不要のため、初期値コピーを行う
