@@ -11,7 +11,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
     /// This client calls the accounting service's public API over OAuth2. Every API call first
     /// exchanges the stored refresh token for a fresh access token.
     /// </summary>
-    public class PckaikeiFreeeApi
+    public partial class PckaikeiFreeeApi
     {
         #region パラメータ
         /// <summary>
@@ -73,7 +73,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         {
             // The parameters are joined without URL encoding, so the client ID and redirect URI
             // must already be URL-safe.
-            return "https://accounts.secure.freee.co.jp/public_api/authorize?client_id=" + CLIENT_ID + "&redirect_uri=" + REDIRECT_URI + "&response_type=code";
+            return Url("https://accounts.secure.freee.co.jp/public_api/authorize?client_id=") + CLIENT_ID + "&redirect_uri=" + REDIRECT_URI + "&response_type=code";
         }
 
         /// <summary>
@@ -86,7 +86,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             // The code, secret and URI are put into the form body without encoding, so values
             // containing & or = would split the fields.
             var data = "code=" + code + "&grant_type=authorization_code&client_id=" + CLIENT_ID + "&client_secret=" + CLIENT_SECRET + "&redirect_uri=" + REDIRECT_URI;
-            var responseData = PostResponse("https://accounts.secure.freee.co.jp/public_api/token", data, "");
+            var responseData = PostResponse(Url("https://accounts.secure.freee.co.jp/public_api/token"), data, "");
             if (responseData.status)
             {
                 refreshToken = responseData.refresh_token;
@@ -105,7 +105,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             // This uses the refresh_token grant. The service returns a new refresh token, which
             // replaces the stored one.
             var data = "refresh_token=" + refreshToken + "&grant_type=refresh_token&client_id=" + CLIENT_ID + "&client_secret=" + CLIENT_SECRET + "&redirect_uri=" + REDIRECT_URI;
-            var responseData = PostResponse("https://accounts.secure.freee.co.jp/public_api/token", data, "");
+            var responseData = PostResponse(Url("https://accounts.secure.freee.co.jp/public_api/token"), data, "");
             if (responseData.status)
             {
                 this.refreshToken = responseData.refresh_token;
@@ -341,7 +341,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         /// <returns>ユーザー情報</returns>
         public PckaikeiFreeeApiData.User GetUser()
         {
-            var responseData = GetResponse<PckaikeiFreeeApiData.User>("https://api.freee.co.jp/api/1/users/me?companies=false", refreshToken);
+            var responseData = GetResponse<PckaikeiFreeeApiData.User>(Url("https://api.freee.co.jp/api/1/users/me?companies=false"), refreshToken);
 
             return responseData;
         }
@@ -352,7 +352,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         /// <returns>会社情報</returns>
         public PckaikeiFreeeApiData.Companies GetCompanies()
         {
-            var responseData = GetResponse<PckaikeiFreeeApiData.Companies>("https://api.freee.co.jp/api/1/companies", refreshToken);
+            var responseData = GetResponse<PckaikeiFreeeApiData.Companies>(Url("https://api.freee.co.jp/api/1/companies"), refreshToken);
 
             return responseData;
         }
@@ -366,7 +366,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         {
             // companyId is an int, so the query string needs no escaping. The same holds for the
             // other company-scoped calls.
-            var responseData = GetResponse<PckaikeiFreeeApiData.Walletables>("https://api.freee.co.jp/api/1/walletables?company_id=" + companyId, refreshToken);
+            var responseData = GetResponse<PckaikeiFreeeApiData.Walletables>(Url("https://api.freee.co.jp/api/1/walletables?company_id=") + companyId, refreshToken);
 
             return responseData;
         }
@@ -378,7 +378,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         /// <returns>勘定科目情報</returns>
         public PckaikeiFreeeApiData.AccountItems GetAccountItems(int companyId)
         {
-            var responseData = GetResponse<PckaikeiFreeeApiData.AccountItems>("https://api.freee.co.jp/api/1/account_items?company_id=" + companyId, refreshToken);
+            var responseData = GetResponse<PckaikeiFreeeApiData.AccountItems>(Url("https://api.freee.co.jp/api/1/account_items?company_id=") + companyId, refreshToken);
 
             return responseData;
         }
@@ -401,7 +401,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             // The date strings go into the URL as they are, so they must already be in the format
             // the service expects and contain no characters that need escaping.
             var responseData = GetResponse<PckaikeiFreeeApiData.RequestCsv>(
-                string.Format("https://api.freee.co.jp/api/1/journals?company_id={0}&download_type={1}&start_date={2}&end_date={3}",
+                string.Format(Url("https://api.freee.co.jp/api/1/journals?company_id={0}&download_type={1}&start_date={2}&end_date={3}"),
                     companyId, downloadType, startDate, endDate),
                 refreshToken);
 
@@ -417,7 +417,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         public PckaikeiFreeeApiData.CsvStatus ConfirmCsvStatus(int receptionId, int companyId)
         {
             var responseData = GetResponse<PckaikeiFreeeApiData.CsvStatus>(
-                string.Format("https://api.freee.co.jp/api/1/journals/reports/{0}/status?company_id={1}",
+                string.Format(Url("https://api.freee.co.jp/api/1/journals/reports/{0}/status?company_id={1}"),
                     receptionId, companyId),
                 refreshToken);
 
@@ -434,7 +434,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         {
             // This calls the non-generic GetResponse, which returns raw text and not JSON.
             var responseData = GetResponse(
-                string.Format("https://api.freee.co.jp/api/1/journals/reports/{0}/download?company_id={1}",
+                string.Format(Url("https://api.freee.co.jp/api/1/journals/reports/{0}/download?company_id={1}"),
                     receptionId, companyId),
                 refreshToken);
 

@@ -96,7 +96,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                     }
                     
                     // ログインページ判定
-                    if (e.Url.AbsoluteUri.Equals(@"https://accounts.secure.freee.co.jp/login"))
+                    if (e.Url.AbsoluteUri.Equals(PckaikeiFreeeApi.Url(@"https://accounts.secure.freee.co.jp/login")))
                     {
                         // ブラウザログインページ表示中
                         prgFrm.Message = "freeeにログインしています。";
@@ -131,7 +131,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                             return;
                         }
                     }
-                    else if (e.Url.AbsoluteUri.Contains(@"https://accounts.secure.freee.co.jp/public_api/authorize/"))
+                    else if (e.Url.AbsoluteUri.Contains(PckaikeiFreeeApi.Url(@"https://accounts.secure.freee.co.jp/public_api/authorize/")))
                     {
                         // The browser form stays hidden while the code is captured automatically
                         // and is shown only for pages this handler does not recognise, such as

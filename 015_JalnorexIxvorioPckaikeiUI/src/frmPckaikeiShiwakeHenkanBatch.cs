@@ -2041,7 +2041,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 					// The login page is filled in only the first time it loads. If it loads again
 					// after the submit, the login is treated as failed, and the stored token is
 					// cleared.
-					if(e.Url.AbsoluteUri.Equals("https://accounts.secure.freee.co.jp/login")){
+					if(e.Url.AbsoluteUri.Equals(PckaikeiFreeeApi.Url("https://accounts.secure.freee.co.jp/login"))){
 						this.prgFrm.Message = "freeeにログインしています。";
 						//ログイン有効なアカウントの場合、すぐに認証コードが渡されて、下記の処理に飛ばされてinviewがクリック出来ないためクリックされたフラグを確認する
 						if(!this.isFreeeLoginClick){
@@ -2062,7 +2062,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 							this.uclBaseFunction.F2Enabled = true;
 							return;
 						}
-					}else if(e.Url.AbsoluteUri.Contains("https://accounts.secure.freee.co.jp/public_api/authorize/")){
+					}else if(e.Url.AbsoluteUri.Contains(PckaikeiFreeeApi.Url("https://accounts.secure.freee.co.jp/public_api/authorize/"))){
 						//アクセストークンと更新トークンを取得する
 						this.frmFreee.Visible = false;
 						this.prgFrm.Message = "freeeから認証コードを取得しています。";
