@@ -7,6 +7,8 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 # Integrated logins (Trusted_Connection) reach the stand-in as NTLM through gss-ntlmssp.
 export NTLM_USER_FILE="$PWD/stubs/SqlServer/ntlm-user"
+# The backup screens start bcp by name: the stand-in's bcp.
+export PATH="$PWD/stubs/SqlServer:$PATH"
 dotnet build Ixvorio.sln -nologo -v q -clp:NoSummary || { echo "0 passed, 1 failed"; exit 1; }
 bash stubs/SqlServer/start.sh && bash stubs/WebServices/start.sh || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)

@@ -776,7 +776,7 @@ End_Process:
 
                     '顧問先ライブラリ圧縮(顧問先ライブラリが存在する場合のみ処理を行う)
                     If DatalibPath.Trim.Length > 0 AndAlso System.IO.Directory.Exists(DatalibPath) Then
-                        fastZip.CreateZip(BackupSaki & "DataLib.zip", DatalibPath, True, Nothing, Nothing)
+                        fastZip.CreateZip(BackupSaki & "DataLib.zip", DatalibPath, True, CStr(Nothing), CStr(Nothing))
                         GC.Collect()
 
                     End If
@@ -789,7 +789,7 @@ End_Process:
 
                     '事務所共通フォルダ圧縮(事務所共通フォルダが存在する場合のみ処理を行う)
                     If DatalibPath.Trim.Length > 0 AndAlso System.IO.Directory.Exists(DatalibPath) Then
-                        fastZip.CreateZip(BackupSaki & "ShareData.zip", DatalibPath, True, Nothing, Nothing)
+                        fastZip.CreateZip(BackupSaki & "ShareData.zip", DatalibPath, True, CStr(Nothing), CStr(Nothing))
                         GC.Collect()
 
                     End If
