@@ -15,6 +15,7 @@ cp 015_JalnorexIxvorioPckaikeiUI/Application2/Zai/*.xls "$EPAP_DIR/Application2/
 bash stubs/SqlServer/start.sh || exit 1
 bash stubs/WebServices/start.sh || exit 1
 bash stubs/Programs/install.sh "$EPAP_DIR" "$bin"
+cc -shared -fPIC -o "${bin}libwin32standin.so" stubs/Win32/win32standin.c || exit 1
 
 # Placeholders of the settings.
 fill() { sed -e "s|\${DB_SERVER}|$DB_SERVER|g" -e "s|\${EPAP_DIR}|$EPAP_DIR|g" -e "s|\${BIN_DIR}|$bin|g" "$1"; }

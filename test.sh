@@ -10,6 +10,7 @@ export NTLM_USER_FILE="$PWD/stubs/SqlServer/ntlm-user"
 # The backup screens start bcp by name: the stand-in's bcp.
 export PATH="$PWD/stubs/SqlServer:$PATH"
 dotnet build Ixvorio.sln -nologo -v q -clp:NoSummary || { echo "0 passed, 1 failed"; exit 1; }
+cc -shared -fPIC -o "bin/${BUILD_TAG:+$BUILD_TAG/}libwin32standin.so" stubs/Win32/win32standin.c || { echo "0 passed, 1 failed"; exit 1; }
 bash stubs/SqlServer/start.sh && bash stubs/WebServices/start.sh || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 rm -rf TestResults && mkdir -p TestResults

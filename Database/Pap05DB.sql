@@ -14,7 +14,7 @@ CREATE TABLE M_FwkUser (
   WindowsAccount nvarchar(50) NULL, WindowsPassword nvarchar(50) NULL, KeiriSystemKbn int NULL,
   AdminiPermission bit NOT NULL DEFAULT 0, KomonsakiUserKbn bit NOT NULL DEFAULT 0,
   KomonsakiPermissionFlg bit NOT NULL DEFAULT 0, FuncPermissionFlg bit NOT NULL DEFAULT 0,
-  FormMode bit NOT NULL DEFAULT 0, SortNumber int NULL,
+  FormMode bit NOT NULL DEFAULT 0, OutputInitChk int NOT NULL DEFAULT 0, SortNumber int NULL,
   RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, UserID))
 GO
@@ -132,7 +132,7 @@ CREATE TABLE T_FwkTreeControl (
   PRIMARY KEY (JimushoID, NaibuID, SubSystemID, TreeKey))
 GO
 -- Message master read by FwkMessageInfoLogic (GetMessageInfo / ShowMessage).
--- MessageLevel: 1 information (OK), 2 question (Yes/No), 3 warning (OK), 4 error (OK).
+-- MessageLevel: 1 information (OK), 2 question (Yes/No), 3 warning (OK), 4 error (OK), 5 Yes/No/Cancel, 6 OK/Cancel.
 -- Placeholders: {KEY} is replaced by the value passed with KEY (e.g. {SYORINAME}, {1}, {vbCrLf}).
 CREATE TABLE M_FwkMessage (
   MessageID varchar(100) NOT NULL, MessageLevel int NOT NULL DEFAULT 1,
@@ -914,12 +914,12 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_ERR_004', 4, N'エラー', N'一括処理を実行できませんでした。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_ERR_005', 4, N'エラー', N'マイナンバー管理入力機能が使用できないため、一括処理は実行できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Confirm_AutoIDPwd', 2, N'確認', N'IDとパスワードを自動で入力します。よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DBB_CONFIRM_001', 2, N'確認', N'ログイン中のユーザーがいます。処理を続けますか？{vbCrLf}');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DBB_CONFIRM_001', 6, N'確認', N'ログイン中のユーザーがいます。処理を続けますか？{vbCrLf}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DLP_ERR_001', 4, N'エラー', N'この処理は実行できません。設定を確認してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_004', 2, N'確認', N'データベースのバックアップデータを一括バックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_005', 2, N'確認', N'データベースのバックアップデータを一括復旧します。{vbCrLf}現在のデータは上書きされます。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_006', 2, N'確認', N'データベースのバックアップデータを一括削除します。{vbCrLf}よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_007', 2, N'確認', N'選択した処理を実行します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_007', 6, N'確認', N'選択した処理を実行します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_ERR_005', 4, N'エラー', N'対象のバックアップデータがありません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Del_Cancel', 1, N'情報', N'削除を中止しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Del_END', 1, N'情報', N'削除が終了しました。');
@@ -1098,9 +1098,9 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DABS_ERR_002', 4, N'エラー', N'バックアップする曜日を選択してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DLH_CONFIRM_001', 2, N'確認', N'選択した履歴を削除します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DLH_ERR_001', 4, N'エラー', N'履歴が選択されていません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_001', 2, N'確認', N'すべての年度の全顧問先の{SYORINAME}を実行します。よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_002', 2, N'確認', N'最新年度の全顧問先の{SYORINAME}を実行します。よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_003', 2, N'確認', N'選択された顧問先の{SYORINAME}を実行しますか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_001', 6, N'確認', N'すべての年度の全顧問先の{SYORINAME}を実行します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_002', 6, N'確認', N'最新年度の全顧問先の{SYORINAME}を実行します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_003', 6, N'確認', N'選択された顧問先の{SYORINAME}を実行しますか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_END_001', 1, N'情報', N'{SYORINAME}が終了しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_END_002', 1, N'情報', N'{SYORINAME}を中止しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_END_003', 4, N'エラー', N'処理中にエラーが発生しました。');

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 <Global.Jalnorex.Ixvorio.Framework.Library.Attribute.ClassVersionAttribute("1.0.0")> _
 Partial Class frmCmmKanryoSettei
     Inherits Jalnorex.Ixvorio.Framework.UI.FormBase

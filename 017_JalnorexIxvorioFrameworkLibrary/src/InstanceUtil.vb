@@ -67,9 +67,12 @@ Namespace Library
 
         ''' <summary>
         ''' Calls the public method methodName of instance with args and returns its result. An
-        ''' exception thrown by the method comes out as itself.
+        ''' exception thrown by the method comes out as itself. No instance (CreateInstance2's
+        ''' Nothing for a program that is not there) gives Nothing, which the callers read as
+        ''' False / not set.
         ''' </summary>
         Public Shared Function ExcuteInstanceMethod(ByVal instance As Object, ByVal methodName As String, ByVal ParamArray args As Object()) As Object
+            If instance Is Nothing Then Return Nothing
             Try
                 Return instance.GetType().InvokeMember(methodName,
                     BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static,

@@ -102,7 +102,8 @@ Namespace DataAccess
             p.Add("@JimushoID", jimushoID)
             p.Add("@UserID", userID)
             Return ExecSelect(con, trans,
-                "SELECT k.NaibuID, k.KomonsakiID, k.KomonsakiName, k.Kensakukey, k.HojinKojinKbn, k.FromJigyoNendo, k.ToJigyoNendo " &
+                "SELECT k.NaibuID, k.KomonsakiID, k.KomonsakiName, k.HyojiName, k.Kensakukey, k.HojinKojinKbn, k.FromJigyoNendo, k.ToJigyoNendo, " &
+                "k.TantoshaName1, k.TantoshaName2, k.TantoshaName3 " &
                 "FROM M_CmmKomonsakiInfo k WHERE k.JimushoID = @JimushoID AND k.NaibuID = (SELECT MAX(k2.NaibuID) FROM M_CmmKomonsakiInfo k2 " &
                 "WHERE k2.JimushoID = k.JimushoID AND k2.KomonsakiID = k.KomonsakiID) " &
                 "AND (EXISTS (SELECT * FROM M_FwkUser u WHERE u.JimushoID = k.JimushoID AND u.UserID = @UserID AND u.KomonsakiPermissionFlg = 1) " &

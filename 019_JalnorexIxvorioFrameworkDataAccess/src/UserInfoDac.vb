@@ -95,8 +95,10 @@ Namespace DataAccess
                               "WHERE JimushoID = @JimushoID AND UserID = @UserID", p, 0) > 0
         End Function
 
+        ''' <summary>The user's row; Nothing when the office has no such user (CmmUserEntryWizardBusinessLogic tests for Nothing).</summary>
         Public Function GetUserInfo(ByVal jimushoID As String, ByVal userID As String, ByVal con As SqlConnection, ByVal trans As SqlTransaction, ByVal dataVersion As Integer) As DataSet
-            Return OneUser(con, trans, jimushoID, userID)
+            Dim ds As DataSet = OneUser(con, trans, jimushoID, userID)
+            Return If(ds.Tables(0).Rows.Count = 0, Nothing, ds)
         End Function
 
         Public Function SetUserSettei(ByVal user As UserContextData, ByVal data As UserSetteiData) As UserSetteiResultData
@@ -224,7 +226,7 @@ Namespace DataAccess
         End Function
 
         Public Function PermissionUserInfo(ByVal jimushoID As String, ByVal userID As String, ByVal con As SqlConnection, ByVal trans As SqlTransaction, ByVal dataVersion As Integer) As DataSet
-            Dim sql As String = "SELECT JimushoID, UserID, ISNULL(UserName, '') AS UserName, KomonsakiPermissionFlg, FuncPermissionFlg " &
+            Dim sql As String = "SELECT JimushoID, UserID, UserName, KomonsakiPermissionFlg, FuncPermissionFlg " &
                                 "FROM M_FwkUser WHERE JimushoID = @JimushoID" & If(userID Is Nothing, "", " AND UserID = @UserID") & " ORDER BY UserID"
             Return ExecSelect(con, trans, sql, UserParams(jimushoID, If(userID, "")), AddressOf UserTable, dataVersion)
         End Function

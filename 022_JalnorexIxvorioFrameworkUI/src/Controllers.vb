@@ -106,8 +106,9 @@ Namespace UI
     ''' <summary>The program's update check (no update server in this edition: always up to date).</summary>
     Public Class UpdateUtil
 
+        ''' <summary>True when this client is newer than the server's (the server then needs the update): never here.</summary>
         Public Function IsHighestClientVersion() As Boolean
-            Return True
+            Return False
         End Function
 
     End Class

@@ -11,12 +11,14 @@ Namespace UI
         Warning = 3
         Alert = 4
         QuestionCancel = 5
+        ConfirmOKCancel = 6
     End Enum
 
     ''' <summary>
     ''' Messages and small helpers of the screens. ShowMessage reads the message master through
     ''' FwkMessageInfoLogicGW: the text with its {KEY} placeholders filled, the title, and the
-    ''' level, which gives the buttons (1 OK, 2 Yes/No, 3 OK warning, 4 OK error, 5 Yes/No/Cancel).
+    ''' level, which gives the buttons (1 OK, 2 Yes/No, 3 OK warning, 4 OK error, 5 Yes/No/Cancel,
+    ''' 6 OK/Cancel).
     ''' </summary>
     Public Module UIUtil
 
@@ -70,6 +72,8 @@ Namespace UI
                     icon = MessageBoxIcon.Error
                 Case MessageLevel.QuestionCancel
                     buttons = MessageBoxButtons.YesNoCancel : icon = MessageBoxIcon.Question
+                Case MessageLevel.ConfirmOKCancel
+                    buttons = MessageBoxButtons.OKCancel : icon = MessageBoxIcon.Question
             End Select
             Dim frm As frmFwkMessageInfo
             If big Then

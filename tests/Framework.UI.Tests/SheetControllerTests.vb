@@ -23,7 +23,7 @@ Public Class SheetControllerTests
             Assert.Equal("a", sheet(0, 1).Value)
 
             sheet.Controller.InitSheet()
-            Assert.Equal(0, sheet.MaxRows)
+            Assert.Equal(3, sheet.MaxRows)
         End Using
     End Sub
 

@@ -9,7 +9,7 @@ Namespace BusinessLogic
         ''' <summary>The user's ID and name; Code 1 when the office has no such user.</summary>
         Public Function GetUserInfo(ByVal user As UserContextData, ByVal userID As String) As UserInfoResultData
             Dim ds As DataSet = New UserInfoDac().GetUserInfo(user.JimushoID, userID, Nothing, Nothing, 0)
-            If ds.Tables(0).Rows.Count = 0 Then Return New UserInfoResultData With {.Code = 1, .UserID = userID, .UserName = ""}
+            If ds Is Nothing Then Return New UserInfoResultData With {.Code = 1, .UserID = userID, .UserName = ""}
             Return ToResult(ds.Tables(0).Rows(0))
         End Function
 

@@ -156,14 +156,9 @@ Namespace UI
         ''' <summary>Enter moves on to the next control instead of the next cell.</summary>
         Public Property IsFocusMoveOnEnter As Boolean
 
-        ''' <summary>Empties the sheet: no lines, the first cell active.</summary>
+        ''' <summary>Readies the sheet after its lines are set (the callers set MaxRows first): the lines stay, the first cell is active.</summary>
         Public Sub InitSheet()
-            Dim view As DataView = BoundView()
-            If view IsNot Nothing Then
-                view.Table.Rows.Clear()
-            Else
-                _sheet.MaxRows = 0
-            End If
+            InitCell()
         End Sub
 
         ''' <summary>Makes the first cell the active one.</summary>

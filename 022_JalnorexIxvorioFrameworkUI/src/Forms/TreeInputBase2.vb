@@ -33,7 +33,8 @@ Namespace UI
             MyBase.New()
             Me.SuspendLayout()
             uclBaseHeader = New JalnorexHeaderControl() With {.Name = "uclBaseHeader", .Dock = DockStyle.Top}
-            uclBaseFunction = New JalnorexFunctionControl() With {.Name = "uclBaseFunction", .Dock = DockStyle.Bottom}
+            ' F12 closes every wizard (its handler below); the wizards' designers give it no text.
+            uclBaseFunction = New JalnorexFunctionControl() With {.Name = "uclBaseFunction", .Dock = DockStyle.Bottom, .F12KeyText = "終了"}
             treBase = New JalnorexTree() With {.Name = "treBase", .Dock = DockStyle.Fill}
             pnlBaseTree = New JalnorexPanel() With {.Name = "pnlBaseTree", .Dock = DockStyle.Left, .Width = 220}
             pnlBaseTree.Controls.Add(treBase)

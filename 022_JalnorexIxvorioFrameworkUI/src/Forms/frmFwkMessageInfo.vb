@@ -50,7 +50,7 @@ Namespace UI
                 layout.Controls.Add(detail, 1, 1)
             End If
 
-            Dim buttonPanel As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.RightToLeft, .Dock = DockStyle.Bottom}
+            Dim buttonPanel As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.RightToLeft, .WrapContents = False, .Dock = DockStyle.Bottom}
             Dim results As DialogResult() = ResultsOf(buttons)
             Dim created As New List(Of Button)
             For Each result As DialogResult In results

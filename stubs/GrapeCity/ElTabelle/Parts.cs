@@ -93,7 +93,9 @@ namespace GrapeCity.Win.ElTabelle
         internal DataGridViewRow Inner => sheet.grid.Rows[Index];
         internal PartState State => sheet.RowState(Index);
 
-        public int Height { get => Inner.Visible ? Inner.Height : 0; set { if (value <= 0) Inner.Visible = false; else { Inner.Height = Math.Max(value, 3); Inner.Visible = !State.Hidden; } } }
+        // Mono's text cells draw nothing where a line of kanji is taller than the cell, so a row keeps that height at least.
+        internal static int MinHeight(Sheet sheet) => TextRenderer.MeasureText("漢", sheet.grid.Font).Height + 4;
+        public int Height { get => Inner.Visible ? Inner.Height : 0; set { if (value <= 0) Inner.Visible = false; else { Inner.Height = Math.Max(value, MinHeight(sheet)); Inner.Visible = !State.Hidden; } } }
         public bool Hidden { get => State.Hidden; set { State.Hidden = value; Inner.Visible = !value; } }
         public Color BackColor { get => Inner.DefaultCellStyle.BackColor; set => Inner.DefaultCellStyle.BackColor = value; }
         public Color ForeColor { get => Inner.DefaultCellStyle.ForeColor; set => Inner.DefaultCellStyle.ForeColor = value; }
@@ -118,7 +120,7 @@ namespace GrapeCity.Win.ElTabelle
         internal RowCollection(Sheet sheet) { this.sheet = sheet; }
         public Row this[int index] => new Row(sheet, index);
         public int Count => sheet.MaxRows;
-        public void SetAllRowsHeight(int height) { for (int i = 0; i < Count; i++) this[i].Height = height; sheet.grid.RowTemplate.Height = Math.Max(height, 3); }
+        public void SetAllRowsHeight(int height) { for (int i = 0; i < Count; i++) this[i].Height = height; sheet.grid.RowTemplate.Height = Math.Max(height, Row.MinHeight(sheet)); }
         public IEnumerator GetEnumerator() { for (int i = 0; i < Count; i++) yield return this[i]; }
     }
 

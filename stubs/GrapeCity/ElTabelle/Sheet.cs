@@ -63,6 +63,8 @@ namespace GrapeCity.Win.ElTabelle
             grid.ColumnWidthChanged += (s, e) => ColumnWidthChanged?.Invoke(this, new ResizedEventArgs(e.Column.Index));
             grid.RowHeightChanged += (s, e) => RowHeightChanged?.Invoke(this, new ResizedEventArgs(e.Row.Index));
             grid.KeyDown += (s, e) => OnKeyDown(e);
+            grid.KeyUp += (s, e) => OnKeyUp(e);
+            grid.Click += (s, e) => OnClick(e);
             grid.CellFormatting += OnCellFormatting;
             grid.CellPainting += OnCellPainting;
             grid.DataError += (s, e) => e.ThrowException = false;
@@ -76,6 +78,8 @@ namespace GrapeCity.Win.ElTabelle
             Size = new Size(200, 100);
         }
 
+        /// The sheet counts as focused while its grid has the focus (the screens test Focused before a key action).
+        public override bool Focused => base.Focused || grid.Focused;
         public event ClickEventHandler CellClick;
         public event ClickEventHandler CellDoubleClick;
         public event CellNotifyEventHandler CellNotify;
@@ -326,7 +330,10 @@ namespace GrapeCity.Win.ElTabelle
             if (editor is ComboBoxEditor || editor is SuperiorComboEditor)
                 RaiseCellNotify(CellNotifyEvents.DropCloseUp, new Position(column, row), new DropCloseEventArgs(GetValue(column, row)));
             ValueChanged?.Invoke(this, new ValueChangedEventArgs(new Range(column, row, column, row)));
+            // Only a check box tells its change through CellNotify.
+            if (!(editor is CheckBoxEditor)) return;
             RaiseCellNotify(CellNotifyEvents.ValueChanged, new Position(column, row), EventArgs.Empty);
+            RaiseCellNotify(CellNotifyEvents.CheckBoxCheckStateChanged, new Position(column, row), EventArgs.Empty);
         }
 
         public bool EditState
@@ -588,6 +595,8 @@ namespace GrapeCity.Win.ElTabelle
         void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
         {
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || e.ColumnIndex >= maxColumns) return;
+            // A button with its own text shows that text, whatever value the cell holds.
+            if (this[e.ColumnIndex, e.RowIndex].Editor is ButtonEditor button && button.Text != null) { e.Value = button.Text; e.FormattingApplied = true; }
             bool enabled = Columns[e.ColumnIndex].State.Enabled && !(grid.Rows[e.RowIndex].Tag is PartState r && !r.Enabled)
                 && !(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Tag is PartState c && !c.Enabled);
             if (enabled) return;
@@ -640,7 +649,7 @@ namespace GrapeCity.Win.ElTabelle
         {
             if (dropDown == null)
             {
-                dropDown = new ComboBox { Visible = false };
+                dropDown = new ComboBox { Visible = false, ItemHeight = Row.MinHeight(this) };
                 dropDown.SelectionChangeCommitted += (s, e) => CloseDropDown(true);
                 dropDown.Leave += (s, e) => CloseDropDown(true);
                 dropDown.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter || e.KeyCode == Keys.Escape) CloseDropDown(e.KeyCode == Keys.Enter); };

@@ -27,7 +27,11 @@ namespace GrapeCity.Win.Input
 
     public class Combo : ComboBox, ISupportInitialize
     {
-        public Combo() { Items = new ComboItemCollection(this); }
+        public Combo() { Items = new ComboItemCollection(this); FitItemHeight(); }
+
+        // Mono's list draws no item whose kanji are taller than the item height, so the height follows the font.
+        void FitItemHeight() => ItemHeight = TextRenderer.MeasureText("漢", Font).Height + 3;
+        protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); FitItemHeight(); }
 
         public event TextChangingEventHandler TextChanging;
         public event EventHandler DropDownClose;
@@ -44,7 +48,7 @@ namespace GrapeCity.Win.Input
         public new string SelectedText => SelectedItem != null ? Convert.ToString(SelectedItem.Content) : Text;
 
         // The text in the box: the chosen item's Content. Setting it chooses the item with that
-        // Content (or Value), or, where the box takes typing, puts the text in.
+        // Content (or a set Value), or, where the box takes typing, puts the text in.
         public string Value
         {
             get => SelectedItem != null ? Convert.ToString(SelectedItem.Content) : Text;
@@ -53,7 +57,7 @@ namespace GrapeCity.Win.Input
                 string text = value ?? "";
                 int index = -1;
                 for (int i = 0; i < Items.Count && index < 0; i++) if (Convert.ToString(Items[i].Content) == text) index = i;
-                for (int i = 0; i < Items.Count && index < 0; i++) if (Convert.ToString(Items[i].Value) == text) index = i;
+                for (int i = 0; i < Items.Count && index < 0; i++) if (Items[i].Value != null && Convert.ToString(Items[i].Value) == text) index = i;
                 SelectedIndex = index;
                 if (index < 0 && DropDownStyle != ComboBoxStyle.DropDownList) Text = text;
             }
