@@ -794,6 +794,9 @@ GO
 INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, SubSystemName, SortNumber, ToKigen, TrialFlg, LicenseCount) VALUES ('Jalnorex00', 'Cmm', N'共通', 1, NULL, 0, 0);
 INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Fwk', 1, '1.0.0', '1.0.0');
 INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Cmm', 1, '1.0.0', '1.0.0');
+-- The version screen lists the framework's and the common system's assemblies (CmmSystemVersionInfoLogic).
+INSERT INTO M_CmmCommonVersionCheckList (JimushoID, SubSystemID, TargetAssemblyFileName, TargetAssemblyDisplayName, SortNumber) VALUES ('Jalnorex00', 'Fwk', 'Framework.UI.dll', N'基本システム', 1);
+INSERT INTO M_CmmCommonVersionCheckList (JimushoID, SubSystemID, TargetAssemblyFileName, TargetAssemblyDisplayName, SortNumber) VALUES ('Jalnorex00', 'Cmm', 'Common.UI.dll', N'共通システム', 2);
 GO
 -- ePAP journal layout (ShiwakeKbn 1) of the conversion: column types follow PckaikeiShiwakeDefBase.GetColumnType
 -- (3 date; 5, 15, 20, 30, 35 number); InputType 1 marks the columns a journal row needs.

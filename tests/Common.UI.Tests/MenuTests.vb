@@ -1,0 +1,127 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Jalnorex.Ixvorio.Framework.Data
+Imports Jalnorex.Ixvorio.Framework.DataAccess
+Imports Jalnorex.Ixvorio.Framework.UI
+Imports Xunit
+
+''' <summary>
+''' Client selection and a client menu on the display, joined as the top menu joins them (office
+''' TestH21): the filters of frmCmmKomonsakiSelect and the client its F10 writes to the opener's
+''' context; frmCmmHojinMenu saving its completion flags on close.
+''' </summary>
+Public Class MenuTests
+
+    Private Const Office As String = "TestH21"
+
+    Public Sub New()
+        Exec("DELETE FROM M_CmmKomonsakiShoriKbn WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_FwkSystemControl WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmJimushoInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_FwkUser WHERE JimushoID = @p0", Office)
+        Exec("INSERT INTO M_FwkUser (JimushoID, UserID, UserName, AdminiPermission, KomonsakiUserKbn, KomonsakiPermissionFlg, FuncPermissionFlg) VALUES (@p0, 'admin', N'管理者', 1, 0, 1, 1)", Office)
+        Exec("INSERT INTO M_CmmJimushoInfo (JimushoID, KanryoHyojiKbn) VALUES (@p0, 1)", Office)
+        Exec("INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, LicenseCount) VALUES (@p0, 'Zai', 0)", Office)
+        Client(2101, "29101", "しけんほうじん", 3, 0)
+        Client(2102, "29102", "ほうじんきゅう", 12, 0)
+        Client(2103, "29103", "しけんこじん", 12, 1)
+        AccessController.Instance.Initialize(Ctx())
+    End Sub
+
+    <Fact>
+    Public Sub TheFiltersNarrowTheListAndF10WritesTheChosenClient()
+        ' The selection's owner is the shown top menu.
+        Dim opener As New FormBase With {.UserContext = Ctx()}
+        opener.Show()
+        Dim seen As New List(Of Integer)
+        Dim frm As New frmCmmKomonsakiSelect(opener) With {.BusinessKbn = "H", .MultiSelect = False, .NendoEnabled = True}
+        AddHandler frm.Shown, Sub()
+                                  ' Any failure leaves the dialog with Cancel, so the test ends.
+                                  frm.DialogResult = DialogResult.Cancel
+                                  Dim sheet = DirectCast(Find(frm, "Sheet1"), GrapeCity.Win.ElTabelle.Sheet)
+                                  DirectCast(Find(frm, "optKessan03"), RadioButton).Checked = True
+                                  seen.Add(sheet.MaxRows)
+                                  DirectCast(Find(frm, "optKessan12"), RadioButton).Checked = True
+                                  seen.Add(CInt(sheet(0, 0).Value))
+                                  DirectCast(Find(frm, "optKessan00"), RadioButton).Checked = True
+                                  DirectCast(Find(frm, "optAkasatana03"), RadioButton).Checked = True
+                                  seen.Add(sheet.MaxRows)
+                                  sheet.ActivePosition = New GrapeCity.Win.ElTabelle.Position(1, 0)
+                                  Handler(frm, "JalnorexFunctionControl1_F10KeyDown")
+                              End Sub
+        Try
+            Assert.Equal(DialogResult.OK, FormController.Instance.ShowDialog(frm, opener, Nothing))
+        Finally
+            frm.Dispose()
+            opener.Close()
+        End Try
+        Assert.Equal({1, 2102, 1}, seen.ToArray())
+        Assert.Equal(2101, opener.UserContext.Komonsaki.NaibuID)
+        Assert.Equal("29101", opener.UserContext.Komonsaki.KomonsakiID)
+        Assert.Equal(New Date(2025, 3, 31), opener.UserContext.Komonsaki.ToJigyoNendo)
+    End Sub
+
+    <Fact>
+    Public Sub TheHojinMenuSavesItsCompletionFlagsOnClose()
+        Dim c As UserContextData = Ctx()
+        c.Komonsaki.NaibuID = 2101
+        c.Komonsaki.KomonsakiID = "29101"
+        Using opener As New FormBase With {.UserContext = c}
+            FormController.Instance.Open("frmCmmHojinMenu", opener, Nothing)
+        End Using
+        Dim menu As Form = FormController.Instance.OpenForms.OfType(Of frmCmmHojinMenu)().Single()
+        Dim chk = DirectCast(Find(menu, "chkZai"), CheckBox)
+        ' The data holds no licence: the finance button and its check box are refused. The test
+        ' ticks the box as in a licensed office, and closing saves it.
+        Assert.True(chk.Visible)
+        Assert.False(chk.Enabled)
+        chk.Enabled = True
+        chk.Checked = True
+        menu.Close()
+        Assert.True(CBool(Scalar("SELECT ShorijokyoKbn FROM M_CmmKomonsakiShoriKbn WHERE JimushoID = @p0 AND NaibuID = 2101 AND SubSystemID = 'Zai'", Office)))
+    End Sub
+
+    Private Shared Function Find(ByVal frm As Form, ByVal name As String) As Control
+        Return frm.Controls.Find(name, True).Single()
+    End Function
+
+    Private Shared Sub Handler(ByVal frm As Form, ByVal name As String)
+        frm.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+    End Sub
+
+    Private Shared Function Ctx() As UserContextData
+        Dim c As New UserContextData With {.JimushoID = Office, .SubSystemID = "Cmm"}
+        c.User.UserID = "admin"
+        Return c
+    End Function
+
+    ''' <summary>
+    ''' A client-year ending in month <paramref name="shimebi"/>, with a finance row. Its code is
+    ''' unique in the database: the list's latest year is looked up by code alone.
+    ''' </summary>
+    Private Shared Sub Client(ByVal naibuID As Integer, ByVal id As String, ByVal key As String, ByVal shimebi As Integer, ByVal kojin As Integer)
+        Dim fromDate As Date = If(shimebi = 3, New Date(2024, 4, 1), New Date(2024, 1, 1))
+        Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, Kensakukey, HojinKojinKbn, FukusuJigyoKbn, ParentKbn, FromJigyoNendo, ToJigyoNendo, ShimebiMonth, ShimebiDay) " &
+             "VALUES (@p0, @p1, @p2, @p3, @p3, @p4, 0, 1, @p5, @p6, @p7, 31)", Office, naibuID, id, key, kojin, fromDate, fromDate.AddYears(1).AddDays(-1), shimebi)
+        Exec("INSERT INTO M_CmmKomonsakiShoriKbn (JimushoID, NaibuID, SubSystemID, SubSystemUseFlg, FromJigyoNendo, ToJigyoNendo, DataVersion, ShorijokyoKbn) " &
+             "VALUES (@p0, @p1, 'Zai', 1, @p2, @p3, 1, 0)", Office, naibuID, fromDate, fromDate.AddYears(1).AddDays(-1))
+    End Sub
+
+    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values As Object()) As Object
+        Using con As SqlConnection = Connection.Create("Pap05DB")
+            con.Open()
+            Using cmd As New SqlCommand(sql, con)
+                For i As Integer = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Private Shared Sub Exec(ByVal sql As String, ByVal ParamArray values As Object())
+        Scalar(sql, values)
+    End Sub
+
+End Class
