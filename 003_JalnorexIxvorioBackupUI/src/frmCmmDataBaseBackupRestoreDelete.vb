@@ -214,6 +214,7 @@ Public Class frmCmmDataBaseBackupRestoreDelete
         'フォームを隠す
         Me.Visible = False
         Me.Opacity = 0
+        Me.DialogResult = DialogResult.Cancel ' .NET ends a modal dialog hidden in Load; Mono needs the result set
 
     End Sub
 

@@ -118,6 +118,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 PackageGW.DeletePackageAll(UserContext, old);
             }
             def.DataSource = Rows(ds, PackageDefDtl, filter);
+            // InsertPackageDtl reads the column number from the table's last column.
+            def.DataSource.Columns["TorikomiFileColumnNumber"].SetOrdinal(def.DataSource.Columns.Count - 1);
             PackageGW.InsertPackageAll(UserContext, def);
 
             PckaikeiShiwakeDefCollection shiwake = ShiwakeGW.BuildTemplateShiwakeDataCollection(UserContext, packageID,

@@ -45,7 +45,7 @@ Namespace Report.Engine
             Next
             OutputFile = Path.Combine(Path.GetTempPath(), infos(0).ClassName & "_" & Date.Now.ToString("yyyyMMddHHmmss") & ".xls")
             engine.Save(OutputFile)
-            If print = PrintSyurui.Preview Then
+            If print = PrintSyurui.Preview OrElse output = OutputSyurui.Preview Then
                 Try
                     Process.Start(OutputFile)
                 Catch ex As ComponentModel.Win32Exception

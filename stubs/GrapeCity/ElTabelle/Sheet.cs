@@ -166,13 +166,27 @@ namespace GrapeCity.Win.ElTabelle
             return state;
         }
 
-        internal object GetValue(int column, int row) => grid.Rows[row].Cells[column].Value;
+        // A check box cell keeps a bool for the grid to draw, but gives 1 or 0 (CheckState's number):
+        // the screens cast it to CheckState, compare its text with "1" and take it with CBool/CInt.
+        internal object GetValue(int column, int row)
+        {
+            DataGridViewCell cell = grid.Rows[row].Cells[column];
+            return cell is DataGridViewCheckBoxCell && cell.Value is bool b ? (object)(b ? 1 : 0) : cell.Value;
+        }
+
+        // True, CheckState.Checked, 1 and "1" tick a check box cell.
+        static object CheckValue(DataGridViewCell cell, object value)
+        {
+            if (!(cell is DataGridViewCheckBoxCell) || value == null || value == DBNull.Value || value is bool) return value;
+            if (value is string s) return s == "1" || (bool.TryParse(s, out bool b) && b);
+            return Convert.ToInt32(value) != 0;
+        }
 
         // Sets a cell; a bound cell writes through to its DataRow.
         internal void SetValue(int column, int row, object value, bool writeThrough)
         {
             suppress++;
-            try { grid.Rows[row].Cells[column].Value = value; }
+            try { DataGridViewCell cell = grid.Rows[row].Cells[column]; cell.Value = CheckValue(cell, value); }
             finally { suppress--; }
             if (writeThrough) WriteThrough(column, row);
         }
@@ -597,6 +611,7 @@ namespace GrapeCity.Win.ElTabelle
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || e.ColumnIndex >= maxColumns) return;
             // A button with its own text shows that text, whatever value the cell holds.
             if (this[e.ColumnIndex, e.RowIndex].Editor is ButtonEditor button && button.Text != null) { e.Value = button.Text; e.FormattingApplied = true; }
+            else if (IsItemIndex(e.ColumnIndex, e.RowIndex, out SuperiorComboEditor combo)) { e.Value = Convert.ToString(combo.Items[(int)GetValue(e.ColumnIndex, e.RowIndex)]); e.FormattingApplied = true; }
             bool enabled = Columns[e.ColumnIndex].State.Enabled && !(grid.Rows[e.RowIndex].Tag is PartState r && !r.Enabled)
                 && !(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Tag is PartState c && !c.Enabled);
             if (enabled) return;
@@ -625,7 +640,7 @@ namespace GrapeCity.Win.ElTabelle
                 int count = r.Cells.Count;
                 r.Cells[column] = cell;
                 if (r.Cells.Count > count) r.Cells.RemoveAt(column + 1);   // Mono's setter inserts
-                cell.Value = old.Value;
+                cell.Value = CheckValue(cell, old.Value);
             }
             finally { suppress--; }
         }
@@ -660,7 +675,7 @@ namespace GrapeCity.Win.ElTabelle
             foreach (object item in items) if (!(item is Editors.ComboItem ci) || ci.Visible) dropDown.Items.Add(Convert.ToString(item));
             dropDown.DropDownStyle = editable ? ComboBoxStyle.DropDown : ComboBoxStyle.DropDownList;
             dropDown.Bounds = grid.GetCellDisplayRectangle(column, row, true);
-            dropDown.Text = Convert.ToString(GetValue(column, row));
+            dropDown.Text = IsItemIndex(column, row, out SuperiorComboEditor combo) ? Convert.ToString(combo.Items[(int)GetValue(column, row)]) : Convert.ToString(GetValue(column, row));
             dropDown.SelectedIndex = dropDown.Items.IndexOf(dropDown.Text);
             dropDown.Visible = true;
             dropDown.Focus();
@@ -675,12 +690,22 @@ namespace GrapeCity.Win.ElTabelle
             dropDown.Visible = false;
             LeaveEdit?.Invoke(this, new LeaveEditEventArgs(p, MoveStatus.PositionChanged, false));
             string text = dropDown.Text;
-            if (commit && text != Convert.ToString(GetValue(p.Column, p.Row)))
+            object value = text;
+            if (IsItemIndex(p.Column, p.Row, out SuperiorComboEditor combo))
+                for (int i = 0; i < combo.Items.Count; i++) if (Convert.ToString(combo.Items[i]) == text) value = i;
+            if (commit && !Equals(value, GetValue(p.Column, p.Row)) && text != Convert.ToString(GetValue(p.Column, p.Row)))
             {
-                SetValue(p.Column, p.Row, text, false);
+                SetValue(p.Column, p.Row, value, false);
                 ChangedByUser(p.Column, p.Row);
             }
             grid.Focus();
+        }
+
+        // A superior combo cell whose value is a whole number holds the index of its chosen item.
+        bool IsItemIndex(int column, int row, out SuperiorComboEditor combo)
+        {
+            combo = this[column, row].Editor as SuperiorComboEditor;
+            return combo != null && GetValue(column, row) is int i && i >= 0 && i < combo.Items.Count;
         }
 
         internal void RefreshCell(int column, int row) => grid.InvalidateCell(column, row);
