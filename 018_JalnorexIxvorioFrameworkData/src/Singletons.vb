@@ -16,21 +16,14 @@ Namespace Data
             Get
                 If s_Instance Is Nothing Then
                     s_Instance = New DwldServiceData()
-                    Dim ds As DataSet = DwldFile.Load("DwldService.xml")
-                    If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
-                        s_Instance.InfoOnlyMidokuFlg = CBool(ds.Tables(0).Rows(0)("InfoOnlyMidokuFlg"))
-                    End If
+                    s_Instance.InfoOnlyMidokuFlg = DwldFile.LoadFlag("DwldService", "InfoOnlyMidokuFlg", s_Instance.InfoOnlyMidokuFlg)
                 End If
                 Return s_Instance
             End Get
         End Property
 
         Public Sub Save()
-            Dim ds As New DataSet("DwldService")
-            Dim table As DataTable = ds.Tables.Add("DwldService")
-            table.Columns.Add("InfoOnlyMidokuFlg", GetType(Boolean))
-            table.Rows.Add(InfoOnlyMidokuFlg)
-            DwldFile.Save(ds, "DwldService.xml")
+            DwldFile.SaveFlag("DwldService", "InfoOnlyMidokuFlg", InfoOnlyMidokuFlg)
         End Sub
     End Class
 
@@ -45,21 +38,14 @@ Namespace Data
             Get
                 If s_Instance Is Nothing Then
                     s_Instance = New CloudDwldServiceData()
-                    Dim ds As DataSet = DwldFile.Load("CloudDwldService.xml")
-                    If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
-                        s_Instance.UseNoticeFlg = CBool(ds.Tables(0).Rows(0)("UseNoticeFlg"))
-                    End If
+                    s_Instance.UseNoticeFlg = DwldFile.LoadFlag("CloudDwldService", "UseNoticeFlg", s_Instance.UseNoticeFlg)
                 End If
                 Return s_Instance
             End Get
         End Property
 
         Public Sub Save()
-            Dim ds As New DataSet("CloudDwldService")
-            Dim table As DataTable = ds.Tables.Add("CloudDwldService")
-            table.Columns.Add("UseNoticeFlg", GetType(Boolean))
-            table.Rows.Add(UseNoticeFlg)
-            DwldFile.Save(ds, "CloudDwldService.xml")
+            DwldFile.SaveFlag("CloudDwldService", "UseNoticeFlg", UseNoticeFlg)
         End Sub
     End Class
 
@@ -124,6 +110,21 @@ Namespace Data
             End If
             Return ds
         End Function
+
+        ''' <summary>The one flag of name.xml (column column of its first row); defaultValue when it has none.</summary>
+        Friend Function LoadFlag(ByVal name As String, ByVal column As String, ByVal defaultValue As Boolean) As Boolean
+            Dim ds As DataSet = Load(name & ".xml")
+            If ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then Return defaultValue
+            Return CBool(ds.Tables(0).Rows(0)(column))
+        End Function
+
+        ''' <summary>Writes value as the one flag of name.xml (DataSet and table named name, column column).</summary>
+        Friend Sub SaveFlag(ByVal name As String, ByVal column As String, ByVal value As Boolean)
+            Dim ds As New DataSet(name)
+            ds.Tables.Add(name).Columns.Add(column, GetType(Boolean))
+            ds.Tables(0).Rows.Add(value)
+            Save(ds, name & ".xml")
+        End Sub
 
         Friend Sub Save(ByVal ds As DataSet, ByVal name As String)
             Directory.CreateDirectory(Path.GetDirectoryName(FilePath(name)))
