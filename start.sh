@@ -15,6 +15,8 @@ cp 015_JalnorexIxvorioPckaikeiUI/Application2/Zai/*.xls "$EPAP_DIR/Application2/
 bash stubs/SqlServer/start.sh || exit 1
 bash stubs/WebServices/start.sh || exit 1
 bash stubs/Programs/install.sh "$EPAP_DIR" "$bin"
+# The program folder as [ePAPFolder]System\, where the backup screens start DBRestore.exe and AutoBackupData.exe.
+ln -sfn "${bin%/}" "${EPAP_DIR%/}/System"
 cc -shared -fPIC -o "${bin}libwin32standin.so" stubs/Win32/win32standin.c || exit 1
 
 # Placeholders of the settings.

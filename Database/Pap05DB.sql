@@ -260,7 +260,7 @@ GO
 CREATE TABLE M_CmmKomonsakiShoriKbn (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, SubSystemID varchar(3) NOT NULL,
   SubSystemUseFlg bit NOT NULL DEFAULT 0, FromJigyoNendo datetime NULL, ToJigyoNendo datetime NULL,
-  DataVersion int NULL, ShorijokyoKbn bit NOT NULL DEFAULT 0, ConvertKbn bit NOT NULL DEFAULT 0,
+  DataVersion int NULL, ShorijokyoKbn bit NULL DEFAULT 0, ConvertKbn bit NOT NULL DEFAULT 0,
   RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, SubSystemID))
 GO
@@ -902,6 +902,23 @@ INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Opt
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiCsvStructure', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiHenkan', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiHenkanDtl', 'Cmm', 2, 0, '0');
+-- and the per-client finance tables, which a client's backup takes when it uses the finance system (Zai).
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiBasicInfo', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKanjoKamoku', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiHojoKamoku', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKazeiKbn', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKazeiKbnSettei', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKakuninMark', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiShiwakeDenpyo', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiZandaka', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiHistory', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiHistoryMaster', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiShiwakeKakuteiTsuki', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiFusen', 'Zai', 2, 0, '0');
+-- Office tables (Option3 1) that a client backup takes along as the common data (BAKCMMDT).
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmJimushoInfo', 'Cmm', 1, 0, '1');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmZeirishiInfo', 'Cmm', 1, 0, '1');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiSystemInfo', 'Zai', 1, 0, '1');
 GO
 -- Message master rows: one per message ID the code shows.
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('ALL_CONFIRM_001', 2, N'確認', N'{SYORINAME}を一括で実行します。よろしいですか？');
@@ -919,9 +936,9 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Confirm_AutoIDPwd', 2, N'確認', N'IDとパスワードを自動で入力します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DBB_CONFIRM_001', 6, N'確認', N'ログイン中のユーザーがいます。処理を続けますか？{vbCrLf}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DLP_ERR_001', 4, N'エラー', N'この処理は実行できません。設定を確認してください。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_004', 2, N'確認', N'データベースのバックアップデータを一括バックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU}');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_005', 2, N'確認', N'データベースのバックアップデータを一括復旧します。{vbCrLf}現在のデータは上書きされます。よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_006', 2, N'確認', N'データベースのバックアップデータを一括削除します。{vbCrLf}よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_004', 6, N'確認', N'データベースのバックアップデータを一括バックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU}');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_005', 6, N'確認', N'データベースのバックアップデータを一括復旧します。{vbCrLf}現在のデータは上書きされます。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_006', 6, N'確認', N'データベースのバックアップデータを一括削除します。{vbCrLf}よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_007', 6, N'確認', N'選択した処理を実行します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_ERR_005', 4, N'エラー', N'対象のバックアップデータがありません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Del_Cancel', 1, N'情報', N'削除を中止しました。');
@@ -962,8 +979,8 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NoIDNoPass', 4, N'エラー', N'IDとパスワードを入力してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NoJimuFolder', 4, N'エラー', N'事務所フォルダが見つかりません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_OldEnvironmentDatabase', 4, N'エラー', N'旧環境のデータベースのため、処理できません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_001', 2, N'確認', N'データベースをバックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_002', 2, N'確認', N'データベースを復旧します。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_001', 6, N'確認', N'データベースをバックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_002', 6, N'確認', N'データベースを復旧します。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Tool_Jufuku', 4, N'エラー', N'処理がすでに起動しています。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Up_Cancel', 1, N'情報', N'アップロードを中止しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_UseMyNumberHokanko', 1, N'情報', N'マイナンバー保管庫を使用してください。');
@@ -979,7 +996,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Bak_Confirm_CmmDataRcp', 2, N'確認', N'次の共通データを取り込みます。よろしいですか？{vbCrLf}{1}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_AllDefaultSize', 2, N'確認', N'すべての画面サイズを初期値に戻します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_KillClient', 2, N'確認', N'接続を強制終了しますか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_KomonsakiRenkeiSettei_Closing', 2, N'確認', N'更新していない連携設定があります。保存せずに閉じますか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_KomonsakiRenkeiSettei_Closing', 2, N'確認', N'更新していない連携設定があります。画面に戻りますか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_MLS_ChangeLink', 2, N'確認', N'{1}と{2}の連携を変更します。よろしいですか？{3}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_NoPermissionUser', 2, N'確認', N'次のユーザーには権限が設定されていません。続けますか？{ID_NAME}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Con_PwdSet001', 2, N'確認', N'パスワードを設定します。よろしいですか？');
@@ -1099,7 +1116,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_OtherUseKomonsaki', 3, N'警告', N'次の顧問先は他のユーザーにも許可されています。{KomonsakiList}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DABS_ERR_001', 4, N'エラー', N'自動バックアップの設定を読み込めません。画面を終了します。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DABS_ERR_002', 4, N'エラー', N'バックアップする曜日を選択してください。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DLH_CONFIRM_001', 2, N'確認', N'選択した履歴を削除します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DLH_CONFIRM_001', 6, N'確認', N'選択した履歴を削除します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DLH_ERR_001', 4, N'エラー', N'履歴が選択されていません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_001', 6, N'確認', N'すべての年度の全顧問先の{SYORINAME}を実行します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DSS_CONFIRM_002', 6, N'確認', N'最新年度の全顧問先の{SYORINAME}を実行します。よろしいですか？');
@@ -1116,9 +1133,9 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Kkt_Con_NoOutputMyNumber', 2, N'確認', N'マイナンバーを出力しません。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Kkt_Err_NumberHenkoCheck', 4, N'エラー', N'マイナンバーの設定が変更されています。再計算してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Koj_Err_PAPWinInstall', 4, N'エラー', N'連携するソフトウェアのキーが作成されていません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLH_CONFIRM_001', 2, N'確認', N'選択した履歴を削除します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLH_CONFIRM_001', 6, N'確認', N'選択した履歴を削除します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLH_ERR_001', 4, N'エラー', N'履歴が選択されていません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLS_CONFIRM_001', 2, N'確認', N'プログラムの{SYORINAME}を実行します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLS_CONFIRM_001', 6, N'確認', N'プログラムの{SYORINAME}を実行します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLS_END_001', 1, N'情報', N'プログラムの{SYORINAME}が終了しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLS_END_002', 1, N'情報', N'プログラムの{SYORINAME}を中止しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('PLS_END_003', 4, N'エラー', N'処理中にエラーが発生しました。');

@@ -155,7 +155,7 @@ Public Class CmmImportExportLogic
                     fz.RestoreDateTimeOnExtract = True
                     ' The zip is recursive with no filters, so every file goes in, and empty
                     ' client folders go in too because of CreateEmptyDirectories.
-                    fz.CreateZip(zipFilePath, tempLocal, True, Nothing, Nothing)
+                    fz.CreateZip(zipFilePath, tempLocal, True, CStr(Nothing), CStr(Nothing))
 
                     ' Only the first returned file entry is used. Its FullName is the base folder
                     ' for every file imported from the cloud below.
@@ -589,7 +589,7 @@ Public Class CmmImportExportLogic
                         Dim fz As New FastZip
                         fz.CreateEmptyDirectories = True
                         fz.RestoreDateTimeOnExtract = True
-                        fz.CreateZip(zipFilePath, strCloudPath, True, Nothing, Nothing)
+                        fz.CreateZip(zipFilePath, strCloudPath, True, CStr(Nothing), CStr(Nothing))
 
                         Dim responseInfo As New Jalnorex.EpapCloud.EpapWebapi.Model.FileListModel
 

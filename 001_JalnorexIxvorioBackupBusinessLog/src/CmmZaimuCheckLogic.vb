@@ -430,7 +430,7 @@ Public Class CmmZaimuCheckLogic
                     VFastZip.RestoreDateTimeOnExtract = True
                     ' Zips all of VCloudDir recursively, keeping empty folders. VZipPath lies in
                     ' the parent Work folder, so the zip never includes itself.
-                    VFastZip.CreateZip(VZipPath, VCloudDir, True, Nothing, Nothing)
+                    VFastZip.CreateZip(VZipPath, VCloudDir, True, CStr(Nothing), CStr(Nothing))
 
                     ' ZIPファイルクラウドアップロード
                     Dim VFileInfo As New FileListModel

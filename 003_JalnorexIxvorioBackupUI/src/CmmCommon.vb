@@ -83,11 +83,14 @@ Public Class CmmCommon
         Return If(yearOnly, era & suffix, era & "." & d.ToString("MM.dd"))
     End Function
 
-    ''' <summary>A date in western notation: "yyyy/MM/dd", or with yearOnly the year and suffix ("2024年度").</summary>
+    ''' <summary>
+    ''' A date in western notation, "yyyy/MM/dd": the history rows and the client info files of a
+    ''' client backup read it back as a date (CDate). kbn, yearOnly and suffix are taken as the callers give them.
+    ''' </summary>
     Public Shared Function ChgFormatSeireki(ByVal value As Object, Optional ByVal kbn As Integer = 0, Optional ByVal yearOnly As Boolean = False, Optional ByVal suffix As String = "") As String
         Dim d As Date = NullReplaceDate(value)
         If d = Date.MinValue Then Return ""
-        Return If(yearOnly, d.Year.ToString() & suffix, d.ToString("yyyy/MM/dd"))
+        Return d.ToString("yyyy/MM/dd")
     End Function
 
     ''' <summary>0 a western date, 1 an era date, -1 neither.</summary>
@@ -269,6 +272,9 @@ Public Class CmmCommon
             security.AddAccessRule(New FileSystemAccessRule(New System.Security.Principal.SecurityIdentifier(System.Security.Principal.WellKnownSidType.WorldSid, Nothing),
                 FileSystemRights.FullControl, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow))
             Directory.SetAccessControl(folder, security)
+            Return True
+        Catch ex As PlatformNotSupportedException
+            ' Mono keeps no access lists: the folder is made, open as its file mode allows.
             Return True
         Catch ex As Exception
             Logger.Instance.WriteLine(LogLevel.Warn, "Folder access of {0}: {1}", folder, ex.Message)

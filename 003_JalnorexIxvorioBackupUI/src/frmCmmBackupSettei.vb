@@ -36,7 +36,7 @@ Partial Public Class frmCmmBackupSettei
         Public szTypeName As String
     End Structure
     Private Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" ( _
-            ByRef pszPath As String, _
+            ByVal pszPath As String, _
             ByVal dwFileAttributes As Integer, _
             ByRef psfi As SHFILEINFO, _
             ByVal cbFileInfo As Integer, _
@@ -549,7 +549,7 @@ Partial Public Class frmCmmBackupSettei
             ReturnValue = SHGetFileInfo(DriveOfTarget, 0, SHFI, System.Runtime.InteropServices.Marshal.SizeOf(SHFI), SHGFI_DISPLAYNAME)
 
             '追加したドライブ（Ｆ：\）が過去登録したデータ（Ｆ：）と同じだったらコンボボックスも選択状態にする
-            cboDeviceSelect.Items.Add(SourceTypeName & "　(" & DriveOfTarget.Substring(0, 2) & ")")
+            cboDeviceSelect.Items.Add(SourceTypeName & "　(" & Mid(DriveOfTarget, 1, 2) & ")")
             ' Items(nCount) matches the item just added only while the list starts empty, which
             ' holds because SetDevice is only called from Load.
             cboDeviceSelect.Items(nCount).Value = DriveOfTarget

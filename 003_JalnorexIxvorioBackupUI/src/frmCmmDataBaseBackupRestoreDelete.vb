@@ -548,7 +548,7 @@ End_Process:
                     End If
 
                     '一括バックアップデータがZIP圧縮のため 解凍先をパスとする
-                    FolderPath = Mid(Application.StartupPath, 1, UCase(Application.StartupPath).LastIndexOf("\EPAP")) & "\ePAP\PAPBACK\MELT\"
+                    FolderPath = RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "PAPBACK\MELT\"
                     If Not System.IO.Directory.Exists(FolderPath) Then
                         System.IO.Directory.CreateDirectory(FolderPath)
                     End If
@@ -724,12 +724,8 @@ End_Process:
                         End If
 
                     Else
-                        ' Mid keeps everything before the last "\EPAP", compared
-                        ' case-insensitively. For example, "C:\Apps\ePAP\System" has "\ePAP" at
-                        ' index 7, which gives "C:\Apps\ePAP\PAPBACK\PRESS\". StartupPath must
-                        ' contain "\ePAP". Otherwise LastIndexOf returns -1 and Mid throws on the
-                        ' negative length.
-                        BackupSaki = Mid(Application.StartupPath, 1, UCase(Application.StartupPath).LastIndexOf("\EPAP")) & "\ePAP\PAPBACK\PRESS\"
+                        ' The ePAP folder's PAPBACK\PRESS\ (the program folder's ePAP ancestor on Windows).
+                        BackupSaki = RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "PAPBACK\PRESS\"
                     End If
                     TekiyouID = Me.BasicInfoRow(0)("BackupDrive")
 
@@ -1014,7 +1010,7 @@ End_Process:
                     If Not CmmCommon.ChkLocalTypeMB() Then
                         ' This restarts only the process killed at the start, under the same
                         ' conditions: a manual BACKUP on a non-MB local type.
-                        Me.AutoBackupProcess(1, RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "\System\AutoBackupData.exe")
+                        Me.AutoBackupProcess(1, System.IO.Path.Combine(RegUtil.GetSettingString("ePAPFolder", "SystemInfo"), "System", "AutoBackupData.exe"))
                     End If
                 End If
 
@@ -1188,7 +1184,7 @@ loopend:
 
                     TekiyouID = Me.BasicInfoRow(0)("BackupDrive")
 
-                    Folderpath = Mid(Application.StartupPath, 1, UCase(Application.StartupPath).LastIndexOf("\EPAP")) & "\ePAP\PAPBACK\MELT\"
+                    Folderpath = RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "PAPBACK\MELT\"
                     If Not System.IO.Directory.Exists(Folderpath) Then
                         System.IO.Directory.CreateDirectory(Folderpath)
                     End If
@@ -1282,7 +1278,7 @@ loopend:
 
             Application.DoEvents()
 
-            ExeFilepath = RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "\System\DBRestore.exe"
+            ExeFilepath = System.IO.Path.Combine(RegUtil.GetSettingString("ePAPFolder", "SystemInfo"), "System", "DBRestore.exe")
 
             'DBRestore.exeを起動して復旧する
 
@@ -1290,13 +1286,13 @@ loopend:
                 ' Argument layout: the two .bak paths joined by "|", a space, then ExeStr (either
                 ' "NoBackupDrive" or the backup drive). The single-file form drops the "|" part.
                 System.Diagnostics.Process.Start(ExeFilepath, _
-                                                 Drivepath & "\ePAPDatabase.bak|" & Drivepath & _
+                                                 (Drivepath & "\ePAPDatabase.bak|" & Drivepath & _
                                                  "\ePAPNMDatabase.bak " & _
-                                                 ExeStr)
+                                                 ExeStr).Replace("\"c, System.IO.Path.DirectorySeparatorChar)) ' Mono reads \ in arguments as an escape
             Else
                 System.Diagnostics.Process.Start(ExeFilepath, _
-                                                 Drivepath & "\ePAPDatabase.bak " & _
-                                                 ExeStr)
+                                                 (Drivepath & "\ePAPDatabase.bak " & _
+                                                 ExeStr).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
 
             End If
 

@@ -98,7 +98,7 @@ Partial Public Class frmCmmDataListProgress
                     If Trim(UCase(MyDataHolder.ShoriKbn)).Equals("RECEPTION_ZEI") AndAlso MyDataHolder.ExecKbn = 1 Then
                         Exit For
                     End If
-                    FileName = "CMM.ZIP"
+                    FileName = "Cmm.ZIP" ' the name the backup gives it (file names are case-sensitive under Mono)
                     ' The CMM pass imports every stored ID pair, each already in
                     ' "update_backup" form.
                     SubSysInfo = PrvStrSaveNaibuID

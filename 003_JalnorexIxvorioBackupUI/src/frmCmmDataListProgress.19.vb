@@ -139,11 +139,8 @@ Partial Public Class frmCmmDataListProgress
 		Try
 			'移動先フォルダパス取得(暫定フォルダ)
 			If Not Framework.UI.AccessController.Instance.isCloud() Then
-				' Mid is 1-based and LastIndexOf is 0-based, so this keeps the text before
-				' "\ePAP". For example, a startup path of "C:\X\ePAP\Bin" gives 4, which yields
-				' "C:\X\ePAP\PAPBACK\MELT\". The startup path must contain \ePAP in any case,
-				' otherwise Mid gets length -1 and throws.
-				PrvMeltFilPath = Mid(System.Windows.Forms.Application.StartupPath, 1, UCase(System.Windows.Forms.Application.StartupPath).LastIndexOf("\EPAP")) + "\ePAP\PAPBACK\MELT\"
+				' The ePAP folder's PAPBACK\MELT\, e.g. "C:\X\ePAP\PAPBACK\MELT\".
+				PrvMeltFilPath = Framework.Library.RegUtil.GetSettingString("ePAPFolder", "SystemInfo") + "PAPBACK\MELT\"
 			Else
 				PrvMeltFilPath = Mid(System.Windows.Forms.Application.StartupPath, 1, UCase(System.Windows.Forms.Application.StartupPath).LastIndexOf("\EPAP")) + "\ePAPCloud\PAPBACK\MELT\"
 			End If
@@ -306,7 +303,7 @@ Partial Public Class frmCmmDataListProgress
 
 			'移動先フォルダパス取得（暫定フォルダ)
 			If Not Framework.UI.AccessController.Instance.isCloud() Then
-				PrvMeltFilPath = Mid(System.Windows.Forms.Application.StartupPath, 1, UCase(System.Windows.Forms.Application.StartupPath).LastIndexOf("\EPAP")) + "\ePAP\PAPBACK\MELT\"
+				PrvMeltFilPath = Framework.Library.RegUtil.GetSettingString("ePAPFolder", "SystemInfo") + "PAPBACK\MELT\"
 			Else
 				PrvMeltFilPath = Mid(System.Windows.Forms.Application.StartupPath, 1, UCase(System.Windows.Forms.Application.StartupPath).LastIndexOf("\EPAP")) + "\ePAPCloud\PAPBACK\MELT\"
 			End If

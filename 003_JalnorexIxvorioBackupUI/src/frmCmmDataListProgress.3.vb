@@ -26,11 +26,8 @@ Partial Public Class frmCmmDataListProgress
         Dim strDirPath As String
 
         Try
-            ' This is the startup path up to, but not including, the last "\EPAP". The match
-            ' ignores case, but the original case is kept. For example, "C:\Tools\ePAP\Bin" gives
-            ' "C:\Tools". If "\EPAP" is absent, LastIndexOf returns -1, and Mid throws on the
-            ' negative length.
-            StrSTRPath = Mid(Application.StartupPath, 1, UCase(Application.StartupPath).LastIndexOf("\EPAP"))
+            ' The folder that holds the ePAP folder. For example, "C:\Tools\ePAP\" gives "C:\Tools".
+            StrSTRPath = System.IO.Path.GetDirectoryName(RegUtil.GetSettingString("ePAPFolder", "SystemInfo").TrimEnd("\"c, "/"c))
             CheckedShoriKbn = Trim(UCase(MyDataHolder.ShoriKbn))
             Select Case CheckedShoriKbn
                 Case "BACKUP", "RESTORE", "DELETE"

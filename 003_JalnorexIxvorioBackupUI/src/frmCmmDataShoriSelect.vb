@@ -345,7 +345,7 @@ Public Class frmCmmDataShoriSelect
     ''' <remarks></remarks>
     Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnd.Click
 
-        Me.Dispose()
+        Me.Close() ' Close, not Dispose: Mono leaves the owner of a disposed modal dialog disabled
 
     End Sub
 #End Region

@@ -834,10 +834,10 @@ Public Class frmCmmProgramListSelect
 
         BackupFiles1 = IO.Directory.GetFiles(backupFileList, fileNames)
 
-        ' Keep only the file name after the last "\", since the name offsets count from its first
-        ' character.
+        ' Keep only the file name after the last "\" or "/" (Mono joins the name with "/"), since
+        ' the name offsets count from its first character.
         For i = 0 To BackupFiles1.Length - 1
-            StringNum = BackupFiles1(i).LastIndexOf("\")
+            StringNum = BackupFiles1(i).LastIndexOfAny("\/".ToCharArray())
             BackupFiles1(i) = BackupFiles1(i).Substring(StringNum + 1)
         Next
 

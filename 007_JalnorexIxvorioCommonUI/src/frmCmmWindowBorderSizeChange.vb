@@ -21,7 +21,8 @@ Public Class frmCmmWindowBorderSizeChange
         Dim regtest As RegistryKey = Nothing
 
         Try
-            regtest = Registry.CurrentUser.OpenSubKey(m_TargetPath, False)
+            ' Created when missing (Windows always has it; Mono's registry starts without it).
+            regtest = Registry.CurrentUser.CreateSubKey(m_TargetPath)
             ' A missing value reads as "-60", so only an explicit 0 selects the thin option; any
             ' other value shows standard.
             If CInt(regtest.GetValue("PaddedBorderWidth", "-60")) = 0 Then

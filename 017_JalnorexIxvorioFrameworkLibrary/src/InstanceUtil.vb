@@ -49,15 +49,15 @@ Namespace Library
             Return Create(PathInfo.GetProgramFolder(), assemblyFileName, className, args)
         End Function
 
-        ''' <summary>Like CreateInstance, but Nothing also when the assembly file is missing.</summary>
+        ''' <summary>Like CreateInstance without constructor arguments (Nothing as well when the assembly file or the class is missing).</summary>
         Public Shared Function CreateInstance2(ByVal assemblyFileName As String, ByVal className As String) As Object
             Return CreateInstance2(assemblyFileName, className, PathType.ExecutePath, False, False)
         End Function
 
         ''' <summary>
-        ''' Like CreateInstance, but Nothing also when the assembly file is missing. pathType,
-        ''' isShadowCopy and isThrow are accepted as the callers give them; every path type is the
-        ''' program folder here.
+        ''' Like CreateInstance without constructor arguments (Nothing when the assembly file or the
+        ''' class is missing). pathType, isShadowCopy and isThrow are accepted as the callers give
+        ''' them; every path type is the program folder here.
         ''' </summary>
         Public Shared Function CreateInstance2(ByVal assemblyFileName As String, ByVal className As String, ByVal pathType As PathType, ByVal isShadowCopy As Boolean, ByVal isThrow As Boolean) As Object
             Dim folder As String = PathInfo.GetProgramFolder()

@@ -92,12 +92,12 @@ Namespace Data
             Renrakutyu = 1
         End Enum
 
-        ''' <summary>Update kinds of a client link, by the service's UpdateKbn 1, 3, 4, 5.</summary>
+        ''' <summary>Update kinds of a client link as stored (T_FwkKomonsakiRenkei.UpdateKbn 0, 2, 3, 9; the screen's list codes 1, 3, 4, 5).</summary>
         Public Enum KomonsakiRenkeiUpdateKbn
-            RenkeiOka = 1
-            KakiKae = 3
-            Tuika = 4
-            ErrorErase = 5
+            RenkeiOka = 0
+            KakiKae = 2
+            Tuika = 3
+            ErrorErase = 9
         End Enum
 
         ''' <summary>The My Number function licence and permission of a user.</summary>

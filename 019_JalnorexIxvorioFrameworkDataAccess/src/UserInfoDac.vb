@@ -87,8 +87,9 @@ Namespace DataAccess
             Return ToSetteiData(OneUser(Nothing, Nothing, user.JimushoID, user.User.UserID))
         End Function
 
+        ''' <summary>The signed-in user's own password (the screen sets only data.Password).</summary>
         Public Function SetUserPasswordChange(ByVal user As UserContextData, ByVal data As UserSetteiData) As Boolean
-            Dim p As ParameterCollection = UserParams(user.JimushoID, data.UserID)
+            Dim p As ParameterCollection = UserParams(user.JimushoID, user.User.UserID)
             p.Add("@Password", If(data.Password, ""))
             p.Add("@LastUpdateUserID", user.User.UserID)
             Return ExecUpdate("UPDATE M_FwkUser SET Password = @Password, LastUpdateUserID = @LastUpdateUserID, LastUpdateTime = GETDATE() " &

@@ -42,7 +42,9 @@ Namespace UI
 
         ''' <summary>True when the subsystem holds data of the client.</summary>
         Public Shared Function IsUpdate(ByVal ctx As UserContextData, ByVal naibuID As Integer, ByVal subSystemID As String, ByVal version As Integer) As Boolean
-            Return New FwkKomonsakiUtilLogicGW().HasKomonsakiData(ctx, naibuID, subSystemID)
+            Dim u As UserContextData = ctx.Clone()
+            u.Komonsaki.NaibuID = naibuID
+            Return New FwkKomonsakiUtilLogicGW().ShoriKbnInfo(u).GetShoriKbnData(subSystemID).SubSystemUseFlg
         End Function
 
         ''' <summary>

@@ -20,11 +20,13 @@ Public Module Program
     Public Function Main(ByVal args As String()) As Integer
         Dim formID As String = TopMenuFormID
         Dim naibuID As Integer = 0
+        Dim subSystemID As String = Nothing
         For i As Integer = 0 To args.Length - 2 Step 2
             Select Case args(i)
                 Case "--registry" : ImportRegistry(args(i + 1))
                 Case "--open" : formID = args(i + 1)
                 Case "--client" : naibuID = CInt(args(i + 1))
+                Case "--subsystem" : subSystemID = args(i + 1)
             End Select
         Next
         Application.EnableVisualStyles()
@@ -42,6 +44,7 @@ Public Module Program
             Return 1
         End If
         Try
+            If subSystemID IsNot Nothing Then ctx.SubSystemID = subSystemID
             If naibuID <> 0 Then ChooseClient(ctx, naibuID)
             Dim frm As Form = If(formID = TopMenuFormID, ShowTopMenu(ctx), OpenForm(formID, ctx))
             If frm IsNot Nothing Then Application.Run(frm)
@@ -80,13 +83,15 @@ Public Module Program
 
     ''' <summary>
     ''' Opens the screen formID through FormController with a copy of ctx, handed over by an opener
-    ''' that is never shown (the framework's not-found path when the program has no such screen);
-    ''' Nothing when the screen closed while opening.
+    ''' (the framework's not-found path when the program has no such screen); Nothing when the
+    ''' screen closed while opening. A screen other than the top menu is owned by the opener, shown
+    ''' over the working area, as by a menu (a Load may centre on Me.Owner); it hides once open.
     ''' </summary>
     Public Function OpenForm(ByVal formID As String, ByVal ctx As UserContextData) As Form
-        Using opener As New FormBase With {.UserContext = ctx}
-            FormController.Instance.Open(formID, opener, Nothing)
-        End Using
+        Dim opener As New FormBase With {.UserContext = ctx, .StartPosition = FormStartPosition.Manual, .Bounds = Screen.PrimaryScreen.WorkingArea}
+        If formID <> TopMenuFormID Then opener.Show()
+        FormController.Instance.Open(formID, opener, Nothing)
+        opener.Hide()
         Return FormController.Instance.OpenForms.LastOrDefault(
             Function(f) String.Equals(f.GetType().Name, formID, StringComparison.OrdinalIgnoreCase))
     End Function

@@ -119,7 +119,7 @@ static class Program
         try
         {
             var rs = session.RunForBcp(sql);
-            BcpFile.Write(a[2], rs);
+            BcpFile.Write(Path.DirectorySeparatorChar == '/' ? a[2].Replace('\\', '/') : a[2], rs); // a Windows path as BULK INSERT reads it
             Console.WriteLine($"\nStarting copy...\n\n{rs.Rows.Count} rows copied.");
             return 0;
         }

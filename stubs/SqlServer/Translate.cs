@@ -20,6 +20,7 @@ sealed partial class Session
         var t = new List<Tok>(src);
         while (t.Count > 0 && t[^1].K == TK.Semi) t.RemoveAt(t.Count - 1);
         Names(t);
+        InsertSelect(t);
         Functions(t);
         Top(t);
         Plus(t);
@@ -108,6 +109,20 @@ sealed partial class Session
             if (k.K == TK.Ident && k.Text.StartsWith("\"")) continue;
             if (k.Text.StartsWith("sys_", StringComparison.OrdinalIgnoreCase)) continue;
             t[i] = Qualified(k.Text);
+        }
+    }
+
+    /// INSERT INTO t (cols) (SELECT ...): SQLite takes the SELECT without its brackets.
+    static void InsertSelect(List<Tok> t)
+    {
+        for (int i = 0; i + 3 < t.Count; i++)
+        {
+            if (!t[i].Is("INSERT") || !t[i + 1].Is("INTO")) continue;
+            int j = i + 3;
+            if (j < t.Count && t[j].K == TK.LP) j = Match(t, j) + 1;
+            if (j + 1 >= t.Count || t[j].K != TK.LP || !t[j + 1].Is("SELECT")) continue;
+            t.RemoveAt(Match(t, j));
+            t.RemoveAt(j);
         }
     }
 

@@ -1,5 +1,6 @@
-/* Stands in for the one Windows API function (KERNEL32.DLL) that the backup screens call through
- * P/Invoke: GetDriveType. Mono maps the DLL name to this library (Win32.dll.config).
+/* Stands in for the Windows API functions that the backup screens call through P/Invoke:
+ * GetDriveType (KERNEL32.DLL) and SHGetFileInfo (shell32.dll). Mono maps the DLL names to this
+ * library (Win32.dll.config).
  * The drive the user picks is a folder here: a "D:\..." path is read as MONO_IOMAP=all reads it
  * (drive letter dropped, backslashes as slashes); an existing folder is a fixed disk. */
 #include <string.h>
@@ -24,4 +25,13 @@ int GetDriveType(const char *path)
         if (p[i] == '\\')
             p[i] = '/';
     return stat(p, &st) == 0 && S_ISDIR(st.st_mode) ? DRIVE_FIXED : DRIVE_NO_ROOT_DIR;
+}
+
+/* The settings screen asks for a drive's display name and reads none of the answer: the info
+ * structure is left empty and the call succeeds. */
+long SHGetFileInfo(const void *path, int attributes, void *info, int size, int flags)
+{
+    if (info != NULL && size > 0)
+        memset(info, 0, (size_t)size);
+    return 1;
 }

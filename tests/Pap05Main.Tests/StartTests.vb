@@ -46,4 +46,17 @@ Public Class StartTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM T_FwkLoginUser WHERE JimushoID = @Office")))
     End Sub
 
+    ''' <summary>--open: the screen has an owner, as from a menu (frmCmmTodokedeRenkei's Load centres on Me.Owner).</summary>
+    <Fact>
+    Public Sub AScreenOpenedByItsIDIsOwnedAsFromAMenu()
+        Dim ctx As New Framework.Data.UserContextData With {.JimushoID = Office}
+        ctx.User.UserID = "u17"
+        Dim frm As Form = Program.OpenForm("frmCmmZeirishihoDialogue", ctx)
+        Try
+            Assert.NotNull(frm.Owner)
+        Finally
+            frm.Owner.Close()
+        End Try
+    End Sub
+
 End Class

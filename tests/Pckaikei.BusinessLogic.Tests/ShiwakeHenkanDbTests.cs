@@ -28,6 +28,17 @@ namespace Pckaikei.BusinessLogic.Tests
             }
         }
 
+        private static int Count(string table, string where)
+        {
+            using (SqlConnection con = Connection.Create("Pap05DB"))
+            {
+                con.Open();
+                SqlCommand cmd = new SqlCommand("SELECT COUNT(*) FROM " + table + " WHERE JimushoID = @J AND PackageID = 1502 AND " + where, con);
+                cmd.Parameters.AddWithValue("@J", Office);
+                return (int)cmd.ExecuteScalar();
+            }
+        }
+
         private static PckaikeiShiwakeDtl Part(int epapColumn, int column)
         {
             return new PckaikeiShiwakeDtl(Package, epapColumn) { TorikomiFileColumnNumber = column };
@@ -86,6 +97,28 @@ namespace Pckaikei.BusinessLogic.Tests
             result.Rows.RemoveAt(1);
             batch.SaveShiwakeCSV(ctx, result, output);
             Assert.Equal(new[] { "年月日,借方勘定科目コード,借方金額", "2020/04/01,111,1001" }, File.ReadAllLines(output, ShiftJis));
+        }
+
+        /// <summary>J34: the client's package choice copies the office template mapping (INSERT ... (SELECT ...)); the template stays.</summary>
+        [Fact]
+        public void ClientTakesTheTemplateMappingAndTheTemplateStays()
+        {
+            foreach (string table in new[] { "ShiwakeColGenpon", "ShiwakeColDtlGenpon", "ShiwakeCol", "ShiwakeColDtl" })
+            {
+                Sql("DELETE FROM M_CmmPckaikei" + table + " WHERE JimushoID = @J AND PackageID = 1502");
+            }
+            Sql("INSERT INTO M_CmmPckaikeiShiwakeColGenpon (JimushoID, PackageID, EPAPShiwakeColumnNumber, DateColumnInputFormat) VALUES (@J, 1502, 3, '01')");
+            Sql("INSERT INTO M_CmmPckaikeiShiwakeColDtlGenpon (JimushoID, PackageID, EPAPShiwakeColumnNumber, KetugoJunjo, KoteitiKbn, TorikomiFileColumnNumber) VALUES (@J, 1502, 3, 1, 1, 4)");
+            UserContextData ctx = new UserContextData { JimushoID = Office, SubSystemID = "Zai" };
+            ctx.User.UserID = "h15";
+            ctx.Komonsaki.NaibuID = 934;
+
+            new PckaikeiShiwakeQueryLogicGW().InyoTemplateShiwakeDataCollection(ctx, 1502);
+
+            Assert.Equal(1, Count("M_CmmPckaikeiShiwakeCol", "NaibuID = 934 AND EPAPShiwakeColumnNumber = 3 AND DateColumnInputFormat = '01'"));
+            Assert.Equal(1, Count("M_CmmPckaikeiShiwakeColDtl", "NaibuID = 934 AND TorikomiFileColumnNumber = 4"));
+            Assert.Equal(1, Count("M_CmmPckaikeiShiwakeColGenpon", "EPAPShiwakeColumnNumber = 3"));
+            Assert.Equal(1, Count("M_CmmPckaikeiShiwakeColDtlGenpon", "TorikomiFileColumnNumber = 4"));
         }
     }
 }

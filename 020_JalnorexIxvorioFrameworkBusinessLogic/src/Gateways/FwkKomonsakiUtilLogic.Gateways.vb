@@ -41,7 +41,9 @@ Namespace BusinessLogic
         Public Function ShoriKbnInfoList(ByVal user As UserContextData, ByVal komonsakiList As KomonsakiSelectCollection) As ShoriKbnCollection()
             Dim result(komonsakiList.Count - 1) As ShoriKbnCollection
             For i As Integer = 0 To komonsakiList.Count - 1
-                result(i) = ShoriKbnInfo(komonsakiList.GetKomonsakiSelectData(i))
+                Dim u As UserContextData = user.Clone()
+                u.Komonsaki.NaibuID = komonsakiList.GetKomonsakiSelectData(i).Komonsaki.NaibuID
+                result(i) = ShoriKbnInfo(u)
             Next
             Return result
         End Function

@@ -27,6 +27,8 @@ Namespace BusinessLogic
                             Fits(filter.SubSystemID, d.SubSystemID) AndAlso (filter.NendoKbn = -1 OrElse filter.NendoKbn = d.NendoKbn) AndAlso
                             Fits(filter.Option2, d.Option2) AndAlso Fits(filter.Option3, d.Option3) AndAlso
                             Fits(filter.Option4, d.Option4) AndAlso Fits(filter.Option5, d.Option5)).ToArray()
+            ' No table fits: Nothing, which the callers test for.
+            If all.DataListDatas.Length = 0 Then all.DataListDatas = Nothing
             Return all
         End Function
 

@@ -21,11 +21,15 @@ Namespace UI
         Private _subSystemColor As Color = Color.SteelBlue
         Private _kubunColor As Color = Color.LightSteelBlue
         Private _columnColor As Color = Color.White
+        Private _isDisplayBtnTodokede As Boolean
+        Private WithEvents btnTodokede As New Button With {.Text = "届出フォーム", .Size = New Size(100, 28), .Visible = False, .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
 
         Public Sub New()
             Me.SetStyle(ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
             Me.BackColor = Color.White
             Me.Size = New Size(800, 36)
+            btnTodokede.Location = New Point(Me.ClientSize.Width - btnTodokede.Width - 4, 4)
+            Me.Controls.Add(btnTodokede)
         End Sub
 
         ''' <summary>The context that RedrawByContextData reads; the form base sets it.</summary>
@@ -148,7 +152,22 @@ Namespace UI
         Public Property ActiveSubSystem As String
         Public Property EnableBtnChangeKomon As Boolean = True
         Public Property EnableBtnKomonInfo As Boolean = True
+
+        ''' <summary>Shows the filing-forms button at the right, which opens frmCmmTodokedeRenkei over this header's form.</summary>
         Public Property IsDisplayBtnTodokede As Boolean
+            Get
+                Return _isDisplayBtnTodokede
+            End Get
+            Set(ByVal value As Boolean)
+                _isDisplayBtnTodokede = value
+                btnTodokede.Visible = value
+                Invalidate()
+            End Set
+        End Property
+
+        Private Sub btnTodokede_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTodokede.Click
+            FormController.Instance.Open("frmCmmTodokedeRenkei", FindForm(), Nothing)
+        End Sub
 
         ''' <summary>Shows the client and fiscal year of UserContext.</summary>
         Public Sub RedrawByContextData()
@@ -192,7 +211,7 @@ Namespace UI
                 Dim info As String = _komonNumber & "  " & _komonName
                 If _nendoFrom.Length > 0 Then info &= "  " & _nendoFrom & " ～ " & _nendoTo
                 Dim size As Size = TextRenderer.MeasureText(info, Me.Font)
-                Dim box As New Rectangle(Me.ClientSize.Width - size.Width - 16, 4, size.Width + 12, h - 8)
+                Dim box As New Rectangle(If(_isDisplayBtnTodokede, btnTodokede.Left, Me.ClientSize.Width) - size.Width - 16, 4, size.Width + 12, h - 8)
                 Using back As New SolidBrush(_kubunColor)
                     g.FillRectangle(back, box)
                 End Using

@@ -129,7 +129,8 @@ Namespace UI
                 If frm.IsDisposed Then Continue For
                 If frm.Modal Then frm.DialogResult = DialogResult.Cancel
                 frm.Close()
-                If Not frm.IsDisposed AndAlso frm.Visible Then Return False
+                ' A modal screen given its DialogResult ends once its dialog loop resumes.
+                If Not frm.IsDisposed AndAlso frm.Visible AndAlso Not frm.Modal Then Return False
             Next
             Return True
         End Function

@@ -35,7 +35,7 @@ namespace GrapeCity.Win.ElTabelle
         internal PartState State => sheet.CellState(Column, Row);
 
         public object Value { get => sheet.GetValue(Column, Row); set => sheet.SetValue(Column, Row, value, true); }
-        public string Text { get => Convert.ToString(Value) ?? ""; set => Value = value; }
+        public string Text { get => sheet.TextOf(Column, Row); set => Value = sheet.ValueOf(Column, Row, value); }
         public Color ForeColor { get => Inner.InheritedStyle.ForeColor; set => Inner.Style.ForeColor = value; }
         public Color BackColor { get => Inner.Style.BackColor; set => Inner.Style.BackColor = value; }
         public Font Font { get => Inner.Style.Font ?? sheet.Font; set => Inner.Style.Font = value; }
@@ -97,7 +97,9 @@ namespace GrapeCity.Win.ElTabelle
         internal static int MinHeight(Sheet sheet) => TextRenderer.MeasureText("漢", sheet.grid.Font).Height + 4;
         public int Height { get => Inner.Visible ? Inner.Height : 0; set { if (value <= 0) Inner.Visible = false; else { Inner.Height = Math.Max(value, MinHeight(sheet)); Inner.Visible = !State.Hidden; } } }
         public bool Hidden { get => State.Hidden; set { State.Hidden = value; Inner.Visible = !value; } }
-        public Color BackColor { get => Inner.DefaultCellStyle.BackColor; set => Inner.DefaultCellStyle.BackColor = value; }
+        // A see-through colour leaves the row the sheet's own: it would reach the cell's edit box, a TextBox,
+        // which takes no transparent colour under Mono.
+        public Color BackColor { get => Inner.DefaultCellStyle.BackColor; set => Inner.DefaultCellStyle.BackColor = value.A < 255 ? Color.Empty : value; }
         public Color ForeColor { get => Inner.DefaultCellStyle.ForeColor; set => Inner.DefaultCellStyle.ForeColor = value; }
         public bool Enabled { get => State.Enabled; set { State.Enabled = value; sheet.grid.InvalidateRow(Index); } }
         public bool Lock { get => State.Lock; set => State.Lock = value; }

@@ -56,6 +56,7 @@ namespace GrapeCity.Win.ElTabelle
             grid.CellEndEdit += OnCellEndEdit;
             grid.CellValueChanged += OnCellValueChanged;
             grid.CurrentCellDirtyStateChanged += (s, e) => { if (grid.CurrentCell is DataGridViewCheckBoxCell) grid.EndEdit(); };
+            grid.CellContentClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) OnCheckClick(grid.Rows[e.RowIndex].Cells[e.ColumnIndex]); };
             grid.CurrentCellChanged += OnCurrentCellChanged;
             grid.CellClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) OnCellClick(new ClickEventArgs(e.ColumnIndex, e.RowIndex)); };
             grid.CellDoubleClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0) CellDoubleClick?.Invoke(this, new ClickEventArgs(e.ColumnIndex, e.RowIndex)); };
@@ -334,15 +335,26 @@ namespace GrapeCity.Win.ElTabelle
             else ChangedByUser(e.ColumnIndex, e.RowIndex);
         }
 
+        // A click on a check box changes the cell at once, as the real sheet does. Mono's grid only
+        // toggles the box's edit value (telling no dirty state), kept until the next click; a box that
+        // can't be edited goes back to its value.
+        void OnCheckClick(DataGridViewCell cell)
+        {
+            if (!(cell is DataGridViewCheckBoxCell check)) return;
+            if (check.IsInEditMode) grid.EndEdit();
+            else if (check.EditingCellValueChanged) { check.EditingCellValueChanged = false; grid.InvalidateCell(check); }
+        }
+
         // An edit by the user is written through to the data, then ValueChanged and CellNotify follow;
-        // a choice in a combo cell is first told as DropCloseUp.
+        // a choice in a combo cell is first told as DropCloseUp (and SelectedIndexChanged in a superior combo).
         void ChangedByUser(int column, int row)
         {
             WriteThrough(column, row);
             GridEditor editor = this[column, row].Editor;
-            if (editor is SuperiorComboEditor superior) superior.SelectedText = Convert.ToString(GetValue(column, row));
+            if (editor is SuperiorComboEditor superior) superior.SelectedText = TextOf(column, row);
             if (editor is ComboBoxEditor || editor is SuperiorComboEditor)
                 RaiseCellNotify(CellNotifyEvents.DropCloseUp, new Position(column, row), new DropCloseEventArgs(GetValue(column, row)));
+            if (editor is SuperiorComboEditor) RaiseCellNotify(CellNotifyEvents.SelectedIndexChanged, new Position(column, row), EventArgs.Empty);
             ValueChanged?.Invoke(this, new ValueChangedEventArgs(new Range(column, row, column, row)));
             // Only a check box tells its change through CellNotify.
             if (!(editor is CheckBoxEditor)) return;
@@ -611,7 +623,7 @@ namespace GrapeCity.Win.ElTabelle
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || e.ColumnIndex >= maxColumns) return;
             // A button with its own text shows that text, whatever value the cell holds.
             if (this[e.ColumnIndex, e.RowIndex].Editor is ButtonEditor button && button.Text != null) { e.Value = button.Text; e.FormattingApplied = true; }
-            else if (IsItemIndex(e.ColumnIndex, e.RowIndex, out SuperiorComboEditor combo)) { e.Value = Convert.ToString(combo.Items[(int)GetValue(e.ColumnIndex, e.RowIndex)]); e.FormattingApplied = true; }
+            else if (IsItemIndex(e.ColumnIndex, e.RowIndex, out _, out _)) { e.Value = TextOf(e.ColumnIndex, e.RowIndex); e.FormattingApplied = true; }
             bool enabled = Columns[e.ColumnIndex].State.Enabled && !(grid.Rows[e.RowIndex].Tag is PartState r && !r.Enabled)
                 && !(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Tag is PartState c && !c.Enabled);
             if (enabled) return;
@@ -675,7 +687,7 @@ namespace GrapeCity.Win.ElTabelle
             foreach (object item in items) if (!(item is Editors.ComboItem ci) || ci.Visible) dropDown.Items.Add(Convert.ToString(item));
             dropDown.DropDownStyle = editable ? ComboBoxStyle.DropDown : ComboBoxStyle.DropDownList;
             dropDown.Bounds = grid.GetCellDisplayRectangle(column, row, true);
-            dropDown.Text = IsItemIndex(column, row, out SuperiorComboEditor combo) ? Convert.ToString(combo.Items[(int)GetValue(column, row)]) : Convert.ToString(GetValue(column, row));
+            dropDown.Text = TextOf(column, row);
             dropDown.SelectedIndex = dropDown.Items.IndexOf(dropDown.Text);
             dropDown.Visible = true;
             dropDown.Focus();
@@ -690,22 +702,32 @@ namespace GrapeCity.Win.ElTabelle
             dropDown.Visible = false;
             LeaveEdit?.Invoke(this, new LeaveEditEventArgs(p, MoveStatus.PositionChanged, false));
             string text = dropDown.Text;
-            object value = text;
-            if (IsItemIndex(p.Column, p.Row, out SuperiorComboEditor combo))
-                for (int i = 0; i < combo.Items.Count; i++) if (Convert.ToString(combo.Items[i]) == text) value = i;
-            if (commit && !Equals(value, GetValue(p.Column, p.Row)) && text != Convert.ToString(GetValue(p.Column, p.Row)))
+            if (commit && text != TextOf(p.Column, p.Row))
             {
-                SetValue(p.Column, p.Row, value, false);
+                SetValue(p.Column, p.Row, ValueOf(p.Column, p.Row, text), false);
                 ChangedByUser(p.Column, p.Row);
             }
             grid.Focus();
         }
 
-        // A superior combo cell whose value is a whole number holds the index of its chosen item.
-        bool IsItemIndex(int column, int row, out SuperiorComboEditor combo)
+        // A superior combo cell whose value is a whole number (or its digits, as bound data gives it)
+        // holds the index of its chosen item; its text is that item's.
+        bool IsItemIndex(int column, int row, out SuperiorComboEditor combo, out int index)
         {
             combo = this[column, row].Editor as SuperiorComboEditor;
-            return combo != null && GetValue(column, row) is int i && i >= 0 && i < combo.Items.Count;
+            index = -1;
+            return combo != null && int.TryParse(Convert.ToString(GetValue(column, row)), out index) && index >= 0 && index < combo.Items.Count;
+        }
+
+        internal string TextOf(int column, int row) =>
+            IsItemIndex(column, row, out SuperiorComboEditor combo, out int index) ? Convert.ToString(combo.Items[index]) : Convert.ToString(GetValue(column, row)) ?? "";
+
+        // A text given to a superior combo cell chooses the item of that text: the cell takes its index.
+        internal object ValueOf(int column, int row, string text)
+        {
+            if (this[column, row].Editor is SuperiorComboEditor combo)
+                for (int i = 0; i < combo.Items.Count; i++) if (Convert.ToString(combo.Items[i]) == (text ?? "")) return i;
+            return text;
         }
 
         internal void RefreshCell(int column, int row) => grid.InvalidateCell(column, row);

@@ -99,11 +99,21 @@ namespace GrapeCity.Win.Input
             DropDownClose?.Invoke(this, e);
         }
 
+        // Text set from code chooses the matching item without the change events; those come from
+        // the user's choice and from SelectedIndex/SelectedItem set from code.
+        bool quiet;
+        public override string Text
+        {
+            get => base.Text;
+            set { quiet = true; try { base.Text = value; } finally { quiet = false; } }
+        }
+
         // TextChanging comes before the choice of another item is kept; a handler may cancel it.
         int lastIndex = -1;
         bool reverting;
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
+            if (quiet) { lastIndex = SelectedIndex; return; }
             if (reverting) return;
             var args = new TextChangingEventArgs(SelectedIndex >= 0 ? Convert.ToString(Items[SelectedIndex].Content) : "");
             reverting = true;

@@ -1,0 +1,39 @@
+Imports GrapeCity.Win.ElTabelle
+Imports GrapeCity.Win.ElTabelle.Editors
+Imports Xunit
+
+''' <summary>
+''' The client-link mapping sheet of frmCmmKomonsakiRenkeiSettei (GrapeCity stand-in): its link kind
+''' is a superior combo bound to a list code, read and set by the screen as the item's text.
+''' </summary>
+Public Class RenkeiSheetTests
+
+    <Fact>
+    Public Sub LinkKindShowsAndStoresTheListCodeAndATransparentRowStillEdits()
+        Dim list As New DataTable()
+        list.Columns.Add("UpdateKbn", GetType(String))
+        list.Columns.Add("Name", GetType(String))
+        list.Rows.Add("3", "")
+        Dim combo As New SuperiorComboEditor()
+        For Each text As String In {"", "連携なし", "連携中", "上書き"}
+            combo.Items.Add(New ComboItem With {.Content = text})
+        Next
+        Using form As New Form(), sheet As New MultiRowSheet()
+            sheet.Data = New TemplateData With {.CellNames = {"UpdateKbn", "Name"}, .Editors = {combo, Nothing}}
+            form.Controls.Add(sheet)
+            form.Show()
+            sheet.DataSource = list.DefaultView
+            Assert.Equal("上書き", sheet(0, "UpdateKbn").Text)
+
+            sheet(0, "UpdateKbn").Text = "連携なし"
+            Assert.Equal("1", list.Rows(0)("UpdateKbn"))
+
+            ' The screen clears a row's colour with Transparent; the cell's edit box (a TextBox) must not get it.
+            sheet.GetMRow(0).BackColor = Color.Transparent
+            Dim grid = DirectCast(sheet.Controls(0).Controls(0), DataGridView)
+            grid.CurrentCell = grid.Rows(0).Cells(1)
+            Assert.True(grid.BeginEdit(False))
+        End Using
+    End Sub
+
+End Class
