@@ -300,6 +300,13 @@ Public Class ServiceTests
         Assert.Contains(User, ds.Tables(0).Select().Select(Function(r) CStr(r("UserID"))))
     End Sub
 
+    ' 14b. Own password: the screen hands in the new password only; the signed-in user's row takes it.
+    <Fact>
+    Public Sub OwnPasswordChangeSavesTheSignedInUsersRow()
+        Assert.True(New CmmUserSetteiBusinessLogicGW().SetUserPasswordChange(Db.Ctx(), New UserSetteiData With {.Password = "newpw"}))
+        Assert.Equal("newpw", CStr(Db.Exec("SELECT Password FROM M_FwkUser WHERE JimushoID = @p0 AND UserID = @p1", Office, User)))
+    End Sub
+
     ' 15. User entry wizard: licences left per subsystem, in the typed table the wizard reads.
     <Fact>
     Public Sub UserEntryWizardReadsTheLicencesLeft()
