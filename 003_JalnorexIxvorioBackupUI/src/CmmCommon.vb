@@ -72,15 +72,17 @@ Public Class CmmCommon
     End Function
 
     ''' <summary>
-    ''' An era date (or a date) for display as a year: eraKbn 0 letter ("R06"), otherwise the era
-    ''' name ("令和06"), then suffix ("年度", "年分"); yearOnly False adds ".MM.dd" instead.
+    ''' An era date (or a date) for display: eraKbn 0 letter ("R06"), otherwise the era name ("令和06");
+    ''' digitKbn 3 the year and suffix ("令和06年分"), otherwise the whole date ("令和06.04.01"): the
+    ''' client lists' period cells are read back with ChgSeireki, and a restore finds the client again
+    ''' by its period's start date. flag is taken as the callers give it.
     ''' </summary>
-    Public Shared Function ChgFormatWareki(ByVal value As Object, ByVal eraKbn As Integer, ByVal digitKbn As Integer, ByVal yearOnly As Boolean, ByVal suffix As String) As String
+    Public Shared Function ChgFormatWareki(ByVal value As Object, ByVal eraKbn As Integer, ByVal digitKbn As Integer, ByVal flag As Boolean, ByVal suffix As String) As String
         Dim d As Date = ChgSeireki(value)
         If d = Date.MinValue Then Return ""
         Dim i As Integer = EraIndex(d)
         Dim era As String = If(eraKbn = 0, EraLetters(i), EraNames(i)) & (d.Year - EraStarts(i).Year + 1).ToString("00")
-        Return If(yearOnly, era & suffix, era & "." & d.ToString("MM.dd"))
+        Return If(digitKbn = 3, era & suffix, era & "." & d.ToString("MM.dd"))
     End Function
 
     ''' <summary>

@@ -36,4 +36,31 @@ Public Class RenkeiSheetTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LeaveCellSeesTheCellBeingLeftAndMaySendTheFocusBack()
+        Dim list As New DataTable()
+        list.Columns.Add("ID", GetType(String))
+        list.Columns.Add("Name", GetType(String))
+        list.Rows.Add("101", "")
+        list.Rows.Add("", "")
+        Using form As New Form(), sheet As New MultiRowSheet()
+            sheet.Data = New TemplateData With {.CellNames = {"ID", "Name"}}
+            form.Controls.Add(sheet)
+            form.Show()
+            sheet.DataSource = list.DefaultView
+            Dim grid = DirectCast(sheet.Controls(0).Controls(0), DataGridView)
+            grid.CurrentCell = grid.Rows(0).Cells(0)
+            Dim left As String = Nothing
+            ' As the ID check of the screen: it reads the active cell, redraws with KeyAction and keeps the row.
+            AddHandler sheet.LeaveCell, Sub(s, e)
+                                            left = sheet.ActiveCell.Key & sheet.ActivePosition.MRow
+                                            sheet.KeyAction(MKeyAction.Down)
+                                            e.NewPosition = New MPosition(0, 0, 0)
+                                        End Sub
+            grid.CurrentCell = grid.Rows(1).Cells(1)
+            Assert.Equal("ID0", left)
+            Assert.Equal(New MPosition(0, 0, 0), sheet.ActivePosition)
+        End Using
+    End Sub
+
 End Class

@@ -170,7 +170,7 @@ namespace GrapeCity.Win.ElTabelle
             if (p.Row < 0) return;
             int row = p.Row + (action == MKeyAction.Down ? 1 : action == MKeyAction.Up ? -1 : 0);
             int column = p.Column + (action == MKeyAction.Right ? 1 : action == MKeyAction.Left ? -1 : 0);
-            if (row >= 0 && row < sheet.MaxRows && column >= 0 && column < sheet.MaxColumns) sheet.grid.CurrentCell = sheet.grid.Rows[row].Cells[column];
+            sheet.MoveTo(new Position(column, row), false);
         }
 
         // The record layout: one cell (column) per template cell name.

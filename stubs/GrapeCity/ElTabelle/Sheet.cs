@@ -27,6 +27,7 @@ namespace GrapeCity.Win.ElTabelle
         int suppress;           // > 0 while the sheet itself changes cells or moves the focus
         bool editing, pendingChange;
         Position lastPosition = Position.Empty;
+        Position leaving;       // the cell being left, while LeaveCell and EnteringCell run
         object dataSource;
         string dataMember = "";
         DataView view;
@@ -212,11 +213,14 @@ namespace GrapeCity.Win.ElTabelle
             finally { writingData = false; }
         }
 
+        // While LeaveCell and EnteringCell run, the active cell is still the one being left (the grid has moved already).
         public Position ActivePosition
         {
-            get { DataGridViewCell cell = grid.CurrentCell; return cell == null ? Position.Empty : new Position(cell.ColumnIndex, cell.RowIndex); }
+            get => leaving ?? GridPosition;
             set => MoveTo(value, false);
         }
+
+        Position GridPosition { get { DataGridViewCell cell = grid.CurrentCell; return cell == null ? Position.Empty : new Position(cell.ColumnIndex, cell.RowIndex); } }
 
         public Cell ActiveCell { get { Position p = ActivePosition; return p.Row < 0 ? null : this[p]; } }
         public GridEditor CellEditor => ActiveCell?.Editor;
@@ -242,10 +246,11 @@ namespace GrapeCity.Win.ElTabelle
             }
         }
 
-        // Moves the focus; a quiet move (the sheet's own) raises no cell events.
-        void MoveTo(Position p, bool quiet)
+        // Moves the focus; a quiet move (the sheet's own) raises no cell events. A handler of LeaveCell or
+        // EnteringCell moves nothing here: the focus is on its way, steered by the event's arguments.
+        internal void MoveTo(Position p, bool quiet)
         {
-            if (p == null || p.Row < 0 || p.Column < 0 || p.Row >= maxRows || p.Column >= maxColumns) return;
+            if (leaving != null || p == null || p.Row < 0 || p.Column < 0 || p.Row >= maxRows || p.Column >= maxColumns) return;
             DataGridViewCell cell = grid.Rows[p.Row].Cells[p.Column];
             if (!cell.Visible) return;
             if (quiet) suppress++;
@@ -258,21 +263,39 @@ namespace GrapeCity.Win.ElTabelle
         // A move of the focus by the user: LeaveCell, EnteringCell (which may send it elsewhere), EnteredCell.
         void OnCurrentCellChanged(object sender, EventArgs e)
         {
-            Position now = ActivePosition;
+            Position now = GridPosition;
             if (suppress > 0) { lastPosition = now; return; }
-            if (now.Row < 0) return;
-            if (lastPosition.Row >= 0 && !lastPosition.Equals(now))
-            {
-                var leave = new LeaveCellEventArgs(lastPosition, now);
-                LeaveCell?.Invoke(this, leave);
-                if (leave.Cancel) { MoveTo(lastPosition, true); return; }
-            }
+            if (now.Row < 0 || leaving != null) return;
+            var leave = new LeaveCellEventArgs(lastPosition, now);
             var entering = new EnteringCellEventArgs(now);
-            EnteringCell?.Invoke(this, entering);
-            if (entering.Cancel) { MoveTo(lastPosition, true); return; }
-            if (entering.NewPosition != null && !entering.NewPosition.Equals(now)) { MoveTo(entering.NewPosition, true); now = entering.NewPosition; }
+            bool hadFocus = grid.Focused;
+            if (lastPosition.Row >= 0) leaving = lastPosition;
+            try
+            {
+                if (leaving != null && !leaving.Equals(now)) LeaveCell?.Invoke(this, leave);
+                if (!leave.Cancel) EnteringCell?.Invoke(this, entering);
+            }
+            finally { leaving = null; }
+            // A message box shown by a handler leaves no control focused when it closes (Mono): the grid takes the focus back.
+            if (hadFocus && !grid.Focused && FindForm() is Form form && !form.ContainsFocus) grid.Focus();
+            if (leave.Cancel || entering.Cancel) { MoveTo(lastPosition, true); SelectCurrentLater(); return; }
+            if (entering.NewPosition != null && !entering.NewPosition.Equals(now)) { MoveTo(entering.NewPosition, true); now = entering.NewPosition; SelectCurrentLater(); }
             lastPosition = now;
             EnteredCell?.Invoke(this, EventArgs.Empty);
+        }
+
+        // A click selects the clicked cell after the move: the cell the focus was sent to is selected again.
+        void SelectCurrentLater()
+        {
+            if (!IsHandleCreated) return;
+            BeginInvoke((Action)(() =>
+            {
+                DataGridViewCell cell = grid.CurrentCell;
+                if (cell == null || cell.Selected) return;
+                suppress++;
+                try { grid.ClearSelection(); if (grid.SelectionMode == DataGridViewSelectionMode.FullRowSelect) cell.OwningRow.Selected = true; else cell.Selected = true; }
+                finally { suppress--; }
+            }));
         }
 
         protected virtual void OnCellClick(ClickEventArgs e)
