@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports ICSharpCode.SharpZipLib.Zip
 
 Namespace Library
@@ -17,8 +18,12 @@ Namespace Library
                         ' The code writes Windows paths; either separator ends the folder part.
                         Dim cut As Integer = spec.LastIndexOfAny(New Char() {"\"c, "/"c})
                         Dim folder As String = If(cut < 0, ".", spec.Substring(0, Math.Max(cut, 1)))
-                        Dim pattern As String = spec.Substring(cut + 1)
-                        For Each filePath As String In Directory.GetFiles(folder, pattern)
+                        ' Windows matches a file pattern without regard to case (Mono's GetFiles with it), and
+                        ' a last ".*" matches a name without extension too.
+                        Dim glob As String = Regex.Escape(spec.Substring(cut + 1)).Replace("\*", ".*").Replace("\?", ".")
+                        If glob.EndsWith("\..*") Then glob = glob.Substring(0, glob.Length - 4) & "(\..*)?"
+                        Dim pattern As New Regex("^" & glob & "$", RegexOptions.IgnoreCase)
+                        For Each filePath As String In Directory.GetFiles(folder).Where(Function(f) pattern.IsMatch(Path.GetFileName(f)))
                             Dim entry As New ZipEntry(Path.GetFileName(filePath)) With {
                                 .DateTime = File.GetLastWriteTime(filePath), .IsUnicodeText = True}
                             zip.PutNextEntry(entry)

@@ -138,12 +138,13 @@ Public Class ZipUtilTests
         Directory.CreateDirectory(Path.Combine(folder, "in"))
         Try
             File.WriteAllText(Path.Combine(folder, "in", "a.TXT"), "データ")
-            File.WriteAllText(Path.Combine(folder, "in", "b.TXT"), "2")
+            ' Matched without regard to case, as on Windows.
+            File.WriteAllText(Path.Combine(folder, "in", "b.txt"), "2")
             Dim zip As New ZipUtil()
             Assert.True(zip.FilePress(New String() {Path.Combine(folder, "in", "*.TXT")}, Path.Combine(folder, "x.zip")))
             Assert.True(zip.Melt(Path.Combine(folder, "x.zip"), Path.Combine(folder, "out")))
             Assert.Equal("データ", File.ReadAllText(Path.Combine(folder, "out", "a.TXT")))
-            Assert.True(File.Exists(Path.Combine(folder, "out", "b.TXT")))
+            Assert.True(File.Exists(Path.Combine(folder, "out", "b.txt")))
             Assert.False(zip.Melt(Path.Combine(folder, "missing.zip"), Path.Combine(folder, "out")))
         Finally
             Directory.Delete(folder, True)
