@@ -26,11 +26,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
         public frmPckaikeiCreatePackage()
         {
-            Text = "会計パッケージ新規作成";
-            FormBorderStyle = FormBorderStyle.FixedDialog;
-            StartPosition = FormStartPosition.CenterParent;
-            MaximizeBox = MinimizeBox = false;
-            ClientSize = new Size(420, 130);
+            PckaikeiDialogLayout.SetFrame(this, "会計パッケージ新規作成", new Size(420, 130));
             Controls.Add(new Label { Text = "会計パッケージ名称", Location = new Point(12, 15), AutoSize = true });
             txtPackageName.SetBounds(140, 12, 260, 22);
             txtPackageName.MaxLength = 50;
@@ -39,13 +35,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             cboCopySource.SetBounds(140, 46, 260, 22);
             cboCopySource.DropDownStyle = ComboBoxStyle.DropDownList;
             Controls.Add(cboCopySource);
-            Button ok = new Button { Text = "OK", Location = new Point(230, 90), Size = new Size(80, 28) };
-            Button cancel = new Button { Text = "キャンセル", Location = new Point(320, 90), Size = new Size(80, 28), DialogResult = DialogResult.Cancel };
-            ok.Click += btnOK_Click;
-            Controls.Add(ok);
-            Controls.Add(cancel);
-            AcceptButton = ok;
-            CancelButton = cancel;
+            PckaikeiDialogLayout.AddOkCancel(this, "OK", new Point(230, 90), new Point(320, 90), btnOK_Click);
         }
 
         protected override void OnLoad(EventArgs e)

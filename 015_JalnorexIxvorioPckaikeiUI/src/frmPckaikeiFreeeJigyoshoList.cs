@@ -20,22 +20,12 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
         public frmPckaikeiFreeeJigyoshoList()
         {
-            Text = "freee事業所選択";
-            FormBorderStyle = FormBorderStyle.FixedDialog;
-            StartPosition = FormStartPosition.CenterParent;
-            MaximizeBox = MinimizeBox = false;
-            ClientSize = new Size(360, 300);
+            PckaikeiDialogLayout.SetFrame(this, "freee事業所選択", new Size(360, 300));
             Controls.Add(new Label { Text = "取り込む事業所を選択してください。", Location = new Point(12, 10), AutoSize = true });
             lstJigyosho.SetBounds(12, 32, 336, 220);
             lstJigyosho.DoubleClick += btnOK_Click;
             Controls.Add(lstJigyosho);
-            Button ok = new Button { Text = "OK", Location = new Point(178, 262), Size = new Size(80, 28) };
-            Button cancel = new Button { Text = "キャンセル", Location = new Point(268, 262), Size = new Size(80, 28), DialogResult = DialogResult.Cancel };
-            ok.Click += btnOK_Click;
-            Controls.Add(ok);
-            Controls.Add(cancel);
-            AcceptButton = ok;
-            CancelButton = cancel;
+            PckaikeiDialogLayout.AddOkCancel(this, "OK", new Point(178, 262), new Point(268, 262), btnOK_Click);
         }
 
         protected override void OnLoad(EventArgs e)

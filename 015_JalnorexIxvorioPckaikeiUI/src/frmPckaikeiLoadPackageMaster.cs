@@ -30,11 +30,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
         public frmPckaikeiLoadPackageMaster()
         {
-            Text = "マスタ読込";
-            FormBorderStyle = FormBorderStyle.FixedDialog;
-            StartPosition = FormStartPosition.CenterParent;
-            MaximizeBox = MinimizeBox = false;
-            ClientSize = new Size(460, 220);
+            PckaikeiDialogLayout.SetFrame(this, "マスタ読込", new Size(460, 220));
             Controls.Add(new Label { Text = "マスタファイル", Location = new Point(12, 15), AutoSize = true });
             txtFile.SetBounds(120, 12, 240, 22);
             Controls.Add(txtFile);
@@ -45,13 +41,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             AddNumber("名称列", numName, 1, 76);
             AddNumber("開始行", numStart, 1, 106);
             AddNumber("親科目コード列(0:なし)", numParent, 0, 136);
-            Button ok = new Button { Text = "読込", Location = new Point(270, 180), Size = new Size(80, 28) };
-            Button cancel = new Button { Text = "キャンセル", Location = new Point(366, 180), Size = new Size(80, 28), DialogResult = DialogResult.Cancel };
-            ok.Click += btnOK_Click;
-            Controls.Add(ok);
-            Controls.Add(cancel);
-            AcceptButton = ok;
-            CancelButton = cancel;
+            PckaikeiDialogLayout.AddOkCancel(this, "読込", new Point(270, 180), new Point(366, 180), btnOK_Click);
         }
 
         private void AddNumber(string caption, NumericUpDown number, int minimum, int top)
