@@ -113,7 +113,7 @@ Public Module Program
     End Sub
 
     ''' <summary>Loads the string and hex values of a .reg file's HKEY_CURRENT_USER keys into the registry.</summary>
-    Private Sub ImportRegistry(ByVal file As String)
+    Public Sub ImportRegistry(ByVal file As String)
         Dim key As RegistryKey = Nothing
         For Each line As String In IO.File.ReadAllLines(file).Select(Function(l) l.Trim())
             If line.StartsWith("[HKEY_CURRENT_USER\") Then

@@ -9,6 +9,7 @@ Friend Module Db
     Public Const Office As String = "TestH14"
 
     Public Function Ctx() As UserContextData
+        LoadSettings()
         Dim c As New UserContextData With {.JimushoID = Office}
         c.User.UserID = "h14user"
         Return c
@@ -33,6 +34,7 @@ Friend Module Db
 
     ''' <summary>Empties the office's client tables, then adds the clients (naibuID, "K" & naibuID) with one Zai row each.</summary>
     Public Sub Reset(ByVal ParamArray naibuIDs As Integer())
+        LoadSettings()
         For Each t As String In {"M_CmmKomonsakiInfo", "M_CmmKomonsakiShoriKbn"}
             Exec("DELETE FROM " & t & " WHERE JimushoID = @p0", Office)
         Next
@@ -42,6 +44,13 @@ Friend Module Db
             Exec("INSERT INTO M_CmmKomonsakiShoriKbn (JimushoID, NaibuID, SubSystemID, SubSystemUseFlg, DataVersion, FromJigyoNendo, ToJigyoNendo) VALUES (@p0, @p1, 'Zai', 1, 1, '2024-04-01', '2025-03-31')",
                  Office, n)
         Next
+    End Sub
+
+    ''' <summary>Loads the registry settings that the start puts in place (bin/registry.reg of test.sh) once, as Pap05.exe does.</summary>
+    Private Sub LoadSettings()
+        Static loaded As Boolean
+        If Not loaded Then Pap05Main.Program.ImportRegistry(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.reg"))
+        loaded = True
     End Sub
 
     Public Function ClientName(ByVal naibuID As Integer) As Object
