@@ -21,9 +21,10 @@ status=0
 shopt -s nullglob
 for dll in bin/*.Tests.dll; do
   name=$(basename "$dll" .dll)
+  # The tests of an assembly share the stand-in's database: they run one after another (-parallel none).
   # Mono can hang unloading the test domain after the results are written: a run that is cut off
   # then counts by its results file (a missing file fails).
-  timeout -k 10 300 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -xml "TestResults/$name.xml"
+  timeout -k 10 300 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none -xml "TestResults/$name.xml"
   rc=$?; [ $rc -eq 0 ] || { [ $rc -eq 124 ] && [ -s "TestResults/$name.xml" ]; } || status=1
 done
 python3 - <<'PY' || status=1
