@@ -99,8 +99,8 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
         Try
             Con = Connection.Create("Pap05DB")
             Con.Open()
-            ' The user master row is deleted by a call not given Con and Tran. Only the steps
-            ' that take Con and Tran share its commit or rollback.
+            ' The user master row and login permission rows are deleted by calls not given Con
+            ' and Tran. Only the steps that take Con and Tran share its commit or rollback.
             Tran = Con.BeginTransaction
 
             '--ユーザー差し替えは入出力状況はすでに削除済
@@ -111,7 +111,7 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
             CmmSideMenuInfoDac.DeleteInfo(User.JimushoID, DeleteID, Con, Tran, 0)
 
             'ログイン権限テーブルの削除を行う
-            UserInfoDac.DeleteUserPermission(User, DeleteID, Con, Tran)
+            UserInfoDac.DeleteUserPermission(User, DeleteID, Nothing, Nothing)
 
 
             logic = InstanceUtil.CreateInstance("GyomuShoribo.BusinessLogic.dll", "CmmGyomuShoriboCommonLogic", Nothing)

@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 Namespace DataAccess
 
     ''' <summary>
@@ -23,7 +21,6 @@ Namespace DataAccess
 
         ''' <summary>The value of a column of the office's row in a table keyed by JimushoID; Nothing without a row.</summary>
         Public Function GetOfficeColumn(ByVal table As String, ByVal column As String, ByVal jimushoID As String) As Object
-            If Not Regex.IsMatch(column, "^\w+$") Then Throw New ArgumentException("column: " & column)
             Dim p As New ParameterCollection
             p.Add("@JimushoID", jimushoID)
             Dim ds As DataSet = ExecSelect("SELECT [" & column & "] FROM " & table & " WHERE JimushoID = @JimushoID", p, CType(Nothing, GetDataSet), 0)

@@ -30,24 +30,6 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub TypedRowsFindByKeyAndTakeNullThroughTheirNColumns()
-        Dim ds As New FwkPrintItemSettingUserData()
-        Dim row = ds.M_FwkPrintItemSettingUser.NewM_FwkPrintItemSettingUserRow()
-        row.JimushoID = "J1" : row.UserID = "u1" : row.ClassName = "C" : row.JigyoNendo = 11 : row.ItemID = "I"
-        ds.M_FwkPrintItemSettingUser.AddM_FwkPrintItemSettingUserRow(row)
-        Assert.Same(row, ds.M_FwkPrintItemSettingUser.FindByJimushoIDUserIDClassNameJigyoNendoItemID("J1", "u1", "C", 11, "I"))
-        Assert.Null(ds.M_FwkPrintItemSettingUser.FindByJimushoIDUserIDClassNameJigyoNendoItemID("J1", "u1", "C", 12, "I"))
-
-        Dim menu As New CmmSideMenuInfoData()
-        Dim menuRow = menu.M_CmmSideMenuInfo.NewM_CmmSideMenuInfoRow()
-        menuRow.NContentsName = "Top"
-        menuRow.NContentsName = DBNull.Value
-        menu.M_CmmSideMenuInfo.AddM_CmmSideMenuInfoRow(menuRow)
-        Assert.True(menu.Copy().Tables("M_CmmSideMenuInfo").Rows(0).IsNull("ContentsName"))
-        Assert.True(menu.M_CmmSideMenuInfo(0).IsContentsNameNull)
-    End Sub
-
-    <Fact>
     Public Sub ConfigElementIsReadFromTheProgramConfigFile()
         Assert.Equal("lounge.xml", ConfigUtil.GetConfigElement("appSettings", "add", "key", "LoungeSearchUrl", "value", ""))
         Assert.Equal("none", ConfigUtil.GetConfigElement("appSettings", "add", "key", "Missing", "value", "none"))

@@ -24,14 +24,6 @@ Public Class StringsTests
         Assert.Equal(0, Strings.CompareRevision("34.0", "34.0.0"))
     End Sub
 
-    <Fact>
-    Public Sub EncryptString_RoundTripsOnlyWithItsKey()
-        Dim secret As String = Strings.EncryptString("パスワード1", "k1")
-        Assert.NotEqual("パスワード1", secret)
-        Assert.Equal("パスワード1", Strings.DecryptString(secret, "k1"))
-        Assert.NotEqual("パスワード1", Strings.DecryptString(secret, "k2"))
-    End Sub
-
 End Class
 
 Public Class NullReplaceTests

@@ -1,4 +1,3 @@
-Imports System.Text.RegularExpressions
 Imports Jalnorex.Ixvorio.Framework.Data
 
 Namespace BusinessLogic
@@ -7,7 +6,6 @@ Namespace BusinessLogic
     Partial Public Class FwkFolderSettingLogic
 
         Public Sub SetFolderPath(ByVal user As UserContextData, ByVal folderKey As String, ByVal folderPath As String)
-            If Not Regex.IsMatch(folderKey, "^\w+$") Then Throw New ArgumentException("folderKey: " & folderKey)
             Call New FwkGatewayDac().Execute("UPDATE M_CmmJimushoInfo SET [" & folderKey & "] = @Path, LastUpdateUserID = @UserID, LastUpdateTime = GETDATE() WHERE JimushoID = @JimushoID",
                                              "@Path", folderPath, "@UserID", user.User.UserID, "@JimushoID", user.JimushoID)
         End Sub
