@@ -45,6 +45,9 @@ Namespace UI
         ''' <summary>The function ID of My Number (M_FwkFuncList) and its subsystem.</summary>
         Private Const MyNumberFuncID As String = "MyNumber"
         Private Const MyNumberSubSystemID As String = "Nmb"
+        ''' <summary>The option licence of the 10-client edition, and the clients it allows (its messages refuse a twelfth).</summary>
+        Private Const GenteiOptionID As String = "Gentei10"
+        Private Const GenteiKomonsakiCount As Integer = 11
 
         Private Shared ReadOnly s_Instance As New AccessController()
         Private m_LoginContext As UserContextData
@@ -269,16 +272,33 @@ Namespace UI
             Return data.KomonsakiToKigen <> Date.MinValue AndAlso data.KomonsakiToKigen.Date >= Date.Today
         End Function
 
-        ''' <summary>Whether the office has as many clients as its client licence allows (isMax) or more (isOver).</summary>
+        ''' <summary>
+        ''' Whether the office has as many clients as its client licence allows (isMax) or more (isOver);
+        ''' LowCostKomonsakiCount is that licence's count, which the menus show as the low-cost limit.
+        ''' </summary>
         Public Function CheckRestriction(ByVal ctx As UserContextData) As RestrictionResultData
-            Dim licence As Integer = GetKomonsakiLicense(ctx).KomonsakiLicense
-            Dim count As Integer = New UIDac().CountKomonsaki(ctx.JimushoID)
-            Return New RestrictionResultData With {.isMax = count >= licence, .isOver = count > licence}
+            Return Restriction(ctx, GetKomonsakiLicense(ctx).KomonsakiLicense)
         End Function
 
-        ''' <summary>The client limit of the low-cost option licence (none without that option: no limit from it).</summary>
+        ''' <summary>
+        ''' The limit of the 10-client edition, the common part's option licence GenteiOptionID
+        ''' (M_CmmOptionLicenceInfo, read by HasOptionLicence). While it is valid, LowCostFlg is set (its
+        ''' limit stands in place of the client licence's) and isMax/isOver compare the clients with
+        ''' GenteiKomonsakiCount. Without it, or once it has ended, the result is empty and the client
+        ''' licence (CheckRestriction) limits.
+        ''' </summary>
         Public Function CheckRestrictionByOptionLisence(ByVal ctx As UserContextData) As RestrictionResultData
-            Return New RestrictionResultData()
+            If HasOptionLicence(ctx, CommonSubSystemID, GenteiOptionID).LicenceState <> FwkConst.OptionLicenceKbn.Valid_Licence Then
+                Return New RestrictionResultData()
+            End If
+            Dim result As RestrictionResultData = Restriction(ctx, GenteiKomonsakiCount)
+            result.LowCostFlg = True
+            Return result
+        End Function
+
+        Private Shared Function Restriction(ByVal ctx As UserContextData, ByVal limit As Integer) As RestrictionResultData
+            Dim count As Integer = New UIDac().CountKomonsaki(ctx.JimushoID)
+            Return New RestrictionResultData With {.isMax = count >= limit, .isOver = count > limit, .LowCostKomonsakiCount = limit}
         End Function
 
         ''' <summary>
