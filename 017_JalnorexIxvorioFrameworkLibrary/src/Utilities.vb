@@ -56,20 +56,52 @@ Namespace Library
     End Class
 
     ''' <summary>
-    ''' Files of the cloud service. Stand-in: this build has no cloud service to reach (the
-    ''' program runs in local mode), so each call ends in an exception that the callers report.
+    ''' Files of the cloud service, through its web API at the setting SystemInfo\CloudServiceURL:
+    ''' the cloud holds the program folder's files (by their path under SystemInfo\ePAPFolder), and
+    ''' unpacks an uploaded zip where its database server reads it. A service that can't be reached
+    ''' ends in Pap05InvalidOperationException, a file it does not hold in FileNotFoundException.
     ''' </summary>
     Public Class CloudUtil
 
-        ''' <summary>Downloads the cloud file at path and returns the local copy's path.</summary>
+        ''' <summary>Downloads the cloud's copy of the file at path and returns the local copy's path.</summary>
         Public Function FileDownload(ByVal path As String) As String
-            Throw New Pap05InvalidOperationException("クラウドサービスに接続できません。[" & path & "]")
+            Dim root As String = RegUtil.GetSettingString("ePAPFolder", "SystemInfo")
+            Dim name As String = If(root <> "" AndAlso path.StartsWith(root, StringComparison.OrdinalIgnoreCase), path.Substring(root.Length), path)
+            Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "JalnorexSoftware", "ePAP", "Temp", "Cloud")
+            Dim local As String = IO.Path.Combine(folder, path.Substring(path.LastIndexOfAny({"/"c, "\"c}) + 1))
+            Directory.CreateDirectory(folder)
+            Service(path, Sub(client) client.DownloadFile(ServiceUrl("File/Download") & "?path=" & Uri.EscapeDataString(name), local))
+            Return local
         End Function
 
-        ''' <summary>Uploads a zip file; returns the service's file list (a FileListModel).</summary>
+        ''' <summary>Uploads a zip file; returns the service's file list (a FileListModel), the unpacked folder first.</summary>
         Public Function ZipFileUpload(ByVal authKey As Object, ByVal zipPath As String) As Object
-            Throw New Pap05InvalidOperationException("クラウドサービスに接続できません。[" & zipPath & "]")
+            Dim answer As Byte() = Nothing
+            Service(zipPath, Sub(client)
+                                 client.Headers("AuthKey") = NullReplace.NStr(authKey)
+                                 answer = client.UploadData(ServiceUrl("File/ZipUpload"), File.ReadAllBytes(zipPath))
+                             End Sub)
+            Using stream As New MemoryStream(answer)
+                Return New Runtime.Serialization.Json.DataContractJsonSerializer(GetType(Jalnorex.EpapCloud.EpapWebapi.Model.FileListModel)).ReadObject(stream)
+            End Using
         End Function
+
+        Private Shared Function ServiceUrl(ByVal operation As String) As String
+            Return RegUtil.GetSettingString("CloudServiceURL", "SystemInfo").TrimEnd("/"c) & "/webapi/" & operation
+        End Function
+
+        Private Shared Sub Service(ByVal path As String, ByVal work As Action(Of Net.WebClient))
+            Try
+                Using client As New Net.WebClient()
+                    work(client)
+                End Using
+            Catch ex As Net.WebException When TypeOf ex.Response Is Net.HttpWebResponse AndAlso
+                                              DirectCast(ex.Response, Net.HttpWebResponse).StatusCode = Net.HttpStatusCode.NotFound
+                Throw New FileNotFoundException("クラウドサービスにファイルがありません。[" & path & "]", path, ex)
+            Catch ex As Net.WebException
+                Throw New Pap05InvalidOperationException("クラウドサービスに接続できません。[" & path & "]", ex)
+            End Try
+        End Sub
 
     End Class
 

@@ -1,6 +1,7 @@
 Imports System.Data.SqlClient
 Imports Jalnorex.Ixvorio.Framework.Data
 Imports Jalnorex.Ixvorio.Framework.DataAccess
+Imports Jalnorex.Ixvorio.Framework.Library
 
 Namespace BusinessLogic
 
@@ -28,9 +29,9 @@ Namespace BusinessLogic
             Return result
         End Function
 
-        ''' <summary>This program is the desktop (on-premises) edition: never the cloud edition.</summary>
+        ''' <summary>The cloud edition: the setting SystemInfo\CloudKbn is "1", as the UI's AccessController reads it.</summary>
         Public Function isCloud(ByVal user As UserContextData) As Boolean
-            Return False
+            Return RegUtil.GetSettingString("CloudKbn", "SystemInfo") = "1"
         End Function
 
         ''' <summary>Whether the program runs in a remote desktop session.</summary>

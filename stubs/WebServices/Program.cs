@@ -45,6 +45,7 @@ public static class Program
             switch (parts[0].ToLowerInvariant())
             {
                 case "formprovider": Soap.FormProvider(ctx); break;
+                case "cloud" when rest.StartsWith("webapi/"): CloudFiles.Handle(ctx, rest["webapi/".Length..]); break;
                 case "cloud": Soap.CloudService(ctx); break;
                 case "storage": Storage.Handle(ctx, rest); break;
                 case "freee": Freee.Handle(ctx, rest); break;
