@@ -86,14 +86,8 @@ Public Class MenuTests
         Return frm.Controls.Find(name, True).Single()
     End Function
 
-    Private Shared Sub Handler(ByVal frm As Form, ByVal name As String)
-        frm.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
-    End Sub
-
     Private Shared Function Ctx() As UserContextData
-        Dim c As New UserContextData With {.JimushoID = Office, .SubSystemID = "Cmm"}
-        c.User.UserID = "admin"
-        Return c
+        Return AdminContext(Office)
     End Function
 
     ''' <summary>
@@ -106,22 +100,6 @@ Public Class MenuTests
              "VALUES (@p0, @p1, @p2, @p3, @p3, @p4, 0, 1, @p5, @p6, @p7, 31)", Office, naibuID, id, key, kojin, fromDate, fromDate.AddYears(1).AddDays(-1), shimebi)
         Exec("INSERT INTO M_CmmKomonsakiShoriKbn (JimushoID, NaibuID, SubSystemID, SubSystemUseFlg, FromJigyoNendo, ToJigyoNendo, DataVersion, ShorijokyoKbn) " &
              "VALUES (@p0, @p1, 'Zai', 1, @p2, @p3, 1, 0)", Office, naibuID, fromDate, fromDate.AddYears(1).AddDays(-1))
-    End Sub
-
-    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values As Object()) As Object
-        Using con As SqlConnection = Connection.Create("Pap05DB")
-            con.Open()
-            Using cmd As New SqlCommand(sql, con)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Private Shared Sub Exec(ByVal sql As String, ByVal ParamArray values As Object())
-        Scalar(sql, values)
     End Sub
 
 End Class

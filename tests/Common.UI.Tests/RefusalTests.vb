@@ -55,16 +55,4 @@ Public Class RefusalTests
         Return p
     End Function
 
-    Private Shared Sub Exec(ByVal sql As String, ByVal ParamArray values As Object())
-        Using con As SqlConnection = Connection.Create("Pap05DB")
-            con.Open()
-            Using cmd As New SqlCommand(sql, con)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
 End Class

@@ -1,0 +1,35 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Jalnorex.Ixvorio.Framework.Data
+Imports Jalnorex.Ixvorio.Framework.DataAccess
+
+''' <summary>What the screen tests share: SQL on Pap05DB with the values @p0, @p1, ..., a screen's private event handler, the office's admin.</summary>
+Public Module ScreenTestUtil
+
+    Public Function Scalar(ByVal sql As String, ByVal ParamArray values As Object()) As Object
+        Using con As SqlConnection = Connection.Create("Pap05DB")
+            con.Open()
+            Using cmd As New SqlCommand(sql, con)
+                For i As Integer = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Public Sub Exec(ByVal sql As String, ByVal ParamArray values As Object())
+        Scalar(sql, values)
+    End Sub
+
+    Public Function AdminContext(ByVal office As String) As UserContextData
+        Dim c As New UserContextData With {.JimushoID = office, .SubSystemID = "Cmm"}
+        c.User.UserID = "admin"
+        Return c
+    End Function
+
+    Public Sub Handler(ByVal frm As Form, ByVal name As String, ByVal ParamArray args As Object())
+        frm.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)
+    End Sub
+
+End Module
