@@ -7,8 +7,9 @@ Imports Xunit
 
 ''' <summary>
 ''' Client selection and a client menu on the display, joined as the top menu joins them (office
-''' TestH21): the filters of frmCmmKomonsakiSelect and the client its F10 writes to the opener's
-''' context; frmCmmHojinMenu saving its completion flags on close.
+''' TestH21): the filters of frmCmmKomonsakiSelect (its staff combo is filled by data binding) and
+''' the client its F10 writes to the opener's context; frmCmmHojinMenu saving its completion flags
+''' on close.
 ''' </summary>
 Public Class MenuTests
 
@@ -60,6 +61,30 @@ Public Class MenuTests
         Assert.Equal(2101, opener.UserContext.Komonsaki.NaibuID)
         Assert.Equal("29101", opener.UserContext.Komonsaki.KomonsakiID)
         Assert.Equal(New Date(2025, 3, 31), opener.UserContext.Komonsaki.ToJigyoNendo)
+    End Sub
+
+    <Fact>
+    Public Sub AStaffChosenInTheBoundStaffComboNarrowsTheList()
+        Exec("UPDATE M_CmmKomonsakiInfo SET TantoshaName1 = N'鈴木' WHERE JimushoID = @p0 AND NaibuID = 2102", Office)
+        Dim opener As New FormBase With {.UserContext = Ctx()}
+        opener.Show()
+        Dim seen As New List(Of Object)
+        Dim frm As New frmCmmKomonsakiSelect(opener) With {.BusinessKbn = "H", .MultiSelect = False, .NendoEnabled = True}
+        AddHandler frm.Shown, Sub()
+                                  frm.DialogResult = DialogResult.Cancel
+                                  Dim tanto = DirectCast(Find(frm, "cboTanto"), JalnorexComboEditor)
+                                  Dim sheet = DirectCast(Find(frm, "Sheet1"), GrapeCity.Win.ElTabelle.Sheet)
+                                  ' "すべて", then the staff as the user moves down the list.
+                                  tanto.SelectedIndex = 1
+                                  seen.AddRange({tanto.SelectedItem.Content, sheet.MaxRows, CInt(sheet(0, 0).Value)})
+                              End Sub
+        Try
+            FormController.Instance.ShowDialog(frm, opener, Nothing)
+        Finally
+            frm.Dispose()
+            opener.Close()
+        End Try
+        Assert.Equal(New Object() {"鈴木", 1, 2102}, seen.ToArray())
     End Sub
 
     <Fact>

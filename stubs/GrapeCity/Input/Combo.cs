@@ -1,5 +1,5 @@
 // Stand-in for the InputMan combo box (Combo), built on ComboBox: items are ComboItems with a
-// Content (shown) and a Value.
+// Content (shown) and a Value; a combo bound to a DataSource holds its rows as such items too.
 using System;
 using System.Collections;
 using System.ComponentModel;
@@ -19,6 +19,13 @@ namespace GrapeCity.Win.Input
         public void AddRange(ComboItem[] items) { foreach (ComboItem item in items) List.Add(item); }
         public int IndexOf(ComboItem item) => List.IndexOf(item);
         public void Remove(ComboItem item) => List.Remove(item);
+
+        // A bound combo's rows, as ComboItems: data binding has put the rows in the box itself.
+        internal void Bind(IList rows, Func<object, ComboItem> item)
+        {
+            InnerList.Clear();
+            foreach (object row in rows) InnerList.Add(item(row));
+        }
 
         protected override void OnInsertComplete(int index, object value) => owner.Items.Insert(index, value);
         protected override void OnRemoveComplete(int index, object value) => owner.Items.RemoveAt(index);
@@ -40,7 +47,7 @@ namespace GrapeCity.Win.Input
 
         public new ComboItem SelectedItem
         {
-            get => base.SelectedItem as ComboItem;
+            get => SelectedIndex >= 0 && SelectedIndex < Items.Count ? Items[SelectedIndex] : null;
             set => SelectedIndex = IndexOfItem(value);
         }
 
@@ -115,7 +122,7 @@ namespace GrapeCity.Win.Input
         {
             if (quiet) { lastIndex = SelectedIndex; return; }
             if (reverting) return;
-            var args = new TextChangingEventArgs(SelectedIndex >= 0 ? Convert.ToString(Items[SelectedIndex].Content) : "");
+            var args = new TextChangingEventArgs(Convert.ToString(SelectedItem?.Content));
             reverting = true;
             try
             {
@@ -126,6 +133,13 @@ namespace GrapeCity.Win.Input
             if (args.Cancel) return;
             lastIndex = SelectedIndex;
             base.OnSelectedIndexChanged(e);
+        }
+
+        // A combo filled by data binding (DataSource) has its rows in Items, as an item-filled one.
+        protected override void SetItemsCore(IList items)
+        {
+            base.SetItemsCore(items);
+            Items.Bind(items, row => new ComboItem { Content = GetItemText(row), Value = FilterItemOnProperty(row, ValueMember) });
         }
 
         public void BeginInit() { }
