@@ -644,8 +644,10 @@ namespace GrapeCity.Win.ElTabelle
         void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
         {
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || e.ColumnIndex >= maxColumns) return;
-            // A button with its own text shows that text, whatever value the cell holds.
-            if (this[e.ColumnIndex, e.RowIndex].Editor is ButtonEditor button && button.Text != null) { e.Value = button.Text; e.FormattingApplied = true; }
+            // A button or link with its own text shows that text, whatever value the cell holds.
+            GridEditor editor = this[e.ColumnIndex, e.RowIndex].Editor;
+            string own = editor is ButtonEditor button ? button.Text : (editor as LinkLabelEditor)?.Text;
+            if (own != null) { e.Value = own; e.FormattingApplied = true; }
             else if (IsItemIndex(e.ColumnIndex, e.RowIndex, out _, out _)) { e.Value = TextOf(e.ColumnIndex, e.RowIndex); e.FormattingApplied = true; }
             bool enabled = Columns[e.ColumnIndex].State.Enabled && !(grid.Rows[e.RowIndex].Tag is PartState r && !r.Enabled)
                 && !(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Tag is PartState c && !c.Enabled);
