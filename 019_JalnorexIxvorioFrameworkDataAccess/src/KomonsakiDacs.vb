@@ -184,7 +184,7 @@ Namespace DataAccess
             Dim p As New ParameterCollection
             p.Add("@JimushoID", jimushoID)
             p.Add("@SubSystemID", subSystemID)
-            Return ExecSelect("SELECT SubSystemID, DataVersion, Revision, DisplayVersion FROM T_FwkVersionControl " &
+            Return ExecSelect("SELECT SubSystemID, DataVersion, Revision, DisplayVersion, LastUpdateTime FROM T_FwkVersionControl " &
                               "WHERE JimushoID = @JimushoID AND SubSystemID = @SubSystemID ORDER BY DataVersion DESC", p, CType(Nothing, GetDataSet), 0)
         End Function
 

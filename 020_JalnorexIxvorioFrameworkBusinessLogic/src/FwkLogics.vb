@@ -98,16 +98,17 @@ Namespace BusinessLogic
     Partial Public Class FwkModuleDownLoadLogic
         Inherits BusinessLogicBase
 
-        ''' <summary>Table UpdateHistory: DisplayVersion, Revision, UpdateDate, DocumentPath (empty: no documents ship).</summary>
+        ''' <summary>Table UpdateHistory: UpdateDate (when the version was recorded), DisplayVersion, Revision, DocumentPath (empty: no documents ship).</summary>
         Public Function GetUpdateHistory(ByVal user As UserContextData, ByVal subSystemID As String) As DataSet
             Dim ds As DataSet = New VersionControlDac().GetVersionList(user.JimushoID, subSystemID)
             Dim result As New DataSet
             Dim t As DataTable = result.Tables.Add("UpdateHistory")
+            t.Columns.Add("UpdateDate", GetType(Date))
             t.Columns.Add("DisplayVersion", GetType(String))
             t.Columns.Add("Revision", GetType(String))
             t.Columns.Add("DocumentPath", GetType(String))
             For Each r As DataRow In ds.Tables(0).Rows
-                t.Rows.Add(r("DisplayVersion"), r("Revision"), "")
+                t.Rows.Add(r("LastUpdateTime"), r("DisplayVersion"), r("Revision"), "")
             Next
             Return result
         End Function

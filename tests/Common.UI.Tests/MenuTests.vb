@@ -9,7 +9,7 @@ Imports Xunit
 ''' Client selection and a client menu on the display, joined as the top menu joins them (office
 ''' TestH21): the filters of frmCmmKomonsakiSelect (its staff combo is filled by data binding) and
 ''' the client its F10 writes to the opener's context; frmCmmHojinMenu saving its completion flags
-''' on close.
+''' on close; the history cell of the info menu's version screen.
 ''' </summary>
 Public Class MenuTests
 
@@ -85,6 +85,35 @@ Public Class MenuTests
             opener.Close()
         End Try
         Assert.Equal(New Object() {"鈴木", 1, 2102}, seen.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub TheVersionScreensHistoryCellOpensTheUpdateHistory()
+        Exec("DELETE FROM T_FwkVersionControl WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmCommonVersionCheckList WHERE JimushoID = @p0", Office)
+        Exec("INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES (@p0, 'Fwk', 1, '10.0.1', '10.0')", Office)
+        Exec("INSERT INTO M_CmmCommonVersionCheckList (JimushoID, SubSystemID, TargetAssemblyFileName, SortNumber) VALUES (@p0, 'Fwk', 'Framework.UI.dll', 1)", Office)
+        ' The screen reads the install type (LocalType) from the registry settings that the start loads.
+        Pap05Main.Program.ImportRegistry(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.reg"))
+        Dim opened As String = Nothing
+        Using opener As New FormBase With {.UserContext = Ctx()}, timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       Dim history = Application.OpenForms.OfType(Of frmCmmUpdateHistory)().FirstOrDefault()
+                                       If history Is Nothing Then Return
+                                       timer.Stop()
+                                       opened = Find(history, "lblSystemName").Text
+                                       history.Close()
+                                   End Sub
+            FormController.Instance.Open("frmCmmVersionInfo", opener, Nothing)
+            Dim screen As Form = FormController.Instance.OpenForms.OfType(Of frmCmmVersionInfo)().Single()
+            Dim grid = DirectCast(Find(screen, "shtVersion").Controls(0).Controls(0), DataGridView)
+            ' The code's history column (m_UpdateHistory = 6): it shows 表示, and a click on it opens the history.
+            Assert.Equal("表示", grid.Rows(0).Cells(6).FormattedValue)
+            timer.Start()
+            GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(6, 0)})
+            screen.Close()
+        End Using
+        Assert.Equal("基本システム", opened)
     End Sub
 
     <Fact>
