@@ -13,6 +13,7 @@ namespace GrapeCity.Win.ElTabelle
     {
         public GridEditor Editor;
         public bool Enabled = true;
+        public bool? CellEnabled;       // a cell's own Enabled (null: its column's and row's)
         public bool CanActivate = true;
         public bool Lock;
         public bool Hidden;
@@ -41,7 +42,21 @@ namespace GrapeCity.Win.ElTabelle
         public Font Font { get => Inner.Style.Font ?? sheet.Font; set => Inner.Style.Font = value; }
         public AlignHorizontal AlignHorizontal { get => Sheet.FromAlignment(Inner.Style.Alignment); set => Inner.Style.Alignment = Sheet.ToAlignment(value); }
         public GridEditor Editor { get => State.Editor ?? sheet.Columns[Column].Editor; set { State.Editor = value; sheet.ApplyEditor(Column, Row, value); } }
-        public bool Enabled { get => State.Enabled; set { State.Enabled = value; sheet.RefreshCell(Column, Row); } }
+        // A disabled column or row disables its cells; a cell enabled or disabled since keeps its own setting.
+        public bool Enabled
+        {
+            get => (Inner.Tag as PartState)?.CellEnabled ?? (sheet.Columns[Column].Enabled && sheet.Rows[Row].Enabled);
+            set { State.CellEnabled = value; sheet.RefreshCell(Column, Row); }
+        }
+
+        // A column (row -1) or row (column -1) set Enabled: its cells follow it again.
+        internal static void ForgetEnabled(Sheet sheet, int column, int row)
+        {
+            foreach (DataGridViewRow r in sheet.grid.Rows)
+                if (row < 0 || r.Index == row)
+                    foreach (DataGridViewCell c in r.Cells)
+                        if ((column < 0 || c.ColumnIndex == column) && c.Tag is PartState state) state.CellEnabled = null;
+        }
         public bool CanActivate { get => State.CanActivate; set => State.CanActivate = value; }
         public bool Lock { get => State.Lock; set => State.Lock = value; }
         public string Key => sheet.Columns[Column].Key;
@@ -64,7 +79,7 @@ namespace GrapeCity.Win.ElTabelle
         public bool Visible { get => !Hidden; set => Hidden = !value; }
         public string DataField { get => State.DataField; set { State.DataField = value ?? ""; sheet.fieldsFromData = false; } }
         public string Key { get => State.Key; set => State.Key = value ?? ""; }
-        public bool Enabled { get => State.Enabled; set { State.Enabled = value; sheet.grid.InvalidateColumn(Index); } }
+        public bool Enabled { get => State.Enabled; set { State.Enabled = value; Cell.ForgetEnabled(sheet, Index, -1); sheet.grid.InvalidateColumn(Index); } }
         public bool CanActivate { get => State.CanActivate; set => State.CanActivate = value; }
         public bool Lock { get => State.Lock; set => State.Lock = value; }
         public GridEditor Editor { get => State.Editor; set { State.Editor = value; sheet.ApplyColumnEditor(Index, value); } }
@@ -101,7 +116,7 @@ namespace GrapeCity.Win.ElTabelle
         // which takes no transparent colour under Mono.
         public Color BackColor { get => Inner.DefaultCellStyle.BackColor; set => Inner.DefaultCellStyle.BackColor = value.A < 255 ? Color.Empty : value; }
         public Color ForeColor { get => Inner.DefaultCellStyle.ForeColor; set => Inner.DefaultCellStyle.ForeColor = value; }
-        public bool Enabled { get => State.Enabled; set { State.Enabled = value; sheet.grid.InvalidateRow(Index); } }
+        public bool Enabled { get => State.Enabled; set { State.Enabled = value; Cell.ForgetEnabled(sheet, -1, Index); sheet.grid.InvalidateRow(Index); } }
         public bool Lock { get => State.Lock; set => State.Lock = value; }
         public GridEditor Editor { get => State.Editor; set { State.Editor = value; for (int c = 0; c < sheet.MaxColumns; c++) sheet.ApplyEditor(c, Index, value); } }
         public int MaxContentHeight => Inner.GetPreferredHeight(Index, DataGridViewAutoSizeRowMode.AllCells, true);

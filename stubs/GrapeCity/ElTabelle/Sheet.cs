@@ -312,7 +312,7 @@ namespace GrapeCity.Win.ElTabelle
         {
             if (editType == EditType.ReadOnly || editType == EditType.ReadOnlyMode || editType == EditType.NotAllowEdit || editType == EditType.View) return false;
             PartState cell = CellState(column, row), col = Columns[column].State, r = RowState(row);
-            if (!cell.Enabled || !col.Enabled || !r.Enabled || !cell.CanActivate || !col.CanActivate) return false;
+            if (!this[column, row].Enabled || !cell.CanActivate || !col.CanActivate) return false;
             if (Protect && (cell.Lock || col.Lock || r.Lock)) return false;
             GridEditor editor = this[column, row].Editor;
             return !(editor is TextEditor t && t.ReadOnly) && !(editor is LinkLabelEditor) && !(editor is ButtonEditor);
@@ -541,7 +541,7 @@ namespace GrapeCity.Win.ElTabelle
                     if (from?.Editor != null) ApplyEditor(column, row, from.Editor);
                     grid.Rows[row].Cells[column].Style = new DataGridViewCellStyle(item.Value.Style);
                     PartState to = CellState(column, row);
-                    if (from != null) { to.Editor = from.Editor; to.Enabled = from.Enabled; to.CanActivate = from.CanActivate; to.Border = from.Border; to.Borders = from.Borders; }
+                    if (from != null) { to.Editor = from.Editor; to.CellEnabled = from.CellEnabled; to.CanActivate = from.CanActivate; to.Border = from.Border; to.Borders = from.Borders; }
                 }
                 SetValue(column, row, item.Value.Value, true);
             }
@@ -649,9 +649,7 @@ namespace GrapeCity.Win.ElTabelle
             string own = editor is ButtonEditor button ? button.Text : (editor as LinkLabelEditor)?.Text;
             if (own != null) { e.Value = own; e.FormattingApplied = true; }
             else if (IsItemIndex(e.ColumnIndex, e.RowIndex, out _, out _)) { e.Value = TextOf(e.ColumnIndex, e.RowIndex); e.FormattingApplied = true; }
-            bool enabled = Columns[e.ColumnIndex].State.Enabled && !(grid.Rows[e.RowIndex].Tag is PartState r && !r.Enabled)
-                && !(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Tag is PartState c && !c.Enabled);
-            if (enabled) return;
+            if (this[e.ColumnIndex, e.RowIndex].Enabled) return;
             if (!DisabledBackColor.IsEmpty) e.CellStyle.BackColor = DisabledBackColor;
             e.CellStyle.ForeColor = SystemColors.GrayText;
         }
