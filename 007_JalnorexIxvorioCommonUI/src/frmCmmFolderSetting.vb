@@ -350,9 +350,9 @@ Public Class frmCmmFolderSetting
     End Sub
 
     Private Sub txtFolderPath_TextChanging(sender As Object, e As GrapeCity.Win.Input.TextChangingEventArgs) Handles txtFolderPath.TextChanging
-        ' Blocks characters that are invalid in Windows paths. Backslash and colon stay allowed
-        ' because paths need them.
-        If e.Result.IndexOf("/") <> -1 Or e.Result.IndexOf("*") <> -1 Or e.Result.IndexOf("?") <> -1 Or e.Result.IndexOf(""""c) <> -1 Or e.Result.IndexOf("<") <> -1 Or e.Result.IndexOf(">") <> -1 Or e.Result.IndexOf("|") <> -1 Then
+        ' Blocks characters that are invalid in Windows paths. Backslash and colon, and the
+        ' platform's own separator, stay allowed because paths need them.
+        If (e.Result.IndexOf("/") <> -1 And System.IO.Path.DirectorySeparatorChar <> "/"c) Or e.Result.IndexOf("*") <> -1 Or e.Result.IndexOf("?") <> -1 Or e.Result.IndexOf(""""c) <> -1 Or e.Result.IndexOf("<") <> -1 Or e.Result.IndexOf(">") <> -1 Or e.Result.IndexOf("|") <> -1 Then
             e.Cancel = True
         End If
     End Sub
