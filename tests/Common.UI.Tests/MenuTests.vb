@@ -1,7 +1,5 @@
-Imports System.Data.SqlClient
 Imports System.Reflection
 Imports Jalnorex.Ixvorio.Framework.Data
-Imports Jalnorex.Ixvorio.Framework.DataAccess
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 

@@ -1,6 +1,4 @@
-Imports System.Data.SqlClient
 Imports Jalnorex.Ixvorio.Framework.Data
-Imports Jalnorex.Ixvorio.Framework.DataAccess
 Imports Xunit
 
 ''' <summary>

@@ -1,0 +1,63 @@
+Imports Jalnorex.Ixvorio.Framework.Data
+Imports Jalnorex.Ixvorio.Framework.UI
+Imports Xunit
+
+' The screens of this assembly share one Windows Forms loop and answer each other's message boxes: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Settings screens opened as the system settings menu opens them and closed unchanged (office
+''' TestH29); every message they show on closing is answered OK.
+''' </summary>
+Public Class SettingScreenTests
+
+    Private Const Office As String = "TestH29"
+
+    Public Sub New()
+        For Each table As String In {"T_FwkExclusion", "M_CmmKomonsakiInfo", "M_CmmJimushoInfo", "M_FwkUser"}
+            Exec("DELETE FROM " & table & " WHERE JimushoID = @p0", Office)
+        Next
+        Exec("INSERT INTO M_FwkUser (JimushoID, UserID, UserName, AdminiPermission, KomonsakiUserKbn, KomonsakiPermissionFlg, FuncPermissionFlg) VALUES (@p0, 'admin', N'管理者', 1, 0, 1, 1)", Office)
+        Exec("INSERT INTO M_CmmJimushoInfo (JimushoID, KanryoHyojiKbn) VALUES (@p0, 0)", Office)
+        Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, HojinKojinKbn, ParentKbn, FromJigyoNendo, ToJigyoNendo) " &
+             "VALUES (@p0, 2901, '29001', N'顧問先29001', 0, 1, '2024-04-01', '2025-03-31')", Office)
+        AccessController.Instance.Initialize(Ctx())
+    End Sub
+
+    ' A user's all-functions and all-clients columns are disabled: closing the grids keeps the flags.
+    <Fact>
+    Public Sub ClosingThePermissionGridsKeepsTheAllRightsFlags()
+        OpenAndClose("frmCmmFuncPermission", Nothing)
+        OpenAndClose("frmCmmKomonsakiPermission", Nothing)
+        Assert.Equal(2, CInt(Scalar("SELECT FuncPermissionFlg + KomonsakiPermissionFlg FROM M_FwkUser WHERE JimushoID = @p0 AND UserID = 'admin'", Office)))
+    End Sub
+
+    ' A path typed with this machine's separator is kept, created and saved on close.
+    <Fact>
+    Public Sub TheFolderSettingSavesAPathWithThePlatformSeparator()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "h29-export", "out")
+        OpenAndClose("frmCmmFolderSetting", Sub(frm) frm.Controls.Find("txtFolderPath", True)(0).Text = folder)
+        Assert.Equal(folder, Scalar("SELECT ExportFolderPath FROM M_CmmJimushoInfo WHERE JimushoID = @p0", Office))
+        Assert.True(IO.Directory.Exists(folder))
+    End Sub
+
+    Private Shared Sub OpenAndClose(ByVal formID As String, ByVal edit As Action(Of Form))
+        Using opener As New FormBase With {.UserContext = Ctx()}, timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each box As frmFwkMessageInfo In Application.OpenForms.OfType(Of frmFwkMessageInfo)().ToArray()
+                                           box.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            FormController.Instance.Open(formID, opener, Nothing)
+            Dim frm As Form = FormController.Instance.OpenForms.Single(Function(f) f.GetType().Name = formID)
+            If edit IsNot Nothing Then edit(frm)
+            frm.Close()
+        End Using
+    End Sub
+
+    Private Shared Function Ctx() As UserContextData
+        Return AdminContext(Office)
+    End Function
+
+End Class
