@@ -430,7 +430,7 @@ Public Class frmCmmUserPasswordSettei
             'ファイル名に実行するファイル（exe）を指定
             proc.StartInfo.FileName = JohmonPass
             'ファイル位置の指定
-            proc.StartInfo.WorkingDirectory = JohmonPass
+            proc.StartInfo.WorkingDirectory = System.IO.Path.GetDirectoryName(JohmonPass)
             '実行
             proc.Start()
             'プロセス終了まで待機

@@ -250,7 +250,7 @@ Public Class frmCmmePAPJohmonMaintenance
 
             Dim p As New System.Diagnostics.Process
             p.StartInfo.FileName = exePath
-            p.StartInfo.WorkingDirectory = exePath
+            p.StartInfo.WorkingDirectory = System.IO.Path.GetDirectoryName(exePath)
             p.Start()
             ' The form blocks until the tool exits. This call has no timeout of its own;
             ' CaptureTimeout is only passed to the tool.
@@ -365,7 +365,7 @@ Public Class frmCmmePAPJohmonMaintenance
 
             Dim p As New System.Diagnostics.Process
             p.StartInfo.FileName = exePath
-            p.StartInfo.WorkingDirectory = exePath
+            p.StartInfo.WorkingDirectory = System.IO.Path.GetDirectoryName(exePath)
             p.Start()
             p.WaitForExit()
 
