@@ -208,6 +208,9 @@ Namespace UI
 
         Public Sub New()
             MyBase.New()
+            ' The size the pages' designers lay their anchored controls out on (the guide at the
+            ' bottom ends at 595): the wizard then stretches the page from it.
+            Me.ClientSize = New Size(850, 595)
             btnAffirmation = New JalnorexButton() With {.Name = "btnAffirmation", .Text = "確認", .Size = New Size(100, 28),
                 .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
             btnAffirmation.Location = New Point(Me.ClientSize.Width - 110, Me.ClientSize.Height - 36)

@@ -27,6 +27,13 @@ namespace GrapeCity.Win.ElTabelle
             if (e.Control is Sheet sheet) { sheet.Dock = DockStyle.Fill; sheet.Visible = Sheets.Count == ActiveSheetIndex + 1; }
         }
 
+        // The book lays its sheets out: a designer's Anchor set on a sheet after adding it undoes its Dock.
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            foreach (Control c in Controls) if (c is Sheet) c.Bounds = ClientRectangle;
+        }
+
         public bool AutoCalculate { get; set; }
         public bool KeepHighlighted { get; set; }
         public bool ProcessTabKey { get; set; }
