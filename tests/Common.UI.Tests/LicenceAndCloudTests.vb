@@ -4,8 +4,6 @@ Imports Jalnorex.Ixvorio.Framework.Library
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
-' The cloud test switches the edition (a registry setting) for the whole process.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Office TestH32: the top menu's new-client button against the office's licences, and the 33-2

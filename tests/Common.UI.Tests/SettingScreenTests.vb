@@ -2,8 +2,6 @@ Imports Jalnorex.Ixvorio.Framework.Data
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
-' The screens of this assembly share one Windows Forms loop and answer each other's message boxes: one test at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Settings screens opened as the system settings menu opens them and closed unchanged (office
