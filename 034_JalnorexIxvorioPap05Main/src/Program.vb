@@ -31,6 +31,7 @@ Public Module Program
         Next
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        AddHandler Application.ThreadException, AddressOf ShowThreadException
 
         Dim ctx As UserContextData
         Try
@@ -56,6 +57,14 @@ Public Module Program
         End Try
         Return 0
     End Function
+
+    ''' <summary>
+    ''' An exception that a screen's event handler let out (Mono would let it out of Application.Run and
+    ''' end the program): its message is shown, the exception logged, and the program goes on.
+    ''' </summary>
+    Public Sub ShowThreadException(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        UIUtil.ShowErrorMessage(e.Exception.Message, e.Exception)
+    End Sub
 
     ''' <summary>
     ''' Signs the user of the office in: Nothing when M_FwkUser has no such user; otherwise the

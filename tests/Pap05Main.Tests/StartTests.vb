@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports Jalnorex.Ixvorio.Framework.DataAccess
+Imports Jalnorex.Ixvorio.Framework.Library
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
@@ -57,6 +58,39 @@ Public Class StartTests
         Finally
             frm.Owner.Close()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' An exception out of a control's event handler (here Paint, which comes through the message loop as
+    ''' a click does) is shown through UIUtil and the program's message loop goes on.
+    ''' </summary>
+    <Fact>
+    Public Sub AnExceptionOutOfAnEventHandlerIsShownAndTheProgramGoesOn()
+        Dim shown As String = Nothing
+        AddHandler Application.ThreadException, AddressOf Program.ShowThreadException
+        Try
+            Using frm As New Form(), timer As New Timer With {.Interval = 100}
+                Dim started As Integer = Environment.TickCount
+                Dim panel As New Panel()
+                frm.Controls.Add(panel)
+                AddHandler panel.Paint, Sub() Throw New Pap05InvalidOperationException("クラス名 : frmH24 が見つかりませんでした。")
+                AddHandler timer.Tick,
+                    Sub()
+                        Dim box As frmFwkMessageInfo = Application.OpenForms.OfType(Of frmFwkMessageInfo)().FirstOrDefault()
+                        If box IsNot Nothing Then
+                            shown = box.MessageText
+                            box.DialogResult = DialogResult.OK
+                        ElseIf shown IsNot Nothing OrElse Environment.TickCount - started > 5000 Then
+                            frm.Close()
+                        End If
+                    End Sub
+                timer.Start()
+                Application.Run(frm)
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, AddressOf Program.ShowThreadException
+        End Try
+        Assert.Equal("クラス名 : frmH24 が見つかりませんでした。", shown)
     End Sub
 
 End Class
