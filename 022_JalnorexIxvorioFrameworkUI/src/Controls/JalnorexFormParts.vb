@@ -22,14 +22,19 @@ Namespace UI
         Private _kubunColor As Color = Color.LightSteelBlue
         Private _columnColor As Color = Color.White
         Private _isDisplayBtnTodokede As Boolean
-        Private WithEvents btnTodokede As New Button With {.Text = "届出フォーム", .Size = New Size(100, 28), .Visible = False, .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
+        Private WithEvents btnTodokede As New Button With {.Text = "届出フォーム", .Size = New Size(100, 28), .Visible = False}
 
         Public Sub New()
             Me.SetStyle(ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
             Me.BackColor = Color.White
             Me.Size = New Size(800, 36)
-            btnTodokede.Location = New Point(Me.ClientSize.Width - btnTodokede.Width - 4, 4)
             Me.Controls.Add(btnTodokede)
+        End Sub
+
+        ''' <summary>Keeps the filing-forms button at the right of the width the header has on screen.</summary>
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            btnTodokede.Location = New Point(Me.ClientSize.Width - btnTodokede.Width - 4, 4)
         End Sub
 
         ''' <summary>The context that RedrawByContextData reads; the form base sets it.</summary>
