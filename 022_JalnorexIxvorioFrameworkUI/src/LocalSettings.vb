@@ -222,9 +222,12 @@ Namespace UI
             Triple0 = 2
         End Enum
 
+        Private Shared s_Instance As FwkEPapInputControlData
+
         Public Shared ReadOnly Property Instance As FwkEPapInputControlData
             Get
-                Return New FwkEPapInputControlData()
+                If s_Instance Is Nothing Then s_Instance = New FwkEPapInputControlData()
+                Return s_Instance
             End Get
         End Property
 
