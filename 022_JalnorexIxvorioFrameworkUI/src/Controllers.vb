@@ -67,12 +67,20 @@ Namespace UI
             End Get
         End Property
 
-        ''' <summary>Opens the side menu with the context (isShow: shows it at once).</summary>
+        ''' <summary>
+        ''' Opens the side menu with the context (isShow: shows it at once), beside the top menu: at its
+        ''' right, or at the right of the top menu's screen when there is no room there.
+        ''' </summary>
         Public Shared Sub OpenSideMenu(ByVal ctx As UserContextData, ByVal isShow As Boolean)
             If IsShowSideMenu Then Return
             s_SideMenu = FormController.Instance.CreateForm("frmCmmSideMenu")
             If s_SideMenu Is Nothing Then Return
             DirectCast(s_SideMenu, FormBase).UserContext = FormController.Instance.Copy2NewUserContext(ctx)
+            Dim top As Form = FormController.Instance.RootNode
+            If top IsNot Nothing Then
+                s_SideMenu.StartPosition = FormStartPosition.Manual
+                s_SideMenu.Location = New Point(Math.Min(top.Right, Screen.FromControl(top).WorkingArea.Right - s_SideMenu.Width), top.Top)
+            End If
             FormController.Instance.Register(s_SideMenu)
             If isShow Then s_SideMenu.Show()
         End Sub

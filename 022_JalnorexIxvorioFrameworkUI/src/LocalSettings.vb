@@ -88,10 +88,10 @@ Namespace UI
             End Set
         End Property
 
-        ''' <summary>True: the side menu was open when the program last ended.</summary>
+        ''' <summary>True: the side menu was open when the program last ended (and on a first start).</summary>
         Public Property IsOpenSideMenu As Boolean
             Get
-                Return CBool(GetValue("IsOpenSideMenu", "False"))
+                Return CBool(GetValue("IsOpenSideMenu", "True"))
             End Get
             Set(ByVal value As Boolean)
                 SetValue("IsOpenSideMenu", value)

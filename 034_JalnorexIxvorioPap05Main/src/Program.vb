@@ -83,10 +83,16 @@ Public Module Program
         Return ctx
     End Function
 
-    ''' <summary>Opens the top menu with the context and raises Pap05Main.ShowTopMenu (its start-up checks).</summary>
+    ''' <summary>
+    ''' Opens the top menu with the context and raises Pap05Main.ShowTopMenu (its start-up checks);
+    ''' the side menu opens beside it when it was open at the last end (LocalSettings.IsOpenSideMenu).
+    ''' </summary>
     Public Function ShowTopMenu(ByVal ctx As UserContextData) As Form
         Dim frm As Form = OpenForm(TopMenuFormID, ctx)
-        If frm IsNot Nothing Then Framework.UI.Pap05Main.RaiseShowTopMenu()
+        If frm IsNot Nothing Then
+            Framework.UI.Pap05Main.RaiseShowTopMenu()
+            If LocalSettings.Instance.IsOpenSideMenu Then SideMenuController.OpenSideMenu(ctx, True)
+        End If
         Return frm
     End Function
 

@@ -4,7 +4,7 @@ Imports Jalnorex.Ixvorio.Framework.Library
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
-''' <summary>The start as far as the top menu: sign-in from M_FwkUser (office TestH17), then frmCmmTopMenu and ShowTopMenu.</summary>
+''' <summary>The start as far as the top menu: sign-in from M_FwkUser (office TestH17), then frmCmmTopMenu, ShowTopMenu and the side menu.</summary>
 Public Class StartTests
 
     Private Const Office As String = "TestH17"
@@ -39,8 +39,11 @@ Public Class StartTests
             Assert.Equal("frmCmmTopMenu", top.GetType().Name)
             Assert.Equal("u17", top.UserContext.User.UserID)
             Assert.True(raised)
+            ' The side menu opens beside it as the saved setting says (shown on a first start).
+            Assert.Equal(LocalSettings.Instance.IsOpenSideMenu, SideMenuController.IsShowSideMenu)
             top.Close()
         Finally
+            SideMenuController.CloseSideMenu()
             RemoveHandler Framework.UI.Pap05Main.ShowTopMenu, handler
             AccessController.Instance.SetLogOffInfo(ctx)
         End Try
