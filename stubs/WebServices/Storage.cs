@@ -1,7 +1,10 @@
 // Stand-in for the online storage's REST API (003 SmartStorageAPI and frmCmmDownload): the storage
 // account of a portal ID, an account's folder tree, the database backup file in a folder, and the file
-// download behind Basic authentication. Accounts in data/storage/accounts.json; each account's files
-// are the folder data/storage/files/[account]/.
+// download behind Basic authentication. The portal IDs that sign in are in data/storage/accounts.json;
+// each storage account's files are the folder data/storage/files/[account]/. No ID is subscribed: the
+// stand-in's own call Account/Subscribe (POST {Id, Password, Account}; no program calls it) subscribes
+// one to an account for a test or try-out, held in memory ({.., Account: ""} cancels).
+using System.Collections.Concurrent;
 using System.Net;
 using System.Text;
 using System.Text.Json;
@@ -13,11 +16,15 @@ public static class Storage
     /// <summary>The backup file names the restore takes, in the order they are looked for.</summary>
     private static readonly string[] BackupFiles = { "ePAPNMDatabase.zip", "ePAPDatabase.zip" };
 
+    /// <summary>The storage account each subscribed portal ID uses.</summary>
+    private static readonly ConcurrentDictionary<string, string> Subscriptions = new();
+
     public static void Handle(HttpListenerContext ctx, string operation)
     {
         switch (operation)
         {
             case "Account/GetStorageAccount": GetStorageAccount(ctx); break;
+            case "Account/Subscribe": GetStorageAccount(ctx, true); break;
             case "Directory/GetDirectoryInfo": GetDirectoryInfo(ctx); break;
             case "File/HasEpapBackup": HasEpapBackup(ctx); break;
             case "Download/FileDownload": FileDownload(ctx); break;
@@ -35,8 +42,9 @@ public static class Storage
         return account != "" && folder != null && Directory.Exists(folder) ? folder : null;
     }
 
-    /// <summary>POST {Id, Password}: "00" with the account, "90" wrong ID or password, "91" not subscribed.</summary>
-    private static void GetStorageAccount(HttpListenerContext ctx)
+    /// <summary>POST {Id, Password}: "00" with the account, "90" wrong ID or password, "91" not subscribed. To subscribe
+    /// (POST {Id, Password, Account}), "20" when the service holds no such account.</summary>
+    private static void GetStorageAccount(HttpListenerContext ctx, bool subscribe = false)
     {
         using JsonDocument request = JsonDocument.Parse(Program.Body(ctx));
         string id = request.RootElement.GetProperty("Id").GetString();
@@ -45,7 +53,13 @@ public static class Storage
         foreach (JsonElement a in accounts.RootElement.EnumerateArray())
         {
             if (a.GetProperty("id").GetString() != id || a.GetProperty("password").GetString() != password) continue;
-            string account = a.GetProperty("account").GetString();
+            string account = subscribe ? request.RootElement.GetProperty("Account").GetString() : Subscriptions.GetValueOrDefault(id, "");
+            if (subscribe && account != "" && AccountFolder(account) == null)
+            {
+                Json(ctx, new { ReturnCode = "20", ReturnMessage = "ストレージが見つかりません。", Account = "" });
+                return;
+            }
+            if (subscribe) Subscriptions[id] = account;
             if (account == "") Json(ctx, new { ReturnCode = "91", ReturnMessage = "お申し込みがありません。", Account = "" });
             else Json(ctx, new { ReturnCode = "00", ReturnMessage = "", Account = account });
             return;
