@@ -111,11 +111,15 @@ Namespace UI
 #End Region
 
 #Region "Online services"
-        ''' <summary>Reads a service answer (DataSet XML) of the online service.</summary>
-        Private Shared Function CallService(ByVal ctx As UserContextData, ByVal operation As String) As DataSet
+        ''' <summary>Calls an operation of the online service for the office with the call's values (name, value, name, value ...)
+        ''' and reads its answer (DataSet XML).</summary>
+        Private Shared Function CallService(ByVal ctx As UserContextData, ByVal operation As String, ByVal ParamArray values As String()) As DataSet
             Dim baseUrl As String = Setting("DorveraServiceUrl")
             If baseUrl = "" Then Throw New WebException("オンラインサービスに接続できません。(" & operation & ")", WebExceptionStatus.ConnectFailure)
             Dim url As String = baseUrl & "/" & operation & "?JimushoID=" & Uri.EscapeDataString(If(ctx Is Nothing, "", ctx.JimushoID))
+            For i As Integer = 0 To values.Length - 2 Step 2
+                url &= "&" & values(i) & "=" & Uri.EscapeDataString(If(values(i + 1), ""))
+            Next
             Using client As New WebClient(), reader As New StringReader(client.DownloadString(url))
                 Dim ds As New DataSet()
                 ds.ReadXml(reader)
@@ -143,9 +147,20 @@ Namespace UI
             Return CallService(ctx, "GetKomonsakiList")
         End Function
 
-        ''' <summary>Sends the changed clients to the online service; its answer: the link state of each client.</summary>
+        ''' <summary>Sends the changed clients to the online service, each with the link record that the caller wrote for it
+        ''' (T_FwkKomonsakiRenkei: the service's client number and the update time, with which the service stamps the
+        ''' link); its answer: the link state of each client.</summary>
         Public Function DorveraKomonsakiUpdate(ByVal ctx As UserContextData, ByVal updates As DorveraUpdateData()) As KomonsakiRenkeiData()
-            Dim ds As DataSet = CallService(ctx, "KomonsakiUpdate")
+            Dim links As DataTable = New ServiceGateway.FwkDorveraLogicGW().GetKomonsakiRenkeiList(ctx).Tables(0)
+            Dim values As New List(Of String)
+            For Each update As DorveraUpdateData In updates
+                Dim link As DataRow = links.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) NullReplace.NStr(r("KomonsakiID")) = update.KomonsakiID)
+                Dim time As Object = If(link Is Nothing, DBNull.Value, link("UpdateTime"))
+                values.AddRange({"KomonsakiID", update.KomonsakiID, "UpdateKbn", update.UpdateKbn,
+                                 "DorveraClientNo", If(link Is Nothing, "", NullReplace.NStr(link("DorveraClientNo"))),
+                                 "UpdateTime", If(IsDBNull(time), "", CDate(time).ToString("s"))})
+            Next
+            Dim ds As DataSet = CallService(ctx, "KomonsakiUpdate", values.ToArray())
             If ds.Tables.Count = 0 Then Return New KomonsakiRenkeiData() {}
             Return ds.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) New KomonsakiRenkeiData With {
                 .KomonsakiID = NullReplace.NStr(r("KomonsakiID")), .DorveraClientNo = NullReplace.NStr(r("DorveraClientNo"))}).ToArray()
@@ -158,7 +173,7 @@ Namespace UI
 
         ''' <summary>Sends the office's client link kind to the online service.</summary>
         Public Sub SetJimushoRenkeiKbn(ByVal ctx As UserContextData, ByVal renkeiKbn As Integer)
-            CallService(ctx, "SetJimushoRenkeiKbn")
+            CallService(ctx, "SetJimushoRenkeiKbn", "RenkeiKbn", renkeiKbn.ToString())
         End Sub
 
         ''' <summary>The version of the filing forms on the server.</summary>

@@ -1,6 +1,8 @@
 // Stand-in for the outside web services that the screens reach (README.md names each): one HTTP
 // listener on 127.0.0.1 (port from webservices.settings) that answers only the operations the code
-// calls, with data from its own files under data/.
+// calls, with data from its own files under data/ and, where a service keeps what it is sent, from what
+// earlier calls stored (in memory, per office or account).
+using System.Data;
 using System.Net;
 using System.Text;
 
@@ -49,7 +51,7 @@ public static class Program
                 case "cloud": Soap.CloudService(ctx); break;
                 case "storage": Storage.Handle(ctx, rest); break;
                 case "freee": Freee.Handle(ctx, rest); break;
-                case "dorvera": DataSetFile(ctx, "dorvera", rest); break;
+                case "dorvera": Dorvera.Handle(ctx, rest); break;
                 case "download": DataSetFile(ctx, "download", rest); break;
                 case "portal": Portal(ctx, rest); break;
                 default: Send(ctx, 404, "text/plain", "not served: " + path); break;
@@ -62,9 +64,10 @@ public static class Program
         }
     }
 
-    /// <summary>The online service (DorveraUtil) and the news/download service (DownloadLibrary): [base]/[operation]
-    /// answers data/[service]/[operation].xml (DataSet XML); other files of the folder as they are (.txt in Shift_JIS).</summary>
-    private static void DataSetFile(HttpListenerContext ctx, string service, string rest)
+    /// <summary>What the online service (DorveraUtil) and the news/download service (DownloadLibrary) answer alike for
+    /// everyone: [base]/[operation] answers data/[service]/[operation].xml (DataSet XML); other files of the folder as they
+    /// are (.txt in Shift_JIS).</summary>
+    public static void DataSetFile(HttpListenerContext ctx, string service, string rest)
     {
         string file = DataPath(service, rest);
         if (file != null && File.Exists(file + ".xml")) Send(ctx, 200, "text/xml; charset=utf-8", File.ReadAllBytes(file + ".xml"));
@@ -109,6 +112,14 @@ public static class Program
 
     public static void Send(HttpListenerContext ctx, int status, string contentType, string text) =>
         Send(ctx, status, contentType.Contains("charset") ? contentType : contentType + "; charset=utf-8", Encoding.UTF8.GetBytes(text));
+
+    /// <summary>A DataSet as XML with its schema (as the callers read it: tables and typed columns even when empty).</summary>
+    public static void SendDataSet(HttpListenerContext ctx, DataSet ds)
+    {
+        var buffer = new MemoryStream();
+        ds.WriteXml(buffer, XmlWriteMode.WriteSchema);
+        Send(ctx, 200, "text/xml; charset=utf-8", buffer.ToArray());
+    }
 
     public static void SendShiftJis(HttpListenerContext ctx, string contentType, string text) =>
         Send(ctx, 200, contentType + "; charset=shift_jis", Encoding.GetEncoding("shift_jis").GetBytes(text));
