@@ -79,9 +79,11 @@ Namespace UI
             Return ds
         End Function
 
-        ''' <summary>The notices of the year nendo (or the latest n).</summary>
+        ''' <summary>The notices of the year nendo (or the latest n) for the installation that ePAPInfo names (each of its values is sent).</summary>
         Public Function GetNewsInfo(ByVal ctx As UserContextData, ByVal ePAPInfo As DataSet, ByVal nendo As String, ByVal isAll As Boolean) As SmartUpdate.ResultDataSetCloud
-            Dim ds As DataSet = Read("GetNewsInfo", "Nendo=" & nendo)
+            Dim info As DataTable = ePAPInfo.Tables(0)
+            Dim ds As DataSet = Read("GetNewsInfo", info.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName & "=" & NullReplace.NStr(info.Rows(0)(c))).
+                                                    Concat({"Nendo=" & nendo}).ToArray())
             Return New SmartUpdate.ResultDataSetCloud With {.Ds = ds, .ResultData = New SmartUpdate.ResultInfo With {.IsSuccess = True},
                                                             .HTMLPath = Path.Combine(RegUtil.GetSettingString("ePAPFolder", "SystemInfo"), "Download", "html")}
         End Function

@@ -52,7 +52,7 @@ public static class Program
                 case "storage": Storage.Handle(ctx, rest); break;
                 case "freee": Freee.Handle(ctx, rest); break;
                 case "dorvera": Dorvera.Handle(ctx, rest); break;
-                case "download": DataSetFile(ctx, "download", rest); break;
+                case "download": Download.Handle(ctx, rest); break;
                 case "portal": Portal(ctx, rest); break;
                 default: Send(ctx, 404, "text/plain", "not served: " + path); break;
             }
