@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Jalnorex.Ixvorio.Framework.Data
 Imports Jalnorex.Ixvorio.Framework.DataAccess
 
-''' <summary>What the screen tests share: SQL on Pap05DB with the values @p0, @p1, ..., a screen's private event handler, the office's admin.</summary>
+''' <summary>What the screen tests share: SQL on Pap05DB with the values @p0, @p1, ..., a screen's control by name and its private event handler, the office's admin.</summary>
 Public Module ScreenTestUtil
 
     Public Function Scalar(ByVal sql As String, ByVal ParamArray values As Object()) As Object
@@ -26,6 +26,10 @@ Public Module ScreenTestUtil
         Dim c As New UserContextData With {.JimushoID = office, .SubSystemID = "Cmm"}
         c.User.UserID = "admin"
         Return c
+    End Function
+
+    Public Function Find(ByVal frm As Form, ByVal name As String) As Control
+        Return frm.Controls.Find(name, True).Single()
     End Function
 
     Public Sub Handler(ByVal frm As Form, ByVal name As String, ByVal ParamArray args As Object())
