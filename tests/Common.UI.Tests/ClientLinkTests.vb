@@ -4,9 +4,6 @@ Imports Jalnorex.Ixvorio.Framework.Data
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
-' The screens share the program's singletons (AccessController, FormController): one test at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' The client link with the office's online service (web services stand-in, App.config DorveraServiceUrl), office
 ''' TestH28 on the display: F9 of frmCmmAutoLoginSetting asks the service for the contract, and F10 of

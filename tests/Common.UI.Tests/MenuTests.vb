@@ -134,10 +134,6 @@ Public Class MenuTests
         Assert.True(CBool(Scalar("SELECT ShorijokyoKbn FROM M_CmmKomonsakiShoriKbn WHERE JimushoID = @p0 AND NaibuID = 2101 AND SubSystemID = 'Zai'", Office)))
     End Sub
 
-    Private Shared Function Find(ByVal frm As Form, ByVal name As String) As Control
-        Return frm.Controls.Find(name, True).Single()
-    End Function
-
     Private Shared Function Ctx() As UserContextData
         Return AdminContext(Office)
     End Function
