@@ -476,18 +476,26 @@ sealed partial class Session
         return result;
     }
 
-    /// DELETE t FROM t [JOIN ...] WHERE w  ->  DELETE FROM t WHERE rowid IN (SELECT t.rowid FROM t ... WHERE w)
+    /// DELETE t FROM t [JOIN ...] WHERE w  ->  DELETE FROM t WHERE rowid IN (SELECT t.rowid FROM t ... WHERE w);
+    /// a target that the FROM list does not name (DELETE t FROM (SELECT ...) AS x WHERE t.c = x.c) joins it, as in T-SQL.
     List<Tok> DeleteFrom(List<Tok> st)
     {
         int from = TopLevel(st, "FROM");
         string target = st[1].Text;
         var result = Lexer.Tokenize("DELETE FROM");
         var fromPart = st.GetRange(from + 1, st.Count - from - 1);
-        int at = fromPart.FindIndex(x => x.IsName && x.Text.Equals(target, StringComparison.OrdinalIgnoreCase));
+        int at = -1, depth = 0;
+        for (int i = 0; i < fromPart.Count && at < 0 && !(depth == 0 && fromPart[i].Is("WHERE")); i++)
+        {
+            if (fromPart[i].K == TK.LP) depth++;
+            else if (fromPart[i].K == TK.RP) depth--;
+            else if (depth == 0 && fromPart[i].IsName && fromPart[i].Text.Equals(target, StringComparison.OrdinalIgnoreCase) && !(i + 1 < fromPart.Count && fromPart[i + 1].K == TK.Dot)) at = i;
+        }
         string table = at > 0 && fromPart[at - 1].IsName && !fromPart[at - 1].Is("AS") ? fromPart[at - 1].Text : at > 1 && fromPart[at - 1].Is("AS") ? fromPart[at - 2].Text : target;
         result.Add(new Tok(TK.Ident, table));
         result.AddRange(Lexer.Tokenize("WHERE rowid IN (SELECT"));
         result.Add(new Tok(TK.Ident, target)); result.AddRange(Lexer.Tokenize(".rowid FROM"));
+        if (at < 0) { result.Add(new Tok(TK.Ident, target)); result.Add(new Tok(TK.Comma, ",")); }
         result.AddRange(fromPart);
         result.Add(new Tok(TK.RP, ")"));
         return result;
