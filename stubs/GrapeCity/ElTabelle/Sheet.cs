@@ -907,6 +907,9 @@ namespace GrapeCity.Win.ElTabelle
                 string field = Columns[column].DataField;
                 if (field.Length == 0 || !dataRow.Table.Columns.Contains(field)) continue;
                 object value = dataRow[field];
+                // A text cell (TextEditor, the default) holds bound data as its text: the screens cast it to string.
+                if (value != DBNull.Value && !(value is string) && ((grid.Rows[row].Cells[column].Tag as PartState)?.Editor ?? Columns[column].Editor ?? new TextEditor()) is TextEditor)
+                    value = Convert.ToString(value);
                 SetValue(column, row, value == DBNull.Value ? null : value, false);
             }
         }
