@@ -78,7 +78,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.Data {
 				formatKbn = NullReplace.NStr(row[0]);
 				type = (NullReplace.NInt(row[1]) == 0 ? FormatType.Seireki : FormatType.Wareki);
 				formatValue = NullReplace.NStr(row[2]);
-				dateFormat[formatKbn] = new PckaikeiDateFormat(formatValue, formatValue, type);
+				dateFormat[formatKbn] = new PckaikeiDateFormat(formatValue.Replace('m', 'M'), formatValue, type);
 			}
 		}
 

@@ -105,6 +105,23 @@ namespace Pckaikei.BusinessLogic.Tests
         }
 
         [Fact]
+        public void UserDateFormatReadsMAsTheMonth()
+        {
+            dictionary.AddProperty(3, new PckaikeiShiwakeDataProperty("年月日", "3", "1", 10));
+            PckaikeiShiwakeDefDate date = new PckaikeiShiwakeDefDate(1001, 3) { DateFormat = "12" };
+            date.DtlList.Add(Part(1, null));
+            rules.Add(date);
+            DataTable formats = new DataTable();
+            foreach (string c in new[] { "id", "type", "format" }) formats.Columns.Add(c);
+            formats.Rows.Add("12", 0, "yyyy.mm.dd");
+            PckaikeiDateFormatDictionary.AddDateFormat(formats);
+
+            DataTable result = Run(Csv(new[] { "2026.04.15" }, new[] { "2026.06.31" }));
+            Assert.Equal("2026/04/15", (string)result.Rows[0][0]);
+            Assert.Equal(1, validator.ErrorList.Rows.Count);
+        }
+
+        [Fact]
         public void CodesAreMappedByTheConversionMasterAndUnmappedCodesAreErrors()
         {
             dictionary.AddProperty(6, new PckaikeiShiwakeDataProperty("借方勘定科目コード", "1", "1", 10));
