@@ -71,7 +71,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 AddTable(ds, Henkan, HenkanGW.SelectTemplateHenkanDefAll(UserContext));
                 AddTable(ds, HenkanDtl, HenkanGW.SelectTemplateHenkanDtlAll(UserContext));
                 ds.WriteXml(path, XmlWriteMode.WriteSchema);
-                MessageBox.Show(this, "原本を出力しました。", Text);
+                PckaikeiUIUtil.ShowMessage("I003", MessageState.Information, "原本の出力");
             }
             catch (Exception ex)
             {
@@ -97,7 +97,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 {
                     ImportPackage(ds, new PckaikeiPackageDef(row), existing);
                 }
-                MessageBox.Show(this, "原本を取り込みました。", Text);
+                PckaikeiUIUtil.ShowMessage("I003", MessageState.Information, "原本の取込");
             }
             catch (Exception ex)
             {
