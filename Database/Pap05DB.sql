@@ -597,19 +597,19 @@ CREATE TABLE M_CmmPckaikeiHenkan (
   LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, PackageID, HenkanCode))
 GO
+-- No key on the two conversion-detail tables: data of the older layout holds a source code twice, with
+-- two YosoKbn, until the version-up conversion (PckaikeiConvertDac.ConvertTo001) keeps one.
 CREATE TABLE M_CmmPckaikeiHenkanDtlGenpon (
   JimushoID varchar(10) NOT NULL, PackageID int NOT NULL, HenkanCode int NOT NULL,
   HenkanMotoCode nvarchar(50) NOT NULL, HenkanMotoName nvarchar(100) NULL, EPAPCode varchar(50) NULL,
   EPAPName nvarchar(100) NULL, YosoKbn varchar(20) NULL, LastUpdateUserID varchar(15) NULL,
-  LastUpdateTime datetime NULL,
-  PRIMARY KEY (JimushoID, PackageID, HenkanCode, HenkanMotoCode))
+  LastUpdateTime datetime NULL)
 GO
 CREATE TABLE M_CmmPckaikeiHenkanDtl (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, PackageID int NOT NULL,
   HenkanCode int NOT NULL, HenkanMotoCode nvarchar(50) NOT NULL, HenkanMotoName nvarchar(100) NULL,
   EPAPCode varchar(50) NULL, EPAPName nvarchar(100) NULL, YosoKbn varchar(20) NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
-  PRIMARY KEY (JimushoID, NaibuID, PackageID, HenkanCode, HenkanMotoCode))
+  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL)
 GO
 -- ePAP journal columns per ShiwakeKbn (0 first journal, 1 ePAP journal): InputType 1 required/2 optional/3 none, Type 1 text/2 number/3 date.
 CREATE TABLE M_CmmPckaikeiEPAPShiwakeDataDef (
@@ -856,8 +856,10 @@ GO
 -- Numbering (FwkSaibanLogic.GetNumber); the log numbers live in PAP05LOGDB.M_FwkSaibanList.
 INSERT INTO M_FwkSaibanList (JimushoID, NumberKey, CurrentNumber) VALUES ('Jalnorex00', 'NaibuID', 0);
 GO
--- Conversion management: the office-wide flag row; no pending conversions on a fresh install.
+-- Conversion management: the office-wide flag row, and the version-up conversion of the PC accounting
+-- tables, pending until the top menu's start-up conversion runs it (then ConvertFlg 1).
 INSERT INTO M_FwkSystemInfo (JimushoID, ConvertFlg) VALUES ('Jalnorex00', 0);
+INSERT INTO M_FwkConvertManagement (JimushoID, ConvertID, ConvertName, ConvertDllName, ConvertLogicClassName, ConvertMethodName, SubSystemID, SubSystemVersion, ConvertFlg, ConvertOrder) VALUES ('Jalnorex00', 1, N'PC会計データ取込', 'Pckaikei.BusinessLogic.dll', 'Jalnorex.Ixvorio.Pckaikei.BusinessLogic.PckaikeiConvertLogic', 'Convert', 'Cmm', 1, 0, 1);
 GO
 -- Function list: the detailed function IDs the code locks (T_FwkExclusion.DetailesFuncID) and
 -- the function-permission rows (MyNumber, KmnF).
