@@ -106,7 +106,7 @@ Public Class frmCmmRestoreDeleteUseChange
         End Try
     End Sub
 
-    Private Sub frmCmmRestoreDeleteUseChange_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub frmCmmRestoreDeleteUseChange_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed ' not Closed: Mono closes the dialog on btnOK's DialogResult before its Click runs
 
         cmmRestoreDeleteUseChangeLogic = Nothing
 
