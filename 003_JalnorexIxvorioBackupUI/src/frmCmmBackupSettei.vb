@@ -332,7 +332,7 @@ Partial Public Class frmCmmBackupSettei
             ' starts only after they are stored.
             SetSettingData()
             CmmBackupSetteiLogic.SetCmmBackupSetteiLogic(UserContext, CmmBackupInfoData)
-            PrbSubAutoBackupProcess(RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "\System\AutoBackupData.exe", "AutoBackupData.exe")
+            PrbSubAutoBackupProcess(System.IO.Path.Combine(RegUtil.GetSettingString("ePAPFolder", "SystemInfo"), "System", "AutoBackupData.exe"), "AutoBackupData.exe")
 
             If CmmCommon.ChkLocalTypeMB() = False Then CmmCommon.ServiceStartStop(2, "ePAP BackupUtil Service")
 

@@ -231,7 +231,7 @@ Partial Public Class frmCmmDataAutoBackupSettei
 
                 ' LocalType = 2の処理
                 '自動バックアップデータコピー
-                AutoBackupProcess(RegUtil.GetSettingString("ePAPFolder", "SystemInfo") & "\System\AutoBackupData.exe", AutoBackupExeName)
+                AutoBackupProcess(System.IO.Path.Combine(RegUtil.GetSettingString("ePAPFolder", "SystemInfo"), "System", "AutoBackupData.exe"), AutoBackupExeName)
 
                 'ジョブサービスの再起動
                 CmmCommon.ServiceStartStop(2, "ePAP BackupUtil Service")
