@@ -824,8 +824,9 @@ Partial Public Class frmCmmBackupSettei
         CmmBackupInfoDataRow("BackupSakiDriveChk") = chkDeviceSelect.Checked
         If Not cboDeviceSelect.SelectedItem Is Nothing Then
 
-            ' "D:\" is stored as "D:". SetDevice appends the backslash again when loading.
-            CmmBackupInfoDataRow("BackupDrive") = CStr(cboDeviceSelect.SelectedItem.Value).TrimEnd("\"c)
+            ' "D:\" is stored as "D:". SetDevice appends the backslash again when loading. Mono's root
+            ' "/" is stored as "/.": the backup paths append "\PAPBACK\" ..., and "/\" is a UNC path to Mono.
+            CmmBackupInfoDataRow("BackupDrive") = If(CStr(cboDeviceSelect.SelectedItem.Value) = "/", "/.", CStr(cboDeviceSelect.SelectedItem.Value).TrimEnd("\"c))
 
         End If
     End Sub
