@@ -68,17 +68,26 @@ Public Module Program
 
     ''' <summary>
     ''' Signs the user of the office in: Nothing when M_FwkUser has no such user; otherwise the
-    ''' context of the office's staff (GroupKbn "0"), the sign-in recorded in T_FwkLoginUser
-    ''' under this run's terminal ID and AccessController initialised with it.
+    ''' user's context (UserContext) with the sign-in recorded in T_FwkLoginUser under this run's
+    ''' terminal ID.
     ''' </summary>
     Public Function SignIn(ByVal jimushoID As String, ByVal userID As String) As UserContextData
+        Dim ctx As UserContextData = UserContext(jimushoID, userID)
+        If ctx IsNot Nothing Then Call New SignInDac().InsertLoginUser(ctx, Environment.UserName, LoginController.Instance.TerminalGuid)
+        Return ctx
+    End Function
+
+    ''' <summary>
+    ''' The context of the office's user as staff (GroupKbn "0"), AccessController initialised
+    ''' with it, without a sign-in; Nothing when M_FwkUser has no such user.
+    ''' </summary>
+    Public Function UserContext(ByVal jimushoID As String, ByVal userID As String) As UserContextData
         Dim user As UserSetteiData = New UserInfoDac().GetUserEntry(jimushoID, userID)
         If user.UserID Is Nothing Then Return Nothing
         Dim ctx As New UserContextData With {.JimushoID = jimushoID, .SubSystemID = "Cmm"}
         ctx.User.UserID = user.UserID
         ctx.User.GroupKbn = "0"
         ctx.User.IsKomonsakiUser = user.KomonsakiUserKbn
-        Call New SignInDac().InsertLoginUser(ctx, Environment.UserName, LoginController.Instance.TerminalGuid)
         AccessController.Instance.Initialize(ctx)
         Return ctx
     End Function
