@@ -7,6 +7,8 @@ cd "$(dirname "$0")"
 root=$PWD
 bin=$root/bin/${BUILD_TAG:+$BUILD_TAG/}
 export MONO_IOMAP=all NTLM_USER_FILE=$root/stubs/SqlServer/ntlm-user PATH=$root/stubs/SqlServer:$PATH
+# Mono keeps HKEY_LOCAL_MACHINE in /etc/mono/registry unless told: the user's registry folder holds it.
+export MONO_REGISTRY_PATH=${MONO_REGISTRY_PATH:-$HOME/.mono/registry}
 DB_SERVER=${DB_SERVER:-127.0.0.1,14330}
 EPAP_DIR=${EPAP_DIR:-$HOME/ePAP/}
 mkdir -p "$EPAP_DIR/Application2/Zai"

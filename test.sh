@@ -4,7 +4,7 @@
 # Ends with the line "N passed, N failed"; exits non-zero on a build or test failure.
 set -uo pipefail
 cd "$(dirname "$0")"
-export MONO_IOMAP=all
+export MONO_IOMAP=all MONO_REGISTRY_PATH=${MONO_REGISTRY_PATH:-$HOME/.mono/registry}
 # Integrated logins (Trusted_Connection) reach the stand-in as NTLM through gss-ntlmssp.
 export NTLM_USER_FILE="$PWD/stubs/SqlServer/ntlm-user"
 # The backup screens start bcp by name: the stand-in's bcp.

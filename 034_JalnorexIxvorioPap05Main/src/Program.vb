@@ -8,7 +8,7 @@ Imports Jalnorex.Ixvorio.Framework.UI
 ''' The program's start (this program has no sign-in screen): signs in the office and user that
 ''' the settings name (appSettings JimushoID and UserID of Pap05.exe.config), opens the top menu
 ''' frmCmmTopMenu by its form ID, raises Pap05Main.ShowTopMenu and runs until the top menu closes.
-''' Arguments: "--registry FILE" first loads a .reg file into the registry (HKCU); "--open FormID
+''' Arguments: "--registry FILE" first loads a .reg file into the registry (HKCU, HKLM); "--open FormID
 ''' [--client NaibuID]" opens that screen instead of the top menu, with the client chosen, as
 ''' another subsystem's menu would.
 ''' </summary>
@@ -136,19 +136,21 @@ Public Module Program
         End With
     End Sub
 
-    ''' <summary>Loads the string and hex values of a .reg file's HKEY_CURRENT_USER keys into the registry.</summary>
+    ''' <summary>Loads the string, dword and hex values of a .reg file's HKEY_CURRENT_USER and HKEY_LOCAL_MACHINE keys into the registry.</summary>
     Public Sub ImportRegistry(ByVal file As String)
         Dim key As RegistryKey = Nothing
         For Each line As String In IO.File.ReadAllLines(file).Select(Function(l) l.Trim())
-            If line.StartsWith("[HKEY_CURRENT_USER\") Then
+            If line.StartsWith("[HKEY_CURRENT_USER\") OrElse line.StartsWith("[HKEY_LOCAL_MACHINE\") Then
                 If key IsNot Nothing Then key.Close()
-                key = Registry.CurrentUser.CreateSubKey(line.Substring(19).TrimEnd("]"c))
+                key = If(line.StartsWith("[HKEY_CURRENT_USER\"), Registry.CurrentUser, Registry.LocalMachine).CreateSubKey(line.Substring(line.IndexOf("\"c) + 1).TrimEnd("]"c))
             ElseIf key IsNot Nothing AndAlso line.StartsWith("""") Then
                 Dim i As Integer = line.IndexOf("""=")
                 Dim name As String = line.Substring(1, i - 1)
                 Dim value As String = line.Substring(i + 2)
                 If value.StartsWith("hex:") Then
                     key.SetValue(name, value.Substring(4).Split(","c).Select(Function(b) Convert.ToByte(b, 16)).ToArray(), RegistryValueKind.Binary)
+                ElseIf value.StartsWith("dword:") Then
+                    key.SetValue(name, Convert.ToInt32(value.Substring(6), 16), RegistryValueKind.DWord)
                 Else
                     key.SetValue(name, value.Substring(1, value.Length - 2).Replace("\\", "\"))
                 End If
