@@ -62,8 +62,7 @@ Public Class frmCmmDorveraGuide
     End Sub
 
     Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnd.Click
-        ' Disposing the form also closes it.
-        Me.Dispose()
+        Me.Close() ' Close, not Dispose: Mono leaves the owner of a disposed modal dialog disabled
     End Sub
 
 #End Region
