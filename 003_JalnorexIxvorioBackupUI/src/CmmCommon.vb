@@ -348,12 +348,12 @@ Public Class CmmCommon
 #End Region
 
 #Region "Zip, CRC, XML, encryption"
-    ''' <summary>Zips the files (flat) into zipPath, with password when one is given; False on failure.</summary>
+    ''' <summary>Zips the files, or those a name's pattern (folder\BAK*) matches, (flat) into zipPath, with password when one is given; False on failure.</summary>
     Public Function FilePress(ByVal files As String(), ByVal zipPath As String, ByVal password As String) As Boolean
         Try
             Using zip As New ZipOutputStream(File.Create(zipPath))
                 If Not String.IsNullOrEmpty(password) Then zip.Password = password
-                For Each f As String In files
+                For Each f As String In files.SelectMany(Function(s) Directory.GetFiles(Path.GetDirectoryName(s), Path.GetFileName(s)))
                     zip.PutNextEntry(New ZipEntry(Path.GetFileName(f)) With {.DateTime = File.GetLastWriteTime(f)})
                     Using input As FileStream = File.OpenRead(f)
                         input.CopyTo(zip)

@@ -112,6 +112,7 @@ Partial Public Class frmCmmDataListProgress
                     AndAlso (CmmBackupInfoData.CmmBackupInfoDataDs.Tables.Count = 1 _
                     And CmmBackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows.Count = 1) Then
                         CmmBackupInfoRow = CmmBackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0)
+                        CmmBackupInfoData.ShoriKbn = MyDataHolder.ShoriKbn ' the custody jobs read the job's mode from it
                     End If
 
                     If CmmBackupInfoRow Is Nothing Then
