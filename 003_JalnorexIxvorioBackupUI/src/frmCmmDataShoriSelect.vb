@@ -2099,10 +2099,12 @@ Public Class frmCmmDataShoriSelect
     ''' text before calling this.
     ''' </summary>
     Private Sub SetOptionBtn()
+        ' The designer's pixels below, scaled as the fonts here scaled the controls at load (btnStart is 96 x 28).
+        Dim fx As Single = btnStart.Width / 96.0F, fy As Single = btnStart.Height / 28.0F
 
         gpbBackupSelect.Visible = True
 
-        Me.Width = 615
+        Me.Width = CInt(615 * fx)
 
         Select Case Trim(btnOption.Text)
             Case "オプション>>"
@@ -2121,16 +2123,16 @@ Public Class frmCmmDataShoriSelect
 
                 gpbMethodSelect.Visible = False
                 gpbShoriSelect.Visible = False
-                btnOption.Top = 190
-                btnStart.Top = 190
-                btnEnd.Top = 190
-                Me.Height = 260
+                btnOption.Top = CInt(190 * fy)
+                btnStart.Top = CInt(190 * fy)
+                btnEnd.Top = CInt(190 * fy)
+                Me.Height = CInt(260 * fy)
 
             Case "オプション<<"
 
                 If ShoriKbn.ToUpper.Trim.Equals("RESTORE") AndAlso optBackupSaki.Items(0).DisplayText.Equals("データお預かり所") Then
                     '高さを合わせる
-                    Me.Height = 688
+                    Me.Height = CInt(688 * fy)
 
                     ' On a 768-pixel screen the form moves up so its bottom stays at 730, unless
                     ' that would push its top above 0. For example, top 100 with height 688 puts
@@ -2143,9 +2145,9 @@ Public Class frmCmmDataShoriSelect
                         End If
                     End If
 
-                    btnOption.Top = 616
-                    btnStart.Top = 616
-                    btnEnd.Top = 616
+                    btnOption.Top = CInt(616 * fy)
+                    btnStart.Top = CInt(616 * fy)
+                    btnEnd.Top = CInt(616 * fy)
 
                     'タブストップに戻す
                     chkKomonsakiLib.TabStop = True
@@ -2154,11 +2156,11 @@ Public Class frmCmmDataShoriSelect
                     btnSansho.TabStop = True
                     pnlSmartStorageDownload.Visible = True
                 Else
-                    Me.Height = 550
+                    Me.Height = CInt(550 * fy)
 
-                    btnOption.Top = 470
-                    btnStart.Top = 470
-                    btnEnd.Top = 470
+                    btnOption.Top = CInt(470 * fy)
+                    btnStart.Top = CInt(470 * fy)
+                    btnEnd.Top = CInt(470 * fy)
                 End If
 
                 lblMethod.Visible = False
