@@ -47,7 +47,7 @@ Friend Module Db
     End Sub
 
     ''' <summary>Loads the registry settings that the start puts in place (bin/registry.reg of test.sh) once, as Pap05.exe does.</summary>
-    Private Sub LoadSettings()
+    Public Sub LoadSettings()
         Static loaded As Boolean
         If Not loaded Then Pap05Main.Program.ImportRegistry(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.reg"))
         loaded = True
