@@ -381,18 +381,18 @@ GO
 CREATE TABLE M_CmmZeirishiho3321MeisaiH200901 (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, DataKbn varchar(1) NOT NULL,
   DataNaibuID int NOT NULL, TeishutsuSaki nvarchar(100) NOT NULL, Zeimoku nvarchar(100) NOT NULL,
-  Shinkokusho nvarchar(100) NOT NULL, MeisaiShubetsu nvarchar(50) NOT NULL, RowNumber int NOT NULL,
+  Shinkokusho nvarchar(100) NOT NULL, MeisaiShubetsu nvarchar(50) NOT NULL,
   MeisaiInfo1 nvarchar(400) NULL, MeisaiInfo2 nvarchar(400) NULL, MeisaiInfo3 nvarchar(400) NULL,
   RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
-  PRIMARY KEY (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, MeisaiShubetsu, RowNumber, DataKbn, DataNaibuID))
+  PRIMARY KEY (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, MeisaiShubetsu, DataKbn, DataNaibuID))
 GO
 CREATE TABLE M_CmmZeirishiho3322MeisaiH200901 (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, DataKbn varchar(1) NOT NULL,
   DataNaibuID int NOT NULL, TeishutsuSaki nvarchar(100) NOT NULL, Zeimoku nvarchar(100) NOT NULL,
-  Shinkokusho nvarchar(100) NOT NULL, MeisaiShubetsu nvarchar(50) NOT NULL, RowNumber int NOT NULL,
+  Shinkokusho nvarchar(100) NOT NULL, MeisaiShubetsu nvarchar(50) NOT NULL,
   MeisaiInfo1 nvarchar(400) NULL, MeisaiInfo2 nvarchar(400) NULL, MeisaiInfo3 nvarchar(400) NULL,
   RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
-  PRIMARY KEY (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, MeisaiShubetsu, RowNumber, DataKbn, DataNaibuID))
+  PRIMARY KEY (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, MeisaiShubetsu, DataKbn, DataNaibuID))
 GO
 -- Column order and types as the typed DataSet CmmBackupInfoData (005) defines them; saved as DELETE+INSERT.
 CREATE TABLE M_CmmBackupInfo (

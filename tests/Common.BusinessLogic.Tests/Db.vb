@@ -12,7 +12,8 @@ Friend Module Db
         "M_CmmJimushoInfo", "M_FwkUser", "M_CmmKomonsakiInfo", "M_CmmKomonsakiShoriKbn", "M_CmmMyKomonsakiInfo",
         "M_CmmMylink", "M_ZaiSystemInfo", "M_CmmSideMenuInfo", "M_CmmKomonsakiValue", "T_FwkSubSystemPermission",
         "T_FwkKomonsakiPermission", "T_FwkFuncPermission", "M_FwkSystemControl", "T_FwkExclusion", "T_FwkLoginUser",
-        "M_FwkSystemInfo", "M_FwkConvertManagement", "M_CmmZaimuInyoKomonsaki", "M_CmmBackupInfo", "M_CmmZeirishiho3321", "M_CmmZeirishiho3321H200901"}
+        "M_FwkSystemInfo", "M_FwkConvertManagement", "M_CmmZaimuInyoKomonsaki", "M_CmmBackupInfo", "M_CmmZeirishiho3321", "M_CmmZeirishiho3321H200901",
+        "M_CmmZeirishiho3321Meisai", "M_CmmZeirishiho3321MeisaiH200901"}
 
     ''' <summary>A context of the test user in the test office, with the client naibuID chosen.</summary>
     Public Function Ctx(Optional ByVal naibuID As Integer = 0) As UserContextData

@@ -370,17 +370,22 @@ Public Class ServiceTests
         Assert.Equal(0, CInt(Db.Exec("SELECT COUNT(*) FROM T_FwkSubSystemPermission WHERE JimushoID = @p0 AND UserID = 'h11del'", Office)))
     End Sub
 
-    ' 20. Art. 33-2 conversion: old rows go over to the new table as shared data (DataKbn 0);
-    '     a second run replaces them instead of adding to them.
+    ' 20. Art. 33-2 conversion: old rows go over to the new tables as shared data (DataKbn 0), Heisei 32
+    '     as Reiwa 2, and the detail lines of one key merge into one row; a second run replaces them.
     <Fact>
     Public Sub Zeirishiho332ConvertsAndCanRunAgain()
         Db.Client(1101, "11011", #4/1/2023#, #3/31/2024#)
-        Db.Exec("INSERT INTO M_CmmZeirishiho3321 (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, JigyoNendoEra, JigyoNendo) VALUES (@p0, 1101, N'税務署', N'法人税', N'確定', 4, 5)", Office)
+        Db.Exec("INSERT INTO M_CmmZeirishiho3321 (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, JigyoNendoEra, JigyoNendo) VALUES (@p0, 1101, N'0', N'法人税', N'確定', 1, 32)", Office)
+        For row As Integer = 1 To 2
+            Db.Exec("INSERT INTO M_CmmZeirishiho3321Meisai (JimushoID, NaibuID, TeishutsuSaki, Zeimoku, Shinkokusho, MeisaiShubetsu, RowNumber, MeisaiInfo1) VALUES (@p0, 1101, N'0', N'法人税', N'確定', N'1', @p1, @p2)", Office, row, "行" & row)
+        Next
         Dim gw As New CmmZeirishiho332LogicGW
         Assert.True(gw.ExistsZeirishiho332Old(Db.Ctx(1101)))
         gw.ConvertZeirishiho332(Db.Ctx(1101))
         gw.ConvertZeirishiho332(Db.Ctx(1101))
-        Assert.Equal(1, CInt(Db.Exec("SELECT COUNT(*) FROM M_CmmZeirishiho3321H200901 WHERE JimushoID = @p0 AND NaibuID = 1101 AND DataKbn = '0'", Office)))
+        Assert.Equal("5/2", CStr(Db.Exec("SELECT CAST(JigyoNendoEra AS varchar) + '/' + CAST(JigyoNendo AS varchar) FROM M_CmmZeirishiho3321H200901 WHERE JimushoID = @p0 AND NaibuID = 1101 AND DataKbn = '0'", Office)))
+        Assert.Equal(1, CInt(Db.Exec("SELECT COUNT(*) FROM M_CmmZeirishiho3321MeisaiH200901 WHERE JimushoID = @p0 AND NaibuID = 1101", Office)))
+        Assert.Equal("行1" & vbCrLf & "行2", CStr(Db.Exec("SELECT MeisaiInfo1 FROM M_CmmZeirishiho3321MeisaiH200901 WHERE JimushoID = @p0 AND NaibuID = 1101 AND DataKbn = '0'", Office)))
         Assert.True(gw.ExistsZeirishiho332New(Db.Ctx(1101)))
     End Sub
 
