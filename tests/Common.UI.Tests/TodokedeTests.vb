@@ -1,0 +1,53 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Xml.Linq
+Imports Jalnorex.Ixvorio.Framework.Data
+Imports Jalnorex.Ixvorio.Framework.Library
+Imports Xunit
+
+''' <summary>
+''' Filing forms (frmCmmTodokedeRenkei, office TestH25): creating a form file of the provider's form
+''' T01010001 fills the template that ships in [ePAPFolder]Application2\Cmm\ with the client's data.
+''' </summary>
+Public Class TodokedeTests
+
+    Private Const Office As String = "TestH25"
+
+    <Fact>
+    Public Sub CreatingAFormFileFillsTheTemplate()
+        Exec("DELETE FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmJimushoInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmTodokedeFormTaginfo WHERE TodokedeFormID = 'T01010001'")
+        Exec("INSERT INTO M_CmmJimushoInfo (JimushoID, JimushoName) VALUES (@p0, N'H25事務所')", Office)
+        Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, HojinKojinKbn, FromJigyoNendo, ToJigyoNendo, ParentKbn) " &
+             "VALUES (@p0, 2501, '25001', N'届出法人', 0, '2026-04-01', '2027-03-31', 1)", Office)
+        Exec("INSERT INTO M_CmmTodokedeFormTaginfo (TodokedeFormID, TodokedeFormTagName, ePAPMasterName, ePAPFieldName, ePAPFieldAttribute) VALUES ('T01010001', N'法人名', 'M_CmmKomonsakiInfo', 'KomonsakiName', 1)")
+        ' The screen's Load makes the folder; the form file goes there.
+        Dim created As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "JalnorexSoftware", "ePAP", "Temp", "Create.xfd")
+        Directory.CreateDirectory(Path.GetDirectoryName(created))
+        File.Delete(created)
+        Dim ctx As New UserContextData With {.JimushoID = Office, .SubSystemID = "Cmm"}
+        ctx.Komonsaki.KomonsakiID = "25001"
+        ctx.Komonsaki.NaibuID = 2501
+
+        ' [ePAPFolder] as start.sh fills it: the shipped Application2 folder of Common.UI.
+        Dim root As String = PathInfo.GetProgramFolder()
+        Do Until Directory.Exists(Path.Combine(root, "007_JalnorexIxvorioCommonUI", "Application2"))
+            root = Path.GetDirectoryName(root)
+        Loop
+        Dim old As String = RegUtil.GetSettingString("ePAPFolder", "SystemInfo")
+        RegUtil.SaveSettingString("ePAPFolder", Path.Combine(root, "007_JalnorexIxvorioCommonUI"), "SystemInfo")
+        Try
+            Using frm As New frmCmmTodokedeRenkei With {.UserContext = ctx}
+                GetType(frmCmmTodokedeRenkei).GetMethod("SendForm", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {"T01010001"})
+            End Using
+        Finally
+            RegUtil.SaveSettingString("ePAPFolder", old, "SystemInfo")
+        End Try
+
+        Dim form As XElement = XDocument.Load(created).Root
+        Assert.Equal("届出法人", form.Element("OFFICE_NM").Value)
+        Assert.Equal("届出法人", form.Element("kyotutag").Element("法人名").Value)
+    End Sub
+
+End Class
