@@ -55,9 +55,9 @@ Friend Module Db
     End Sub
 
     Public Sub ShoriKbn(ByVal naibuID As Integer, ByVal subSystemID As String, ByVal useFlg As Boolean, ByVal shorijokyo As Boolean,
-                        ByVal fromNendo As Date, ByVal toNendo As Date)
-        Exec("INSERT INTO M_CmmKomonsakiShoriKbn (JimushoID, NaibuID, SubSystemID, SubSystemUseFlg, ShorijokyoKbn, DataVersion, FromJigyoNendo, ToJigyoNendo) VALUES (@p0, @p1, @p2, @p3, @p4, 1, @p5, @p6)",
-             Office, naibuID, subSystemID, useFlg, shorijokyo, fromNendo, toNendo)
+                        ByVal fromNendo As Date, ByVal toNendo As Date, Optional ByVal dataVersion As Integer = 1)
+        Exec("INSERT INTO M_CmmKomonsakiShoriKbn (JimushoID, NaibuID, SubSystemID, SubSystemUseFlg, ShorijokyoKbn, DataVersion, FromJigyoNendo, ToJigyoNendo) VALUES (@p0, @p1, @p2, @p3, @p4, @p7, @p5, @p6)",
+             Office, naibuID, subSystemID, useFlg, shorijokyo, fromNendo, toNendo, dataVersion)
     End Sub
 
     ''' <summary>Lets the test user see the client.</summary>

@@ -406,24 +406,44 @@ Public Class ServiceTests
     End Sub
 
     ' 21. Rollover: a rollover that fails (here at the latest: the finance program, another
-    '     program of the suite, is not here) leaves no new year behind, and the caller's
-    '     context stays as it was.
+    '     program of the suite, is not here at data version 1) leaves no new year behind, and the
+    '     caller's context stays as it was.
     <Fact>
     Public Sub FailedTransferLeavesNothingBehind()
-        Db.Client(1101, "11011", #4/1/2023#, #3/31/2024#)
-        Db.ShoriKbn(1101, "Zai", True, False, #4/1/2023#, #3/31/2024#)
-        Dim ctx As UserContextData = Db.Ctx(1101)
-        ctx.SubSystemID = "Cmm"
-        ctx.Komonsaki.BusinessKbn = "H"
-        Dim shoriKbn As New ShoriKbnCollection
-        shoriKbn.Add(New ShoriKbnData With {.SubSystemID = "Zai", .NaibuID = 1101, .DataVersion = 1, .SubSystemUseFlg = True})
-        Dim data As New TransferData With {.TransferSubSystem = "1".PadRight(18, "0"c), .TransferKomonsakiShoriKbnList = shoriKbn,
-            .TransferKomonsaki = New KomonsakiSelectData With {.NaibuID = 1101, .KomonsakiID = "11011", .Name = "顧問先11011"}}
-
-        Assert.ThrowsAny(Of Exception)(Function() New CmmTransferControllLogicGW().ExecTransfer(ctx, data))
+        Dim ctx As UserContextData = ZaiClient(1)
+        Assert.ThrowsAny(Of Exception)(Function() New CmmTransferControllLogicGW().ExecTransfer(ctx, ZaiTransfer(1)))
         Assert.Equal(1, CInt(Db.Exec("SELECT COUNT(*) FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0", Office)))
         Assert.Equal(1101, ctx.Komonsaki.NaibuID)
         Assert.Equal("Cmm", ctx.SubSystemID)
     End Sub
+
+    ' 21. Rollover: with the finance program's transfer class there (its stand-in at data version
+    '     2026) the client's new year is committed, one year on, under a new internal ID.
+    <Fact>
+    Public Sub TransferCommitsTheNewYear()
+        Dim result As TransferResultData = New CmmTransferControllLogicGW().ExecTransfer(ZaiClient(2026), ZaiTransfer(2026))
+        Assert.Equal(0, result.Code)
+        Dim newID As Integer = CInt(Db.Exec("SELECT NaibuID FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0 AND ZennenNaibuID = 1101", Office))
+        Assert.Equal(#4/1/2024#, CDate(Db.Exec("SELECT FromJigyoNendo FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0 AND NaibuID = @p1", Office, newID)))
+        Assert.Equal(#3/31/2025#, CDate(Db.Exec("SELECT ToJigyoNendo FROM M_CmmKomonsakiShoriKbn WHERE JimushoID = @p0 AND NaibuID = @p1 AND SubSystemID = 'Zai'", Office, newID)))
+    End Sub
+
+    ''' <summary>Client 1101 (April year 2023) that uses the finance system at the data version given.</summary>
+    Private Shared Function ZaiClient(ByVal dataVersion As Integer) As UserContextData
+        Db.Client(1101, "11011", #4/1/2023#, #3/31/2024#)
+        Db.ShoriKbn(1101, "Zai", True, False, #4/1/2023#, #3/31/2024#, dataVersion)
+        Dim ctx As UserContextData = Db.Ctx(1101)
+        ctx.SubSystemID = "Cmm"
+        ctx.Komonsaki.BusinessKbn = "H"
+        Return ctx
+    End Function
+
+    ''' <summary>The wizard's order for client 1101 with the finance system (the first flag) ticked.</summary>
+    Private Shared Function ZaiTransfer(ByVal dataVersion As Integer) As TransferData
+        Dim shoriKbn As New ShoriKbnCollection
+        shoriKbn.Add(New ShoriKbnData With {.SubSystemID = "Zai", .NaibuID = 1101, .DataVersion = dataVersion, .SubSystemUseFlg = True})
+        Return New TransferData With {.TransferSubSystem = "1".PadRight(18, "0"c), .TransferKomonsakiShoriKbnList = shoriKbn,
+            .TransferKomonsaki = New KomonsakiSelectData With {.NaibuID = 1101, .KomonsakiID = "11011", .Name = "顧問先11011"}}
+    End Function
 
 End Class
