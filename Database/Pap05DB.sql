@@ -792,8 +792,10 @@ GO
 ------------------------------------------------------------------------------------------------
 -- Subsystem list: only the common system is part of this code.
 INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, SubSystemName, SortNumber, ToKigen, TrialFlg, LicenseCount) VALUES ('Jalnorex00', 'Cmm', N'共通', 1, NULL, 0, 0);
-INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Fwk', 1, '1.0.0', '1.0.0');
-INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Cmm', 1, '1.0.0', '1.0.0');
+-- DataVersion is the year of a subsystem's yearly program, 0 for one that is not made per year (the screens
+-- show it as a year or leave it blank for 0).
+INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Fwk', 0, '1.0.0', '1.0.0');
+INSERT INTO T_FwkVersionControl (JimushoID, SubSystemID, DataVersion, Revision, DisplayVersion) VALUES ('Jalnorex00', 'Cmm', 0, '1.0.0', '1.0.0');
 -- The version screen lists the framework's and the common system's assemblies (CmmSystemVersionInfoLogic).
 INSERT INTO M_CmmCommonVersionCheckList (JimushoID, SubSystemID, TargetAssemblyFileName, TargetAssemblyDisplayName, SortNumber) VALUES ('Jalnorex00', 'Fwk', 'Framework.UI.dll', N'基本システム', 1);
 INSERT INTO M_CmmCommonVersionCheckList (JimushoID, SubSystemID, TargetAssemblyFileName, TargetAssemblyDisplayName, SortNumber) VALUES ('Jalnorex00', 'Cmm', 'Common.UI.dll', N'共通システム', 2);
@@ -895,7 +897,8 @@ INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Opt
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmZeirishiho3321MeisaiH200901', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmZeirishiho3322MeisaiH200901', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmZaimuInyoKomonsaki', 'Cmm', 2, 0, '0');
-INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmZaiKomonsakiBumonInfo', 'Cmm', 2, 0, '0');
+-- Option5 1: with M_ZaiHojoKamoku the masters that the finance data exchange takes (COMZAIMT, frmCmmDataListProgress).
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3, Option5) VALUES ('M_CmmZaiKomonsakiBumonInfo', 'Cmm', 2, 0, '0', '1');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmXBRLMapping', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmXBRLKihonSettei', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiKomonsakiPackage', 'Cmm', 2, 0, '0');
@@ -904,10 +907,14 @@ INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Opt
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiCsvStructure', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiHenkan', 'Cmm', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmPckaikeiHenkanDtl', 'Cmm', 2, 0, '0');
+-- The framework's per-client tables: deleted with a client (T_FwkExclusion is skipped there by name); the
+-- rollover copies T_FwkTreeControl itself.
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('T_FwkTreeControl', 'Fwk', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('T_FwkExclusion', 'Fwk', 2, 0, '0');
 -- and the per-client finance tables, which a client's backup takes when it uses the finance system (Zai).
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiBasicInfo', 'Zai', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKanjoKamoku', 'Zai', 2, 0, '0');
-INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiHojoKamoku', 'Zai', 2, 0, '0');
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3, Option5) VALUES ('M_ZaiHojoKamoku', 'Zai', 2, 0, '0', '1');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKazeiKbn', 'Zai', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKazeiKbnSettei', 'Zai', 2, 0, '0');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiKakuninMark', 'Zai', 2, 0, '0');
@@ -921,6 +928,8 @@ INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Opt
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmJimushoInfo', 'Cmm', 1, 0, '1');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_CmmZeirishiInfo', 'Cmm', 1, 0, '1');
 INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('M_ZaiSystemInfo', 'Zai', 1, 0, '1');
+-- The special table (Option3 3) that a program backup takes per subsystem and data version (frmCmmProgramListProgress).
+INSERT INTO M_FwkDataList (TableName, SubSystemID, TableAttribute, NendoKbn, Option3) VALUES ('T_FwkVersionControl', 'Fwk', 1, 0, '3');
 GO
 -- Message master rows: one per message ID the code shows.
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('ALL_CONFIRM_001', 2, N'確認', N'{SYORINAME}を一括で実行します。よろしいですか？');
