@@ -331,14 +331,32 @@ Public Class CmmCommon
 
     ''' <summary>Ends every process of that file name.</summary>
     Public Sub KillProcess(ByVal name As String)
-        For Each p As Process In Process.GetProcessesByName(Path.GetFileNameWithoutExtension(name))
+        For Each p As Process In GetProcessesByFileName(name)
             p.Kill()
         Next
     End Sub
 
     ''' <summary>Whether a process of that file name runs.</summary>
     Public Function ChkProcess(ByVal name As String) As Boolean
-        Return Process.GetProcessesByName(Path.GetFileNameWithoutExtension(name)).Length > 0
+        Return GetProcessesByFileName(name).Length > 0
+    End Function
+
+    ''' <summary>
+    ''' The processes of that file name. Mono names a program's process after the runtime (mono-sgen),
+    ''' so where /proc is, the program is the first or (after the runtime) second word of its command line.
+    ''' </summary>
+    Private Shared Function GetProcessesByFileName(ByVal name As String) As Process()
+        If Not Directory.Exists("/proc") Then Return Process.GetProcessesByName(Path.GetFileNameWithoutExtension(name))
+        Return Process.GetProcesses().Where(Function(p) CommandLine(p.Id).Take(2).Any(Function(a) String.Equals(Path.GetFileName(a), name, StringComparison.OrdinalIgnoreCase))).ToArray()
+    End Function
+
+    ''' <summary>The words of a process's command line; none once it has ended.</summary>
+    Private Shared Function CommandLine(ByVal id As Integer) As String()
+        Try
+            Return File.ReadAllText("/proc/" & id & "/cmdline").Split(ChrW(0))
+        Catch ex As IOException
+            Return New String() {}
+        End Try
     End Function
 
     ''' <summary>Writes an error to the program log.</summary>
