@@ -303,16 +303,20 @@ Namespace UI
 
         ''' <summary>
         ''' The subsystem licences that end within 30 days (Status 2) or have ended (Status 3), in
-        ''' LimitDateList (SubSystemID, SubSystemName, ToKigen); Status 0 when none.
+        ''' LimitDateList as frmCmmLisenceLimit reads it: SubSystemName, the row's state (0 ends
+        ''' within 30 days, -1 has ended) and ToKigen; Status 0 when none.
         ''' </summary>
         Public Function CheckSubsystemLisenceLimit(ByVal ctx As UserContextData) As SubSystemLisenceLimitData
             Dim list As DataTable = New UIDac().SelectSystemControl(ctx.JimushoID)
-            Dim result As New SubSystemLisenceLimitData With {.LimitDateList = list.Clone()}
+            Dim result As New SubSystemLisenceLimitData With {.LimitDateList = New DataTable()}
+            result.LimitDateList.Columns.Add("SubSystemName", GetType(String))
+            result.LimitDateList.Columns.Add("LimitKbn", GetType(Integer))
+            result.LimitDateList.Columns.Add("ToKigen", GetType(Date))
             For Each row As DataRow In list.Rows
                 If IsDBNull(row("ToKigen")) Then Continue For
                 Dim status As Integer = LimitStatus(CDate(row("ToKigen")))
                 If status = 0 Then Continue For
-                result.LimitDateList.ImportRow(row)
+                result.LimitDateList.Rows.Add(row("SubSystemName"), If(status = 2, 0, -1), row("ToKigen"))
                 result.Status = Math.Max(result.Status, status)
             Next
             Return result
