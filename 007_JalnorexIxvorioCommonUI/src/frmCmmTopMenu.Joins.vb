@@ -129,7 +129,11 @@ Partial Public Class frmCmmTopMenu
 
     ''' <summary>The help of the top menu's items.</summary>
     Private Sub btnKoumokuHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnKoumokuHelp.Click
-        Call New DorveraUtil().ShowFormHelp(Me.UserContext, Me.UserContext.User.UserID, Me.Name)
+        Try
+            Call New DorveraUtil().ShowFormHelp(Me.UserContext, Me.UserContext.User.UserID, Me.Name)
+        Catch ex As Exception
+            UIUtil.ShowErrorMessage("ページを表示できません。", ex)
+        End Try
     End Sub
 
     ''' <summary>Postcode, address and corporate number search (a portal page).</summary>
