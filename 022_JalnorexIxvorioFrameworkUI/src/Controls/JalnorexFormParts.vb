@@ -31,9 +31,9 @@ Namespace UI
             Me.Controls.Add(btnTodokede)
         End Sub
 
-        ''' <summary>Keeps the filing-forms button at the right of the width the header has on screen.</summary>
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
+        ''' <summary>Keeps the filing-forms button at the right of the width the header has on screen, laid out after a scaling has moved it.</summary>
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
             btnTodokede.Location = New Point(Me.ClientSize.Width - btnTodokede.Width - 4, 4)
         End Sub
 
