@@ -339,7 +339,7 @@ Public Class frmCmmUserPasswordSettei
         ds = FwkLogic.GetJomonInfo(UserContext, UserContext.JimushoID, UserContext.User.UserID)
 
         If optNoRegist.Checked = True And ds.Tables(0).Rows.Count > 0 Then
-            If UIUtil.ShowConfirmMessage("指情報がすべて削除されます。よろしいですか？") = DialogResult.OK Then
+            If UIUtil.ShowConfirmMessage("指情報がすべて削除されます。よろしいですか？") = DialogResult.Yes Then
                 FwkLogic.SetJomonInfo(UserContext, UserContext.JimushoID, UserContext.User.UserID, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
             End If
         End If
