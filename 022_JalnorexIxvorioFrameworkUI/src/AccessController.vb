@@ -302,7 +302,7 @@ Namespace UI
         End Function
 
         ''' <summary>
-        ''' The subsystem licences that end within 30 days (Status 2) or have ended (Status 3), in
+        ''' The subsystem licences that end within 30 days (Status 2) or ended within a month (Status 3), in
         ''' LimitDateList as frmCmmLisenceLimit reads it: SubSystemName, the row's state (0 ends
         ''' within 30 days, -1 has ended) and ToKigen; Status 0 when none.
         ''' </summary>
@@ -322,7 +322,7 @@ Namespace UI
             Return result
         End Function
 
-        ''' <summary>The client licence's end: Status 2 within 30 days, 3 when ended, 0 otherwise or without one.</summary>
+        ''' <summary>The client licence's end: Status 2 within 30 days, 3 ended within a month, 0 otherwise or without one.</summary>
         Public Function CheckKomonsakiLisenceLimit(ByVal ctx As UserContextData) As KomonsakiLicenseLimitData
             Dim data As KomonsakiLicenseData = GetKomonsakiLicense(ctx)
             Dim result As New KomonsakiLicenseLimitData With {.ToKigen = data.KomonsakiToKigen}
@@ -330,7 +330,9 @@ Namespace UI
             Return result
         End Function
 
+        ''' <summary>3 for a licence ended within the month the notices say they are shown, 2 within 30 days of its end, 0 otherwise.</summary>
         Private Shared Function LimitStatus(ByVal toKigen As Date) As Integer
+            If toKigen.Date < Date.Today.AddMonths(-1) Then Return 0
             If toKigen.Date < Date.Today Then Return 3
             If toKigen.Date <= Date.Today.AddDays(30) Then Return 2
             Return 0

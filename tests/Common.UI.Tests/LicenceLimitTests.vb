@@ -10,11 +10,13 @@ Public Class LicenceLimitTests
     Private Const Office As String = "TestH34L"
 
     ' One licence ends within 30 days, one has ended: each row names its subsystem and its state.
+    ' One that ended over a month ago is no longer shown, as the screen's note says.
     <Fact>
     Public Sub TheLimitScreenNamesEachSubsystemAndMarksTheEndedOne()
         Exec("DELETE FROM M_FwkSystemControl WHERE JimushoID = @p0", Office)
         Exec("INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, SubSystemName, SortNumber, ToKigen) VALUES (@p0, 'Kkt', N'決算申告', 1, @p1)", Office, Date.Today.AddDays(-14))
         Exec("INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, SubSystemName, SortNumber, ToKigen) VALUES (@p0, 'Zai', N'財務', 2, @p1)", Office, Date.Today.AddDays(10))
+        Exec("INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, SubSystemName, SortNumber, ToKigen) VALUES (@p0, 'Hjn', N'法人税', 3, @p1)", Office, Date.Today.AddDays(-40))
         Dim rows As New List(Of String)
         Using menu As New frmCmmTopMenu With {.UserContext = AdminContext(Office)}, timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
