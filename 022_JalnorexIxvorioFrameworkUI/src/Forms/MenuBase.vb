@@ -18,6 +18,8 @@ Namespace UI
         Public Sub New()
             MyBase.New()
             Me.SuspendLayout()
+            ' The menus' design size: a menu that undocks the bars keeps them where they lie at it.
+            Me.ClientSize = New Size(1016, 696)
             Me.uclBaseHeader = New JalnorexHeaderControl()
             Me.uclBaseHeader.Name = "uclBaseHeader"
             Me.uclBaseHeader.Dock = DockStyle.Top
@@ -30,7 +32,7 @@ Namespace UI
             Me.Controls.Add(Me.uclBaseFunction)
             Me.Controls.Add(Me.staMenu)
             Me.Controls.Add(Me.uclBaseHeader)
-            Me.ResumeLayout(False)
+            Me.ResumeLayout(True)
         End Sub
 
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
