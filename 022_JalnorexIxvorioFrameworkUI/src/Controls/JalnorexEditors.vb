@@ -129,9 +129,9 @@ Namespace UI
         Public Property MenuLeftEnabled As Boolean = True
         Public Property MenuRightEnabled As Boolean = True
 
-        ''' <summary>Removes every item and the text.</summary>
+        ''' <summary>Empties the box: no item chosen, no text; the items stay (the screens clear a combo on disabling it and choose again).</summary>
         Public Sub Clear()
-            _items.Clear()
+            Me.SelectedIndex = -1
             Me.Text = ""
         End Sub
 
