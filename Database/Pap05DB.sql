@@ -854,6 +854,19 @@ INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumn
 INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 9, N'貸方部門', 'admin', GETDATE());
 INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 10, N'貸方金額', 'admin', GETDATE());
 INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 1001, 11, N'摘要', 'admin', GETDATE());
+-- The freee package (ID 10, the only one the journal conversion offers the freee import for; its name as the
+-- version-up conversion ConvertTo002 gives it): the columns of the journal file that the import downloads, after its header row.
+INSERT INTO M_CmmPckaikeiPackageDef (JimushoID, PackageID, PackageName, TorikomiFileColumnCount, TorikomiKaishiRowNumber, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, N'クラウド会計ソフトfreee 消費税10％対応版', 6, 2, 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 1, N'取引日', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 2, N'借方勘定科目', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 3, N'借方金額', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 4, N'貸方勘定科目', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 5, N'貸方金額', 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiPackageDefDtl (JimushoID, PackageID, TorikomiFileColumnNumber, TorikomiFileColumnName, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 6, N'摘要', 'admin', GETDATE());
+-- Its definitions of the tax-class (3) and tax-rate (6) rules that ConvertTo002 adds, named as the client's package
+-- choice (frmPckaikeiSetting) names those masters: without them the choice gives the tax-class master code 6, the tax-rate rules.
+INSERT INTO M_CmmPckaikeiHenkanGenpon (JimushoID, PackageID, HenkanCode, HenkanName, InyoMasterKbn, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 3, N'課税区分マスタ', 2, 'admin', GETDATE());
+INSERT INTO M_CmmPckaikeiHenkanGenpon (JimushoID, PackageID, HenkanCode, HenkanName, InyoMasterKbn, LastUpdateUserID, LastUpdateTime) VALUES ('Jalnorex00', 10, 6, N'税率マスタ', 9, 'admin', GETDATE());
 GO
 -- Numbering (FwkSaibanLogic.GetNumber); the log numbers live in PAP05LOGDB.M_FwkSaibanList.
 INSERT INTO M_FwkSaibanList (JimushoID, NumberKey, CurrentNumber) VALUES ('Jalnorex00', 'NaibuID', 0);
