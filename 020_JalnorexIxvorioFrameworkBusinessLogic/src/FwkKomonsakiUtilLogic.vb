@@ -8,7 +8,9 @@ Namespace BusinessLogic
     ''' Client-year rules. A client has one NaibuID per fiscal year, chained to the previous year
     ''' by ZennenNaibuID. A subsystem's data of a year is held by the "valid" NaibuID: walking back
     ''' from the year, the first NaibuID whose processing row (M_CmmKomonsakiShoriKbn) is in use
-    ''' and whose next year does not use the subsystem (HasKomonsakiData False).
+    ''' and whose next year does not use the subsystem (HasKomonsakiData False). A year that a rollover of another
+    ''' subsystem made holds a copy of this subsystem's row of the year before (IsBehind): it is this subsystem's
+    ''' next year, not one that holds its data.
     ''' </summary>
     Partial Public Class FwkKomonsakiUtilLogic
         Inherits BusinessLogicBase
@@ -47,15 +49,28 @@ Namespace BusinessLogic
             Return result
         End Function
 
-        ''' <summary>Whether the year after naibuID exists and uses the subsystem.</summary>
+        ''' <summary>Whether the subsystem's next year exists: naibuID itself when the subsystem is behind there, else the year after naibuID when it uses the subsystem.</summary>
         Public Function HasKomonsakiData(ByVal user As UserContextData, ByVal naibuID As Integer, ByVal subSystemID As String) As Boolean
             Return HasKomonsakiDataUsingTransfer(Nothing, Nothing, user, naibuID, subSystemID)
         End Function
 
         Public Function HasKomonsakiDataUsingTransfer(ByVal con As SqlConnection, ByVal trans As SqlTransaction, ByVal user As UserContextData, ByVal naibuID As Integer, ByVal subSystemID As String) As Boolean
             Dim dac As New KomonsakiUtilDac
+            If IsBehind(dac, user.JimushoID, naibuID, subSystemID, con, trans) Then Return True
             Dim nextID As Integer = dac.GetNextNaibuID(user.JimushoID, naibuID, con, trans)
-            Return nextID <> 0 AndAlso IsInUse(dac, user.JimushoID, nextID, subSystemID, con, trans)
+            Return nextID <> 0 AndAlso IsInUse(dac, user.JimushoID, nextID, subSystemID, con, trans) AndAlso Not IsBehind(dac, user.JimushoID, nextID, subSystemID, con, trans)
+        End Function
+
+        ''' <summary>Whether the subsystem's year at naibuID ends before the client-year begins (the year was made by a rollover of another subsystem).</summary>
+        Private Shared Function IsBehind(ByVal dac As KomonsakiUtilDac, ByVal jimushoID As String, ByVal naibuID As Integer, ByVal subSystemID As String, ByVal con As SqlConnection, ByVal trans As SqlTransaction) As Boolean
+            Dim info As DataRow = dac.GetKomonsakiInfo(jimushoID, naibuID, con, trans)
+            If info Is Nothing OrElse IsDBNull(info("FromJigyoNendo")) Then Return False
+            For Each r As DataRow In dac.GetShoriKbnList(jimushoID, naibuID, con, trans).Tables(0).Rows
+                If String.Equals(CStr(r("SubSystemID")).Trim(), subSystemID, StringComparison.OrdinalIgnoreCase) Then
+                    Return Not IsDBNull(r("ToJigyoNendo")) AndAlso CDate(r("ToJigyoNendo")) < CDate(info("FromJigyoNendo"))
+                End If
+            Next
+            Return False
         End Function
 
         Private Shared Function IsInUse(ByVal dac As KomonsakiUtilDac, ByVal jimushoID As String, ByVal naibuID As Integer, ByVal subSystemID As String, ByVal con As SqlConnection, ByVal trans As SqlTransaction) As Boolean
@@ -92,9 +107,11 @@ Namespace BusinessLogic
             Return naibuID
         End Function
 
-        ''' <summary>The NaibuID of the year after naibuID (the rollover's target); naibuID itself when it has none yet,
-        ''' as the rollover then numbers a fresh NaibuID and copies the client's row from this one.</summary>
+        ''' <summary>The subsystem's next year (the rollover's target): naibuID itself when the subsystem is behind there, else
+        ''' the year after naibuID; naibuID itself when it has none yet, as the rollover then numbers a fresh NaibuID and
+        ''' copies the client's row from this one.</summary>
         Public Function GetTransferTargetNaibuID2(ByVal user As UserContextData, ByVal naibuID As Integer, ByVal subSystemID As String, ByVal con As SqlConnection, ByVal trans As SqlTransaction) As Integer
+            If IsBehind(New KomonsakiUtilDac(), user.JimushoID, naibuID, subSystemID, con, trans) Then Return naibuID
             Dim nextID As Integer = New KomonsakiUtilDac().GetNextNaibuID(user.JimushoID, naibuID, con, trans)
             Return If(nextID = 0, naibuID, nextID)
         End Function
