@@ -3,6 +3,8 @@
 -- Plain T-SQL: CREATE TABLE / CREATE VIEW / INSERT ... VALUES, batches separated by GO.
 -- Column names follow the first commit's SQL; types are the plainest SQL Server types.
 -- RowVersion columns are rowversion: the code leaves them out of its column lists or inserts NULL.
+-- A table that a program or data backup exports (M_FwkDataList) ends in RowVersion, LastUpdateUserID,
+-- LastUpdateTime: the restore (Fwk_DatalistDac) imports all but a table's last three columns.
 -- The office ID 'Jalnorex00' is the one the code itself hard-codes (CmmSystemVersionInfoLogic).
 
 ------------------------------------------------------------------------------------------------
@@ -29,7 +31,7 @@ CREATE TABLE T_FwkExclusion (
   NaibuID int NULL, FromNendo datetime NULL, ToNendo datetime NULL,
   SystemFromNendo datetime NULL, SystemToNendo datetime NULL,
   SubSystemID varchar(3) NULL, DetailesFuncID varchar(50) NULL, TerminalGuid varchar(50) NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (ExclusionGuid))
 GO
 CREATE TABLE T_FwkSubSystemPermission (
@@ -65,7 +67,7 @@ GO
 CREATE TABLE T_FwkVersionControl (
   JimushoID varchar(10) NOT NULL, SubSystemID varchar(3) NOT NULL, DataVersion int NOT NULL,
   Revision varchar(20) NULL, DisplayVersion varchar(20) NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, SubSystemID, DataVersion))
 GO
 -- Tables per subsystem read by backup, restore, rollover and conversion.
@@ -535,7 +537,7 @@ CREATE TABLE M_CmmPckaikeiPackageDefDtl (
 GO
 CREATE TABLE M_CmmPckaikeiKomonsakiPackage (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, PackageID int NOT NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID))
 GO
 CREATE TABLE M_CmmPckaikeiShiwakeColGenpon (
@@ -551,7 +553,7 @@ CREATE TABLE M_CmmPckaikeiShiwakeCol (
   EPAPShiwakeColumnNumber int NOT NULL, TextColumnKetaShiteiFlg bit NULL,
   TextColumnKetaShiteiBegin int NULL, TextColumnKetaShiteiEnd int NULL, TextColumnHenkanFlg bit NULL,
   TextColumnHenkanCode int NULL, NumberColumnMarumeKbn int NULL,
-  DateColumnInputFormat varchar(50) NULL, LastUpdateUserID varchar(15) NULL,
+  DateColumnInputFormat varchar(50) NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL,
   LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, PackageID, EPAPShiwakeColumnNumber))
 GO
@@ -568,7 +570,7 @@ CREATE TABLE M_CmmPckaikeiShiwakeColDtl (
   EPAPShiwakeColumnNumber int NOT NULL, KetugoJunjo int NOT NULL, KoteitiKbn int NULL,
   TorikomiFileColumnNumber int NULL, TextColumnKoteiti nvarchar(200) NULL,
   NumberColumnKoteiti decimal(18,0) NULL, DateColumnKoteiti varchar(50) NULL,
-  NumberColumnFugouKbn int NULL, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  NumberColumnFugouKbn int NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, PackageID, EPAPShiwakeColumnNumber, KetugoJunjo))
 GO
 CREATE TABLE M_CmmPckaikeiCsvStructureGenpon (
@@ -582,7 +584,7 @@ CREATE TABLE M_CmmPckaikeiCsvStructure (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, PackageID int NOT NULL,
   HenkanCode int NOT NULL, CodeColumnNumber int NULL, NameColumnNumber int NULL,
   BeginningLineNumber int NULL, ParentKamokuCodeColumnNumber int NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, PackageID, HenkanCode))
 GO
 CREATE TABLE M_CmmPckaikeiHenkanGenpon (
@@ -594,7 +596,7 @@ GO
 CREATE TABLE M_CmmPckaikeiHenkan (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, PackageID int NOT NULL,
   HenkanCode int NOT NULL, HenkanName nvarchar(50) NULL, InyoMasterKbn int NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, PackageID, HenkanCode))
 GO
 -- No key on the two conversion-detail tables: data of the older layout holds a source code twice, with
@@ -609,7 +611,7 @@ CREATE TABLE M_CmmPckaikeiHenkanDtl (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, PackageID int NOT NULL,
   HenkanCode int NOT NULL, HenkanMotoCode nvarchar(50) NOT NULL, HenkanMotoName nvarchar(100) NULL,
   EPAPCode varchar(50) NULL, EPAPName nvarchar(100) NULL, YosoKbn varchar(20) NULL,
-  LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL)
+  RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL)
 GO
 -- ePAP journal columns per ShiwakeKbn (0 first journal, 1 ePAP journal): InputType 1 required/2 optional/3 none, Type 1 text/2 number/3 date.
 CREATE TABLE M_CmmPckaikeiEPAPShiwakeDataDef (
@@ -721,7 +723,7 @@ GO
 CREATE TABLE M_ZaiZandaka (
   JimushoID varchar(10) NOT NULL, NaibuID int NOT NULL, KiKbn int NOT NULL, Tsukisu int NOT NULL,
   KamokuNaibuID int NOT NULL, HojoNaibuID int NOT NULL, KariKingaku decimal(15,0) NULL,
-  KashiKingaku decimal(15,0) NULL, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
+  KashiKingaku decimal(15,0) NULL, RowVersion rowversion, LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID, KiKbn, Tsukisu, KamokuNaibuID, HojoNaibuID))
 GO
 CREATE TABLE T_ZaiShiwakeDenpyoTemp (
