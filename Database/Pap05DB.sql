@@ -255,7 +255,8 @@ CREATE TABLE M_CmmKomonsakiInfo (
   AoiroSpecialKojoKbn int NULL, Birthday datetime NULL, Seibetsu int NULL,
   SetainushiName nvarchar(100) NULL, Tsudukigara nvarchar(20) NULL,
   KanyuGroupName nvarchar(100) NULL, ShinkokushoSofuKbn int NULL, Zeirishiho30Jo bit NULL,
-  Zeirishiho33Jo2 bit NULL, SozokuStartDate datetime NULL, RowVersion rowversion,
+  Zeirishiho33Jo2 bit NULL, SozokuStartDate datetime NULL, ShikibetsuNumber varchar(20) NULL,
+  HojinNumber varchar(20) NULL, RowVersion rowversion,
   LastUpdateUserID varchar(15) NULL, LastUpdateTime datetime NULL,
   PRIMARY KEY (JimushoID, NaibuID))
 GO
