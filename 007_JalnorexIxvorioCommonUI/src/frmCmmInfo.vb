@@ -28,7 +28,7 @@ Public Class frmCmmInfo
     ''' <summary>
     ''' Index of the title column. It must match ColumnKind.NewsName.
     ''' </summary>
-    Private titleCol As Integer = 7
+    Private titleCol As Integer = 6
     Private isLoad As Boolean = False
     'ダウンロード画面との複数起動チェック用文字列
     Private Const dlMxKeyword As String = "Jalnorex.Ixvorio.ePAPDownload.{A093A4F5-4441-454A-8B6B-E6A429DB5650}"
@@ -41,22 +41,22 @@ Public Class frmCmmInfo
 #Region " 列挙クラス "
 
     ''' <summary>
-    ''' These values are used as grid column indexes. NewsName 7 matches titleCol.
+    ''' These values are used as grid column indexes. NewsName 6 matches titleCol.
     ''' </summary>
     Private Enum ColumnKind
-        NewsID = 1
-        MidokuImage = 2
-        MidokuData = 3
-        NewImage = 4
-        NewData = 5
-        PublicDate = 6
-        NewsName = 7
-        htmlName = 8
-        AutoLoginURL = 9
-        UnAutoLoginURL = 10
-        Category = 11
-        UpdateTime = 12
-        ChangeKidoku = 13
+        NewsID = 0
+        MidokuImage = 1
+        MidokuData = 2
+        NewImage = 3
+        NewData = 4
+        PublicDate = 5
+        NewsName = 6
+        htmlName = 7
+        AutoLoginURL = 8
+        UnAutoLoginURL = 9
+        Category = 10
+        UpdateTime = 11
+        ChangeKidoku = 12
     End Enum
 
 #End Region
@@ -446,8 +446,8 @@ Public Class frmCmmInfo
                 ' A non-empty htmlName opens that file under htmlPath. Otherwise a login URL is
                 ' built from the two URL cells. AppendTrailingSlash adds "/" only when it is
                 ' missing, so ".../news" plus "a.html" gives ".../news/a.html".
-                If Framework.Library.NullReplace.NStr(Me.dgdInfoList.Item(8, e.RowIndex).Value) <> "" Then
-                    infoFileName = CType(Me.dgdInfoList.Item(8, e.RowIndex).Value, String)
+                If Framework.Library.NullReplace.NStr(Me.dgdInfoList.Item(7, e.RowIndex).Value) <> "" Then
+                    infoFileName = CType(Me.dgdInfoList.Item(7, e.RowIndex).Value, String)
                     infoBrowser = Web.VirtualPathUtility.AppendTrailingSlash(Me.htmlPath) + infoFileName
                     Process.Start(infoBrowser)
                 Else
@@ -460,8 +460,8 @@ Public Class frmCmmInfo
                     Dim hirobaUrlData As New Framework.Data.WebMenuContextData
 
                     hirobaUrlData = yuriUtil.GetDwldHirobaInfoContext(hirobaLoginData.HirobaUserID, hirobaLoginData.HirobaPassword, _
+                                                                      Framework.Library.NullReplace.NStr(Me.dgdInfoList.Item(8, e.RowIndex).Value), _
                                                                       Framework.Library.NullReplace.NStr(Me.dgdInfoList.Item(9, e.RowIndex).Value), _
-                                                                      Framework.Library.NullReplace.NStr(Me.dgdInfoList.Item(10, e.RowIndex).Value), _
                                                                       "HirobaLogin", "papmanual")
 
                     If hirobaUrlData.IsAutoLogin Then
@@ -476,12 +476,12 @@ Public Class frmCmmInfo
 
                 ' Opening an item marks it read. Only an unread item is changed, so a read one
                 ' stays read.
-                If CType(Me.dgdInfoList.Item(3, e.RowIndex).Value, Boolean) = True Then
-                    Me.dgdInfoList.Item(3, e.RowIndex).Value = 0
-                    Me.dgdInfoList.Item(2, e.RowIndex).Value = imgKidoku
+                If CType(Me.dgdInfoList.Item(2, e.RowIndex).Value, Boolean) = True Then
+                    Me.dgdInfoList.Item(2, e.RowIndex).Value = 0
+                    Me.dgdInfoList.Item(1, e.RowIndex).Value = imgKidoku
                     ' Keeps the row in view while "unread only" is on. UpdateGrid clears the flag
                     ' on its next run.
-                    Me.dgdInfoList.Item(13, e.RowIndex).Value = 1
+                    Me.dgdInfoList.Item(12, e.RowIndex).Value = 1
                 End If
             End If
         Catch ex As Exception
@@ -511,7 +511,7 @@ Public Class frmCmmInfo
             ' made current.
             If Me.selectedID <> String.Empty Then
                 For i As Integer = 0 To Me.dgdInfoList.Rows.Count - 1
-                    If Me.dgdInfoList.Item(1, i).Value.ToString = Me.selectedID Then
+                    If Me.dgdInfoList.Item(0, i).Value.ToString = Me.selectedID Then
                         Me.dgdInfoList.CurrentCell = Me.dgdInfoList.Item(columnIndex, i)
                         Exit For
                     End If
@@ -535,7 +535,7 @@ Public Class frmCmmInfo
 
         Dim colIndex As Integer = CType(workType, Integer)
         ' The sort key is the column right after the clicked one, so an image column sorts by the
-        ' data column beside it. For example, NewImage 4 sorts by NewData 5.
+        ' data column beside it. For example, NewImage 3 sorts by NewData 4.
         Dim colNameIndex As Integer = colIndex + 1
 
 
@@ -577,7 +577,7 @@ Public Class frmCmmInfo
                 Me.rowIndex = Me.dgdInfoList.SelectedCells(0).RowIndex
                 ' Remembered so that ColumnHeaderMouseClick can restore the selection after a
                 ' sort. A value of -2 with an empty ID means there is nothing to restore.
-                Me.selectedID = Me.dgdInfoList.Item(1, Me.rowIndex).Value.ToString
+                Me.selectedID = Me.dgdInfoList.Item(0, Me.rowIndex).Value.ToString
             Else
                 Me.columnIndex = -2
                 Me.rowIndex = -2
@@ -598,14 +598,14 @@ Public Class frmCmmInfo
             ' Clicking the read icon toggles the state. ChangeKidokuFlg follows it, so a row
             ' turned read stays visible until the next filter refresh.
             If Me.dgdInfoList.Columns(e.ColumnIndex).DataPropertyName = "MidokuFlg_Disp" Then
-                If CType(Framework.Library.NullReplace.NBool(Me.dgdInfoList.Item(3, e.RowIndex).Value), Boolean) = True Then
-                    Me.dgdInfoList.Item(3, e.RowIndex).Value = 0
-                    Me.dgdInfoList.Item(2, e.RowIndex).Value = imgKidoku
-                    Me.dgdInfoList.Item(13, e.RowIndex).Value = 1
+                If CType(Framework.Library.NullReplace.NBool(Me.dgdInfoList.Item(2, e.RowIndex).Value), Boolean) = True Then
+                    Me.dgdInfoList.Item(2, e.RowIndex).Value = 0
+                    Me.dgdInfoList.Item(1, e.RowIndex).Value = imgKidoku
+                    Me.dgdInfoList.Item(12, e.RowIndex).Value = 1
                 Else
-                    Me.dgdInfoList.Item(3, e.RowIndex).Value = 1
-                    Me.dgdInfoList.Item(2, e.RowIndex).Value = imgMidoku
-                    Me.dgdInfoList.Item(13, e.RowIndex).Value = 0
+                    Me.dgdInfoList.Item(2, e.RowIndex).Value = 1
+                    Me.dgdInfoList.Item(1, e.RowIndex).Value = imgMidoku
+                    Me.dgdInfoList.Item(12, e.RowIndex).Value = 0
                 End If
             End If
         Catch ex As Exception
@@ -618,16 +618,16 @@ Public Class frmCmmInfo
         If e.KeyCode = Keys.Space Then
             If Not Me.dgdInfoList.CurrentCell Is Nothing Then
                 ' Space on the icon column toggles the read state the same way a click does.
-                If Me.dgdInfoList.CurrentCell.ColumnIndex = 2 Then
+                If Me.dgdInfoList.CurrentCell.ColumnIndex = 1 Then
                     Dim rowIndex As Integer = Me.dgdInfoList.CurrentCell.RowIndex
-                    If CType(Framework.Library.NullReplace.NBool(Me.dgdInfoList.Item(3, rowIndex).Value), Boolean) = True Then
-                        Me.dgdInfoList.Item(3, rowIndex).Value = 0
-                        Me.dgdInfoList.Item(2, rowIndex).Value = imgKidoku
-                        Me.dgdInfoList.Item(13, rowIndex).Value = 1
+                    If CType(Framework.Library.NullReplace.NBool(Me.dgdInfoList.Item(2, rowIndex).Value), Boolean) = True Then
+                        Me.dgdInfoList.Item(2, rowIndex).Value = 0
+                        Me.dgdInfoList.Item(1, rowIndex).Value = imgKidoku
+                        Me.dgdInfoList.Item(12, rowIndex).Value = 1
                     Else
-                        Me.dgdInfoList.Item(3, rowIndex).Value = 1
-                        Me.dgdInfoList.Item(2, rowIndex).Value = imgMidoku
-                        Me.dgdInfoList.Item(13, rowIndex).Value = 0
+                        Me.dgdInfoList.Item(2, rowIndex).Value = 1
+                        Me.dgdInfoList.Item(1, rowIndex).Value = imgMidoku
+                        Me.dgdInfoList.Item(12, rowIndex).Value = 0
                     End If
                 End If
             End If
