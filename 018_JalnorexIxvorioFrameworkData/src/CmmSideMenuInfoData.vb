@@ -28,7 +28,7 @@ Namespace Data
                 Columns.Add("CategoryName", GetType(String))
                 Columns.Add("ContentsName", GetType(String))
                 Columns.Add("SubContentsName", GetType(String))
-                Columns.Add("IsBannerHide", GetType(Boolean))
+                Columns.Add("IsBannerHide", GetType(Boolean)).DefaultValue = False
             End Sub
 
             Public ReadOnly Property Count As Integer
