@@ -94,13 +94,15 @@ Public Module Program
 
     ''' <summary>
     ''' Opens the top menu with the context and raises Pap05Main.ShowTopMenu (its start-up checks);
-    ''' the side menu opens beside it when it was open at the last end (LocalSettings.IsOpenSideMenu).
+    ''' the side menu opens beside it when it was open at the last end (LocalSettings.IsOpenSideMenu),
+    ''' and closes, as by its own close (its FormClosing saves its size and category), when the top menu closes.
     ''' </summary>
     Public Function ShowTopMenu(ByVal ctx As UserContextData) As Form
         Dim frm As Form = OpenForm(TopMenuFormID, ctx)
         If frm IsNot Nothing Then
             Framework.UI.Pap05Main.RaiseShowTopMenu()
             If LocalSettings.Instance.IsOpenSideMenu Then SideMenuController.OpenSideMenu(ctx, True)
+            AddHandler frm.FormClosed, Sub() SideMenuController.CloseSideMenu()
         End If
         Return frm
     End Function
