@@ -158,12 +158,21 @@ Namespace UI
             MyBase.OnFormClosed(e)
         End Sub
 
-        ''' <summary>F1-F12 and Shift+F1-F12 go to the first function control of the form.</summary>
+        ''' <summary>
+        ''' F1-F12 and Shift+F1-F12 go to the first function control of the form. The key's handler runs in
+        ''' the key's pre-processing, which Mono's message loop, unlike .NET's, runs outside its guard: an
+        ''' exception that the handler lets out goes to Application.ThreadException, as from a click.
+        ''' </summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             Dim code As Keys = keyData And Keys.KeyCode
             If code >= Keys.F1 AndAlso code <= Keys.F12 Then
                 For Each fn As JalnorexFunctionControl In FindControls(Of JalnorexFunctionControl)(Me)
-                    If fn.ProcessFunctionKey(keyData) Then Return True
+                    Try
+                        If fn.ProcessFunctionKey(keyData) Then Return True
+                    Catch ex As Exception
+                        Application.OnThreadException(ex)
+                        Return True
+                    End Try
                 Next
             End If
             Return MyBase.ProcessCmdKey(msg, keyData)
