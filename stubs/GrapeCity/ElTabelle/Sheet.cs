@@ -26,6 +26,8 @@ namespace GrapeCity.Win.ElTabelle
         int maxRows, maxColumns;
         int suppress;           // > 0 while the sheet itself changes cells or moves the focus
         bool editing, pendingChange;
+        bool entering;          // while EnterEdit runs: the edit is starting already
+        object editStart;       // the value of the cell being edited, as the edit began
         Position lastPosition = Position.Empty;
         Position leaving;       // the cell being left, while LeaveCell and EnteringCell run
         object dataSource;
@@ -322,7 +324,9 @@ namespace GrapeCity.Win.ElTabelle
         {
             if (!CanEdit(e.ColumnIndex, e.RowIndex)) { e.Cancel = true; return; }
             var args = new EnterEditEventArgs();
-            EnterEdit?.Invoke(this, args);
+            entering = true;
+            try { EnterEdit?.Invoke(this, args); }
+            finally { entering = false; }
             if (args.Cancel) { e.Cancel = true; return; }
             GridEditor editor = this[e.ColumnIndex, e.RowIndex].Editor;
             if (editor is ComboBoxEditor || editor is SuperiorComboEditor)
@@ -334,6 +338,7 @@ namespace GrapeCity.Win.ElTabelle
             }
             editing = true;
             pendingChange = false;
+            editStart = grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value;
         }
 
         // LeaveEdit comes while the edit can still be kept open.
@@ -348,6 +353,9 @@ namespace GrapeCity.Win.ElTabelle
         void OnCellEndEdit(object sender, DataGridViewCellEventArgs e)
         {
             editing = false;
+            // An edit that leaves the text as it was changes nothing (Mono's grid turns an empty cell into "").
+            if (pendingChange && Convert.ToString(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value) == Convert.ToString(editStart))
+            { pendingChange = false; SetValue(e.ColumnIndex, e.RowIndex, editStart, false); }
             if (pendingChange) { pendingChange = false; ChangedByUser(e.ColumnIndex, e.RowIndex); }
         }
 
@@ -388,7 +396,8 @@ namespace GrapeCity.Win.ElTabelle
         public bool EditState
         {
             get => grid.IsCurrentCellInEditMode;
-            set { if (value) grid.BeginEdit(true); else grid.EndEdit(); }
+            // An edit asked for while one is starting (by an EnterEdit handler) is that edit, not a second one.
+            set { if (value) { if (!entering) grid.BeginEdit(true); } else grid.EndEdit(); }
         }
 
         public void KeyAction(KeyAction action)
