@@ -387,9 +387,10 @@ namespace GrapeCity.Win.ElTabelle
                 RaiseCellNotify(CellNotifyEvents.DropCloseUp, new Position(column, row), new DropCloseEventArgs(GetValue(column, row)));
             if (editor is SuperiorComboEditor) RaiseCellNotify(CellNotifyEvents.SelectedIndexChanged, new Position(column, row), EventArgs.Empty);
             ValueChanged?.Invoke(this, new ValueChangedEventArgs(new Range(column, row, column, row)));
-            // Only a check box tells its change through CellNotify.
+            // Only a check box tells its change through CellNotify; a tick by the user is also CheckChanged.
             if (!(editor is CheckBoxEditor)) return;
             RaiseCellNotify(CellNotifyEvents.ValueChanged, new Position(column, row), EventArgs.Empty);
+            RaiseCellNotify(CellNotifyEvents.CheckChanged, new Position(column, row), EventArgs.Empty);
             RaiseCellNotify(CellNotifyEvents.CheckBoxCheckStateChanged, new Position(column, row), EventArgs.Empty);
         }
 
@@ -404,13 +405,9 @@ namespace GrapeCity.Win.ElTabelle
         {
             switch (action)
             {
-                case ElTabelle.KeyAction.ExitEdit: grid.EndEdit(); break;
+                // Enter confirms the edit in progress and the active cell stays: the screens read the cell just confirmed.
+                case ElTabelle.KeyAction.ExitEdit: case ElTabelle.KeyAction.Enter: grid.EndEdit(); break;
                 case ElTabelle.KeyAction.CellAll: grid.SelectAll(); break;
-                case ElTabelle.KeyAction.Enter:
-                    grid.EndEdit();
-                    Position p = ActivePosition;
-                    if (p.Row >= 0) MoveTo(p.Column + 1 < maxColumns ? new Position(p.Column + 1, p.Row) : new Position(0, p.Row + 1), false);
-                    break;
             }
         }
 
