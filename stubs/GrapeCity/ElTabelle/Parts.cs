@@ -35,7 +35,18 @@ namespace GrapeCity.Win.ElTabelle
         internal DataGridViewCell Inner => sheet.grid.Rows[Row].Cells[Column];
         internal PartState State => sheet.CellState(Column, Row);
 
-        public object Value { get => sheet.GetValue(Column, Row); set => sheet.SetValue(Column, Row, value, true); }
+        // The active cell's check box tells a change of its value by the code too (CellNotify ValueChanged), as the screens recount on it.
+        public object Value
+        {
+            get => sheet.GetValue(Column, Row);
+            set
+            {
+                object old = sheet.GetValue(Column, Row);
+                sheet.SetValue(Column, Row, value, true);
+                if (Editor is CheckBoxEditor && sheet.ActivePosition.Equals(new Position(Column, Row)) && !Equals(old, sheet.GetValue(Column, Row)))
+                    sheet.RaiseCellNotify(CellNotifyEvents.ValueChanged, new Position(Column, Row), EventArgs.Empty);
+            }
+        }
         public string Text { get => sheet.TextOf(Column, Row); set => Value = sheet.ValueOf(Column, Row, value); }
         public Color ForeColor { get => Inner.InheritedStyle.ForeColor; set => Inner.Style.ForeColor = value; }
         public Color BackColor { get => Inner.Style.BackColor; set => Inner.Style.BackColor = value; }
