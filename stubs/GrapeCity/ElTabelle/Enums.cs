@@ -1,5 +1,6 @@
 // Stand-in for the enumerations of the GrapeCity ElTabelle grid: only the members this code names
-// (numbers where the code casts one: KeyAction 16, DataTransferMode 2, BlocksType 0 and 2).
+// (numbers where the code casts one: KeyAction 16, DataTransferMode 2, BlocksType 0 and 2,
+// CellNotifyEvents 11 for CheckChanged).
 using System;
 
 namespace GrapeCity.Win.ElTabelle
@@ -30,7 +31,7 @@ namespace GrapeCity.Win.ElTabelle
     public enum CellNotifyEvents
     {
         CellClick, CellDoubleClick, CellKeyDown, CellMouseDown, CellMouseEnter, CellMouseMove, CellMouseUp,
-        CellTextChanged, CellValueChanged, CheckBoxCheckStateChanged, CheckChanged, DropClose, DropCloseUp,
+        CellTextChanged, CellValueChanged, CheckBoxCheckStateChanged, CheckChanged = 11, DropClose, DropCloseUp,
         EditingControlKeyDown, EditingControlKeyUp, EditingControlShowing, SelectedIndexChanged, ValueChanged
     }
 
