@@ -119,8 +119,14 @@ namespace GrapeCity.Win.ElTabelle
         internal DataGridViewRow Inner => sheet.grid.Rows[Index];
         internal PartState State => sheet.RowState(Index);
 
-        // Mono's text cells draw nothing where a line of kanji is taller than the cell, so a row keeps that height at least.
-        internal static int MinHeight(Sheet sheet) => TextRenderer.MeasureText("漢", sheet.grid.Font).Height + 4;
+        // Mono's text cells draw nothing where a line of kanji is taller than the cell, so a row keeps that height at least;
+        // a column's own font counts too (one missing here comes as DejaVu Sans, whose digits stand taller than kanji).
+        internal static int MinHeight(Sheet sheet)
+        {
+            int height = TextRenderer.MeasureText("漢", sheet.grid.Font).Height;
+            foreach (DataGridViewColumn column in sheet.grid.Columns) if (column.DefaultCellStyle.Font != null) height = Math.Max(height, TextRenderer.MeasureText("漢0", column.DefaultCellStyle.Font).Height);
+            return height + 4;
+        }
         public int Height { get => Inner.Visible ? Inner.Height : 0; set { if (value <= 0) Inner.Visible = false; else { Inner.Height = Math.Max(value, MinHeight(sheet)); Inner.Visible = !State.Hidden; } } }
         public bool Hidden { get => State.Hidden; set { State.Hidden = value; Inner.Visible = !value; } }
         // A see-through colour leaves the row the sheet's own: it would reach the cell's edit box, a TextBox,
