@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Jalnorex.Ixvorio.Framework.Data
 Imports Jalnorex.Ixvorio.Framework.DataAccess
 
-''' <summary>What the screen tests share: SQL on Pap05DB with the values @p0, @p1, ..., a screen's control by name and its private event handler, the office's admin.</summary>
+''' <summary>What the screen tests share: SQL on Pap05DB with the values @p0, @p1, ..., a screen's control by name and its private event handler, the office's admin, message boxes answered.</summary>
 Public Module ScreenTestUtil
 
     Public Function Scalar(ByVal sql As String, ByVal ParamArray values As Object()) As Object
@@ -35,5 +35,18 @@ Public Module ScreenTestUtil
     Public Sub Handler(ByVal frm As Form, ByVal name As String, ByVal ParamArray args As Object())
         frm.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)
     End Sub
+
+    ''' <summary>A started timer that answers every message box with Yes and keeps its text in shown.</summary>
+    Public Function AnswerYes(ByVal shown As List(Of String)) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each box As Jalnorex.Ixvorio.Framework.UI.frmFwkMessageInfo In Application.OpenForms.OfType(Of Jalnorex.Ixvorio.Framework.UI.frmFwkMessageInfo)().ToArray()
+                                       shown.Add(box.MessageText)
+                                       box.DialogResult = DialogResult.Yes
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
 
 End Module

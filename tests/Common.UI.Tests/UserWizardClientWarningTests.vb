@@ -19,14 +19,7 @@ Public Class UserWizardClientWarningTests
         Exec("INSERT INTO M_FwkUser (JimushoID, UserID, UserName, Password, KomonsakiUserKbn, SortNumber) VALUES (@p0, 'k2', N'顧問二', 'k2pass', 1, 2)", Office)
         Exec("INSERT INTO T_FwkKomonsakiPermission (JimushoID, KomonsakiID, UserID) VALUES (@p0, '35001', 'k1')", Office)
         Dim shown As New List(Of String)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       For Each box As frmFwkMessageInfo In Application.OpenForms.OfType(Of frmFwkMessageInfo)().ToArray()
-                                           shown.Add(box.MessageText)
-                                           box.DialogResult = DialogResult.Yes
-                                       Next
-                                   End Sub
-            timer.Start()
+        Using timer As Timer = AnswerYes(shown)
             Using wizard As New frmCmmUserEntryWizard With {.UserContext = AdminContext(Office), .IsUpdate = True, .UserID = "k2"}
                 wizard.Show()
                 wizard.MoveNext()

@@ -20,14 +20,7 @@ Public Class UserWizardTickTests
         Exec("INSERT INTO M_FwkUser (JimushoID, UserID, UserName, SortNumber) VALUES (@p0, 'w1', 'w1', 1)", Office)
         Exec("INSERT INTO T_FwkSubSystemPermission (JimushoID, UserID, SubSystemID) VALUES (@p0, 'w1', 'Zai')", Office)
         Dim shown As New List(Of String)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       For Each box As frmFwkMessageInfo In Application.OpenForms.OfType(Of frmFwkMessageInfo)().ToArray()
-                                           shown.Add(box.MessageText)
-                                           box.DialogResult = DialogResult.Yes
-                                       Next
-                                   End Sub
-            timer.Start()
+        Using timer As Timer = AnswerYes(shown)
             ' Opened as the user list's F6 opens it: a new user, no ID yet.
             Using wizard As New frmCmmUserEntryWizard With {.UserContext = AdminContext(Office), .IsUpdate = False, .UserID = String.Empty}
                 wizard.Show()
