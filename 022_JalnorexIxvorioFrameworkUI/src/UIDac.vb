@@ -74,8 +74,9 @@ Namespace UI
                                Params("@JimushoID", jimushoID))
         End Function
 
+        ''' <summary>The office's clients: one per KomonsakiID, however many fiscal years (NaibuID rows) it has.</summary>
         Friend Function CountKomonsaki(ByVal jimushoID As String) As Integer
-            Return CInt(ExecScalar("SELECT COUNT(*) FROM M_CmmKomonsakiInfo WHERE JimushoID = @JimushoID", Params("@JimushoID", jimushoID)))
+            Return CInt(ExecScalar("SELECT COUNT(DISTINCT KomonsakiID) FROM M_CmmKomonsakiInfo WHERE JimushoID = @JimushoID", Params("@JimushoID", jimushoID)))
         End Function
 
         Friend Function DeleteLoginUser(ByVal jimushoID As String, ByVal userID As String, ByVal terminalGuid As String) As Integer

@@ -16,10 +16,7 @@ Public Class LicenceAndCloudTests
 
     <Fact>
     Public Sub NewClientIsRefusedAtTheClientLicenceOrTheTenClientEditionsLimit()
-        For Each table As String In {"M_CmmOptionLicenceInfo", "M_CmmKomonsakiInfo", "M_FwkSystemControl"}
-            Exec("DELETE FROM " & table & " WHERE JimushoID = @p0", Office)
-        Next
-        Exec("INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, LicenseCount) VALUES (@p0, 'Cmm', 2)", Office)
+        ClientLicenceOfTwo()
         Clients(1, 2)
         Dim shown As New List(Of String)
         Using menu As New frmCmmTopMenu With {.UserContext = AdminContext(Office)}
@@ -30,6 +27,17 @@ Public Class LicenceAndCloudTests
             shown.AddRange(Boxes(Sub() Handler(menu, "btnKomonsakiNew_Click", Nothing, EventArgs.Empty)))
         End Using
         Assert.Equal({"低価格モデルのため、2社以上は作成できません。", "顧問先(企業)10社限定版のため、12社以上は作成できません。"}, shown.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AClientRolledOverToItsNextYearTakesOneLicence()
+        ClientLicenceOfTwo()
+        Clients(1, 2)
+        Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, HojinKojinKbn, ParentKbn, ZennenNaibuID, FromJigyoNendo, ToJigyoNendo) " &
+             "VALUES (@p0, 3299, '32001', '32001', 0, 1, 3201, '2025-04-01', '2026-03-31')", Office)
+        Dim result As RestrictionResultData = AccessController.Instance.CheckRestriction(AdminContext(Office))
+        Assert.True(result.isMax)
+        Assert.False(result.isOver)
     End Sub
 
     <Fact>
@@ -68,6 +76,14 @@ Public Class LicenceAndCloudTests
         End Using
         Return texts
     End Function
+
+    ''' <summary>The office holds no clients and no option licence; its client licence allows two clients.</summary>
+    Private Shared Sub ClientLicenceOfTwo()
+        For Each table As String In {"M_CmmOptionLicenceInfo", "M_CmmKomonsakiInfo", "M_FwkSystemControl"}
+            Exec("DELETE FROM " & table & " WHERE JimushoID = @p0", Office)
+        Next
+        Exec("INSERT INTO M_FwkSystemControl (JimushoID, SubSystemID, LicenseCount) VALUES (@p0, 'Cmm', 2)", Office)
+    End Sub
 
     Private Shared Sub Clients(ByVal first As Integer, ByVal last As Integer)
         For n As Integer = first To last
