@@ -12,9 +12,9 @@ export MONO_REGISTRY_PATH=${MONO_REGISTRY_PATH:-$HOME/.mono/registry}
 DB_SERVER=${DB_SERVER:-127.0.0.1,14330}
 EPAP_DIR=${EPAP_DIR:-$HOME/ePAP/}
 mkdir -p "$EPAP_DIR/Application2/Zai" "$EPAP_DIR/Application2/Cmm"
-# Report and form templates that the screens open from [ePAPFolder]Application2\<subsystem>\.
+# Report, form and document templates that the screens open or copy from [ePAPFolder]Application2\<subsystem>\.
 cp 015_JalnorexIxvorioPckaikeiUI/Application2/Zai/*.xls "$EPAP_DIR/Application2/Zai/"
-cp 007_JalnorexIxvorioCommonUI/Application2/Cmm/Template.* "$EPAP_DIR/Application2/Cmm/"
+cp 007_JalnorexIxvorioCommonUI/Application2/Cmm/* "$EPAP_DIR/Application2/Cmm/"
 bash stubs/SqlServer/start.sh || exit 1
 bash stubs/WebServices/start.sh || exit 1
 bash stubs/Programs/install.sh "$EPAP_DIR" "$bin"
