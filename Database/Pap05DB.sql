@@ -981,7 +981,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_Dl_NoPath', 4, N'エラー', N'ダウンロード先のフォルダが見つかりません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_Login', 4, N'エラー', N'ログインに失敗しました。IDとパスワードを確認してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MAINTENANCE', 4, N'エラー', N'現在メンテナンス中です。しばらくしてから実行してください。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber01', 4, N'エラー', N'マイナンバーを含めずにバックアップすることはできません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber01', 4, N'エラー', N'マイナンバーの利用権限がないため、マイナンバーを含むデータはバックアップできません。「マイナンバーはバックアップ対象外とする」にチェックを付けてください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber02', 4, N'エラー', N'マイナンバーを含むデータは復旧できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber03', 4, N'エラー', N'マイナンバーを含むデータがあるため、処理できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber04', 2, N'確認', N'マイナンバーがロックされています。処理を続けますか？');

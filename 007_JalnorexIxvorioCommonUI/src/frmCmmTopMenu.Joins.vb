@@ -38,7 +38,7 @@ Partial Public Class frmCmmTopMenu
 
     ''' <summary>The My Number management menu is usable with the My Number licence and function.</summary>
     Private Function ChkbtnMyNumKanri() As Boolean
-        Return AccessController.Instance.HasMyNumberLicenceFuncPermission(Me.UserContext, Me.UserContext.User.UserID) = FwkConst.LicenceFuncPermissionKbn.Validity
+        Return AccessController.Instance.HasMyNumberLicenceFuncPermission(Me.UserContext, Me.UserContext.User.UserID) = FwkConst.LicenceFuncPermissionKbn.Permitted
     End Function
 
     ''' <summary>

@@ -105,7 +105,7 @@ Namespace Data
             NONE = 0
             NoFunc = 0
             Use_Not = 1
-            Validity = 2
+            Validity = 1
             Permitted = 2
         End Enum
 

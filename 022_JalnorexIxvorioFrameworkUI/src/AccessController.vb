@@ -185,7 +185,7 @@ Namespace UI
             If Not HasLicence(ctx, MyNumberSubSystemID) Then Return FwkConst.LicenceFuncPermissionKbn.NONE
             Dim user As DataRow = UserRow(ctx, userID)
             If Flag(user, "FuncPermissionFlg") OrElse New UIDac().HasFuncPermission(ctx.JimushoID, userID, MyNumberFuncID) Then
-                Return FwkConst.LicenceFuncPermissionKbn.Validity
+                Return FwkConst.LicenceFuncPermissionKbn.Permitted
             End If
             Return FwkConst.LicenceFuncPermissionKbn.Use_Not
         End Function
