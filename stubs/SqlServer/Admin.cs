@@ -64,7 +64,7 @@ sealed partial class Session
     static readonly HashSet<string> CharTypes = new(StringComparer.OrdinalIgnoreCase) { "char", "varchar", "nchar", "nvarchar", "text", "ntext", "sysname" };
     static readonly HashSet<string> ColumnEnd = new(StringComparer.OrdinalIgnoreCase) { "NOT", "NULL", "CONSTRAINT", "PRIMARY", "UNIQUE", "IDENTITY", "COLLATE", "CHECK", "REFERENCES", "ROWGUIDCOL", "DEFAULT", "FOREIGN" };
 
-    /// Column list of CREATE TABLE / DECLARE @t TABLE, from "(" to ")"; identity and rowversion become triggers.
+    /// Column list of CREATE TABLE / DECLARE @t TABLE, from "(" to ")"; identity, rowversion and datetime columns get triggers.
     string ColumnDefs(List<Tok> def, string table, out List<string> triggers)
     {
         triggers = new List<string>();
@@ -147,6 +147,10 @@ sealed partial class Session
                 triggers.Add($"CREATE TRIGGER {{schema}}.\"{table}__rvi\" AFTER INSERT ON {tq} BEGIN UPDATE {tq} SET \"{col}\" = tsql_rv() WHERE rowid = new.rowid; END");
                 triggers.Add($"CREATE TRIGGER {{schema}}.\"{table}__rvu\" AFTER UPDATE ON {tq} BEGIN UPDATE {tq} SET \"{col}\" = tsql_rv() WHERE rowid = new.rowid; END");
             }
+            // SQL Server stores a date written as text ('2026-04-01') as a datetime: here in the one form a DateTime parameter has.
+            if (baseType is "datetime" or "smalldatetime" or "date" or "datetime2")
+                foreach (var (tag, on) in new[] { ("i", "INSERT"), ("u", $"UPDATE OF \"{col}\"") })
+                    triggers.Add($"CREATE TRIGGER {{schema}}.\"{table}__dt{tag}_{col}\" AFTER {on} ON {tq} WHEN new.\"{col}\" <> tsql_convert('{baseType}', new.\"{col}\") BEGIN UPDATE {tq} SET \"{col}\" = tsql_convert('{baseType}', new.\"{col}\") WHERE rowid = new.rowid; END");
         }
         return "(" + string.Join(", ", outDefs) + ")";
     }
