@@ -137,6 +137,8 @@ static class Values
     {
         if (v is string s)
         {
+            // SQL Server reads an empty string as its base date (a datetime column given '' stores 1900-01-01).
+            if (s.Trim().Length == 0) return new DateTime(1900, 1, 1);
             if (DateTime.TryParse(s, CultureInfo.InvariantCulture, DateTimeStyles.None, out var d)) return d;
             if (DateTime.TryParseExact(s.Trim(), new[] { "yyyyMMdd", "yyyy/M/d", "yyyy/M/d H:m:s" }, CultureInfo.InvariantCulture, DateTimeStyles.None, out d)) return d;
             throw new SqlError(241, "Conversion failed when converting date and/or time from character string.");
