@@ -176,6 +176,20 @@ Namespace UI
         ''' <summary>Kept for the callers that ask the dialogue not to pause before it closes.</summary>
         Public Property NotClosedSleep As Boolean
 
+        ''' <summary>
+        ''' Closes the dialogue also from another thread than the one that showed it (the backup screens show it
+        ''' from a worker thread that they end before they close it): Mono hands a window's messages, the close
+        ''' among them, only to the thread that showed it, so the window is destroyed here.
+        ''' </summary>
+        Public Shadows Sub Close()
+            If InvokeRequired Then Dispose() Else MyBase.Close()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso InvokeRequired Then DestroyHandle()
+            MyBase.Dispose(disposing)
+        End Sub
+
     End Class
 
     ''' <summary>The framework's tree: an UltraTree (a TreeView of keyed UltraTreeNodes).</summary>
