@@ -286,14 +286,18 @@ Public Class CmmCommon
 
     ''' <summary>
     ''' The folder of the data backups: custody (backupSaki 0) the custody folder of the program's
-    ''' drive, else the backup drive's PAPBACK (whole database, method 0) or PAPBACK\DATA (per client).
+    ''' drive, else on the backup drive PAPBACK\DATA (per client) or, for the whole database (method 0),
+    ''' where its backup job writes the zip: PAPBACK on a fixed disk of a client machine (remote kbn
+    ''' "1"), else the drive itself.
     ''' </summary>
     Public Shared Function GetBackUpDataFolPath(ByVal ctx As Object, ByVal method As Object, ByVal backupSaki As Object) As String
         Dim info As DataRow = New CmmBackupInfoLogicGW().GetCmmBackupInfoLogic(CType(ctx, UserContextData)).CmmBackupInfoDataDs.Tables("CmmBackupInfo").Rows(0)
         If CInt(backupSaki) = 0 Then
             Return Mid(Trim(Application.StartupPath), 1, 2) & "\PAPBACK\YURIDATA\" & NullReplace.NStr(info("DiscernmentID")) & "\"
         End If
-        Return NullReplace.NStr(info("BackupDrive")) & If(CInt(method) = 0, "\PAPBACK\", "\PAPBACK\DATA\")
+        Dim drive As String = NullReplace.NStr(info("BackupDrive"))
+        If CInt(method) <> 0 Then Return drive & "\PAPBACK\DATA\"
+        Return drive & If(MatchingDrvType(drive, DRIVETYPE.DRIVE_FIXED) AndAlso AccessController.Instance.GetRemoteKbn(CType(ctx, UserContextData)) = "1", "\PAPBACK\", "\")
     End Function
 
     ''' <summary>Deletes the Hiroba custody work files (*HIROBA*) of the program's drive.</summary>

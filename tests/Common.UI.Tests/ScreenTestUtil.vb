@@ -36,13 +36,13 @@ Public Module ScreenTestUtil
         frm.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)
     End Sub
 
-    ''' <summary>A started timer that answers every message box with Yes and keeps its text in shown.</summary>
-    Public Function AnswerYes(ByVal shown As List(Of String)) As Timer
+    ''' <summary>A started timer that answers every message box with Yes (or answer) and keeps its text in shown.</summary>
+    Public Function AnswerYes(ByVal shown As List(Of String), Optional ByVal answer As DialogResult = DialogResult.Yes) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each box As Jalnorex.Ixvorio.Framework.UI.frmFwkMessageInfo In Application.OpenForms.OfType(Of Jalnorex.Ixvorio.Framework.UI.frmFwkMessageInfo)().ToArray()
                                        shown.Add(box.MessageText)
-                                       box.DialogResult = DialogResult.Yes
+                                       box.DialogResult = answer
                                    Next
                                End Sub
         timer.Start()
