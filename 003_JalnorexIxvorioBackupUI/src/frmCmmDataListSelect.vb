@@ -774,8 +774,8 @@ Public Class frmCmmDataListSelect
        rowdt(ToJigyokikan) = Format(Date.Parse(tmpJigyoNendoE), "yyyy/MM/dd")
 
        Dim tmpSaikosinDt As DateTime = CmmCommon.NullReplaceDate(ObjDrKomonsaki(intcnt).Item("LastUpdateTime"))
-       rowdt(Kosin) = CmmCommon.ChgFormatWareki(CmmCommon.ChgWareki(tmpSaikosinDt, 0), 1, 2, True, Nendo) & _
-         " " & CmmCommon.GetHorMinSec(tmpSaikosinDt, 0, True)
+       ' The DateTime column takes the date itself, as the file loader's does: era text parses only on a Japanese system.
+       rowdt(Kosin) = tmpSaikosinDt
 
        '選択した顧問に該当する業務サブシステムを格納
        ObjDrKomonsakiShori = ds2.Tables(0).Select("NaibuID = " & strKomonsakiId & " AND SubSystemUseFlg = True ")
