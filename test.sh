@@ -23,13 +23,14 @@ for dll in bin/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   # The tests of an assembly share the stand-in's database: they run one after another (-parallel none).
   # Mono can hang unloading the test domain, after the results are written or (its timer thread aborted)
-  # before: a run that is cut off counts by its results file, and one cut off without it runs once more.
+  # before: a run that is cut off counts by its results file. A run that ends without it (cut off, or its
+  # virtual display could not be opened) runs once more.
   for try in 1 2; do
     timeout -k 10 150 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none -xml "TestResults/$name.xml"
-    rc=$?; { [ $rc -eq 124 ] && [ ! -s "TestResults/$name.xml" ]; } || break
-    echo "$name: cut off before its results were written; run again"
+    rc=$?; [ -s "TestResults/$name.xml" ] && break
+    echo "$name: ended (exit $rc) before its results were written; run again"
   done
-  [ $rc -eq 0 ] || { [ $rc -eq 124 ] && [ -s "TestResults/$name.xml" ]; } || status=1
+  [ -s "TestResults/$name.xml" ] && { [ $rc -eq 0 ] || [ $rc -eq 124 ]; } || status=1
 done
 python3 - <<'PY' || status=1
 import glob, xml.etree.ElementTree as ET
