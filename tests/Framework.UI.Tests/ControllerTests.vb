@@ -72,6 +72,7 @@ Public Class ControllerTests
         Using frm As New frmH9KeyScreen()
             Dim pressed As New List(Of String)
             AddHandler frm.Keys.F8KeyDown, Sub() pressed.Add("F8")
+            frm.Keys.F8KeyText = "削除"
             Assert.True(frm.Press(Keys.F8))
             Assert.False(frm.Press(Keys.A))
             Assert.Equal({"F8"}, pressed.ToArray())

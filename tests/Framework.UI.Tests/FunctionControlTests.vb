@@ -11,6 +11,9 @@ Public Class FunctionControlTests
             AddHandler fkeys.F12KeyDown, Sub() pressed.Add("F12")
             AddHandler fkeys.SF12KeyDown, Sub() pressed.Add("SF12")
             fkeys.F5Enabled = False
+            fkeys.F5KeyText = "新規"
+            fkeys.F12KeyText = "終了"
+            fkeys.SF12KeyText = "全終了"
 
             Assert.True(fkeys.ProcessFunctionKey(Keys.F12))
             Assert.True(fkeys.ProcessFunctionKey(Keys.F12 Or Keys.Shift))

@@ -18,6 +18,7 @@ Public Class FunctionKeyExceptionTests
         Try
             Using frm As New FormBase(), fn As New JalnorexFunctionControl(), timer As New Timer With {.Interval = 100}
                 frm.Controls.Add(fn)
+                fn.F10KeyText = "開始"
                 AddHandler fn.F10KeyDown, Sub() Throw New Pap05InvalidOperationException("処理年度更新事前チェック処理が異常終了しました。")
                 AddHandler timer.Tick,
                     Sub()

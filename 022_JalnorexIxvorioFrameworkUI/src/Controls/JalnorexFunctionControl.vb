@@ -5,7 +5,8 @@ Namespace UI
     ''' <summary>
     ''' The row of function-key buttons at the foot of a screen (F1-F12, Shift+F1-F12).
     ''' A click on a button (with Shift held for the Shift keys) or the key pressed on the
-    ''' form (through ProcessFunctionKey) raises the key's event when the key is enabled.
+    ''' form (through ProcessFunctionKey) raises the key's event when the key is enabled and has a
+    ''' caption: a key without one is off, as its button is.
     ''' </summary>
     Public Class JalnorexFunctionControl
         Inherits UserControl
@@ -74,7 +75,7 @@ Namespace UI
 
         ''' <summary>
         ''' Called by the form's key handling: raises the event of F1-F12 or Shift+F1-F12
-        ''' when that key is enabled. Returns True when the key was taken.
+        ''' when that key is enabled and has a caption. Returns True when the key was taken.
         ''' </summary>
         Public Function ProcessFunctionKey(ByVal keyData As Keys) As Boolean
             Dim code As Keys = keyData And Keys.KeyCode
@@ -85,7 +86,7 @@ Namespace UI
         End Function
 
         Private Function PressKey(ByVal shift As Integer, ByVal index As Integer) As Boolean
-            If Not Me.Enabled OrElse Not _keys(shift, index).Enabled Then Return False
+            If Not Me.Enabled OrElse Not _keys(shift, index).Enabled OrElse String.IsNullOrEmpty(_keys(shift, index).KeyText) Then Return False
             Select Case shift * 12 + index
                 Case 0 : RaiseEvent F1KeyDown()
                 Case 1 : RaiseEvent F2KeyDown()

@@ -1,0 +1,31 @@
+Imports GrapeCity.Win.ElTabelle
+Imports Jalnorex.Ixvorio.Framework.UI
+Imports Xunit
+
+''' <summary>The connected clients (frmCmmClientConnectInfo) of office TestH48: the login rows of the signed-in admin and of another user.</summary>
+Public Class ClientConnectInfoTests
+
+    Private Const Office As String = "TestH48"
+
+    ' F8View leaves F8 without a caption on the admin's own row: the key asks nothing. With the caption 強制終了, which
+    ' F8View gives another user's row where it finds the user's process (WMI, which Mono lacks), the key asks.
+    <Fact>
+    Public Sub F8WithoutItsCaptionAsksNothing()
+        Exec("DELETE FROM T_FwkLoginUser WHERE JimushoID = @p0", Office)
+        Exec("INSERT INTO T_FwkLoginUser (JimushoID, UserID, LoginAccount, TerminalGuid) VALUES (@p0, 'admin', 'root', 'h48-a'), (@p0, 'tanaka', 'tanaka', 'h48-t')", Office)
+        Dim shown As New List(Of String)
+        Using frm As New frmCmmClientConnectInfo With {.UserContext = AdminContext(Office)}, timer As Timer = AnswerYes(shown, DialogResult.No)
+            frm.Show()
+            Dim sheet As Sheet = DirectCast(Find(frm, "shtConnectInfo"), Sheet)
+            Dim fkeys As JalnorexFunctionControl = DirectCast(Find(frm, "uclBaseFunction"), JalnorexFunctionControl)
+            sheet.Focus()
+            Handler(frm, "F8View", 0)
+            Assert.False(fkeys.ProcessFunctionKey(Keys.F8))
+            sheet.ActivePosition = New Position(1, 1)
+            fkeys.F8KeyText = "強制終了"
+            Assert.True(fkeys.ProcessFunctionKey(Keys.F8))
+        End Using
+        Assert.Equal({"接続を強制終了しますか？"}, shown.ToArray())
+    End Sub
+
+End Class
