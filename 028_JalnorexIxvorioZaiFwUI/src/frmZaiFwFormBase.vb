@@ -24,6 +24,10 @@ Public Class frmZaiFwFormBase
         Me.uclBaseFunction = New JalnorexFunctionControl()
         Me.uclBaseFunction.Name = "uclBaseFunction"
         Me.uclBaseFunction.Dock = DockStyle.Bottom
+        ' F12 closes a screen and Shift+F12 every screen, through the subclasses' handlers, which give the
+        ' keys no caption of their own (a key without one is off).
+        Me.uclBaseFunction.F12KeyText = "終了"
+        Me.uclBaseFunction.SF12KeyText = "全終了"
         Me.staBaseStatusBar = New JalnorexStatusBar()
         Me.staBaseStatusBar.Name = "staBaseStatusBar"
         Me.staBaseStatusBar.Dock = DockStyle.Bottom

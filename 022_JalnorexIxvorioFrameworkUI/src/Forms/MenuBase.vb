@@ -26,6 +26,10 @@ Namespace UI
             Me.uclBaseFunction = New JalnorexFunctionControl()
             Me.uclBaseFunction.Name = "uclBaseFunction"
             Me.uclBaseFunction.Dock = DockStyle.Bottom
+            ' F12 closes a menu and Shift+F12 every screen, through the menus' handlers; most menus give
+            ' the keys no caption of their own, and a key without one is off.
+            Me.uclBaseFunction.F12KeyText = "閉じる"
+            Me.uclBaseFunction.SF12KeyText = "全終了"
             Me.staMenu = New JalnorexStatusBar()
             Me.staMenu.Name = "staMenu"
             Me.staMenu.Dock = DockStyle.Bottom

@@ -33,8 +33,9 @@ Namespace UI
             MyBase.New()
             Me.SuspendLayout()
             uclBaseHeader = New JalnorexHeaderControl() With {.Name = "uclBaseHeader", .Dock = DockStyle.Top}
-            ' F12 closes every wizard (its handler below); the wizards' designers give it no text.
-            uclBaseFunction = New JalnorexFunctionControl() With {.Name = "uclBaseFunction", .Dock = DockStyle.Bottom, .F12KeyText = "終了"}
+            ' F10 (to the page's confirm button) and F12 (close) reach the wizard through the handlers below;
+            ' the wizards' designers give them no text, and a key without one is off.
+            uclBaseFunction = New JalnorexFunctionControl() With {.Name = "uclBaseFunction", .Dock = DockStyle.Bottom, .F10KeyText = "確認へ", .F12KeyText = "終了"}
             treBase = New JalnorexTree() With {.Name = "treBase", .Dock = DockStyle.Fill}
             pnlBaseTree = New JalnorexPanel() With {.Name = "pnlBaseTree", .Dock = DockStyle.Left, .Width = 220}
             pnlBaseTree.Controls.Add(treBase)
