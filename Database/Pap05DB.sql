@@ -1007,7 +1007,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NoJimuFolder', 4, N'エラー', N'事務所フォルダが見つかりません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_OldEnvironmentDatabase', 4, N'エラー', N'旧環境のデータベースのため、処理できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_001', 6, N'確認', N'データベースをバックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_002', 6, N'確認', N'データベースを復旧します。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_002', 6, N'確認', N'選択された顧問先のデータベースをバックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Tool_Jufuku', 4, N'エラー', N'処理がすでに起動しています。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Up_Cancel', 1, N'情報', N'アップロードを中止しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_UseMyNumberHokanko', 1, N'情報', N'マイナンバー保管庫を使用してください。');
