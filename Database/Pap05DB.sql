@@ -988,7 +988,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber05', 2, N'確認', N'マイナンバーの退避データがあります。{1}を続けますか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber06', 2, N'確認', N'マイナンバーを含めずにバックアップします。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber07', 4, N'エラー', N'マイナンバーを含むデータは削除できません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber08', 4, N'エラー', N'マイナンバーのデータを確認できないため、処理できません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_MyNumber08', 4, N'エラー', N'マイナンバーを含むデータがあるため、削除できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_NoBackupFolder', 4, N'エラー', N'バックアップフォルダが見つかりません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_NoCapacity', 4, N'エラー', N'お預かり所の容量が不足しています。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_NoFolder', 4, N'エラー', N'フォルダが見つかりません。');
@@ -1000,7 +1000,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_UpNoFile', 4, N'エラー', N'アップロードするファイルがありません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_UpShori', 4, N'エラー', N'アップロード中にエラーが発生しました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_UpVirus', 4, N'エラー', N'アップロードするファイルからウイルスが検出されました。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_AutoIDPwd', 4, N'エラー', N'IDとパスワードの自動入力を設定できません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_AutoIDPwd', 4, N'エラー', N'自動バックアップでデータお預かり所を使用する場合は、IDとパスワードを事前に登録してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_Internet', 4, N'エラー', N'インターネットの接続が確認できません。ネットワーク接続を確認してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NetVersion', 4, N'エラー', N'この環境ではお預かり所を使用できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NoIDNoPass', 4, N'エラー', N'IDとパスワードを入力してください。');
