@@ -960,7 +960,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_CONFIRM_011', 2, N'確認', N'マイナンバーを含むデータを一括でバックアップします。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_ERR_004', 4, N'エラー', N'一括処理を実行できませんでした。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_ERR_005', 4, N'エラー', N'マイナンバー管理入力機能が使用できないため、一括処理は実行できません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Confirm_AutoIDPwd', 2, N'確認', N'IDとパスワードを自動で入力します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Confirm_AutoIDPwd', 6, N'確認', N'IDとパスワードを自動で入力します。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DBB_CONFIRM_001', 6, N'確認', N'ログイン中のユーザーがいます。処理を続けますか？{vbCrLf}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DLP_ERR_001', 4, N'エラー', N'この処理は実行できません。設定を確認してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_004', 6, N'確認', N'データベースのバックアップデータを一括バックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU}');
