@@ -961,6 +961,7 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_ERR_004', 4, N'エラー', N'一括処理を実行できませんでした。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ALL_ERR_005', 4, N'エラー', N'マイナンバー管理入力機能が使用できないため、一括処理は実行できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Confirm_AutoIDPwd', 6, N'確認', N'IDとパスワードを自動で入力します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Confirm_NetDrv', 6, N'確認', N'{1}がネットワークドライブにあります。自動バックアップでは処理できないことがあります。よろしいですか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DBB_CONFIRM_001', 6, N'確認', N'ログイン中のユーザーがいます。処理を続けますか？{vbCrLf}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DLP_ERR_001', 4, N'エラー', N'この処理は実行できません。設定を確認してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_DSS_CONFIRM_004', 6, N'確認', N'データベースのバックアップデータを一括バックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU}');
@@ -1002,10 +1003,12 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_ERR_UpVirus', 4, N'エラー', N'アップロードするファイルからウイルスが検出されました。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_AutoIDPwd', 4, N'エラー', N'自動バックアップでデータお預かり所を使用する場合は、IDとパスワードを事前に登録してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_Internet', 4, N'エラー', N'インターネットの接続が確認できません。ネットワーク接続を確認してください。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NetDrv', 4, N'エラー', N'{1}がネットワークドライブにあるため、自動バックアップでデータお預かり所を使用できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NetVersion', 4, N'エラー', N'この環境ではお預かり所を使用できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NoIDNoPass', 4, N'エラー', N'IDとパスワードを入力してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_NoJimuFolder', 4, N'エラー', N'事務所フォルダが見つかりません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_OldEnvironmentDatabase', 4, N'エラー', N'旧環境のデータベースのため、処理できません。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Err_SyoriFolder', 4, N'エラー', N'{1}に{2}の処理用フォルダ（PAPBACK）が指定されています。別のフォルダを指定してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_001', 6, N'確認', N'データベースをバックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_KBH_CONFIRM_002', 6, N'確認', N'選択された顧問先のデータベースをバックアップします。よろしいですか？{BACKUP_MYNUMBER_UMU_KBH}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BAK_Tool_Jufuku', 4, N'エラー', N'処理がすでに起動しています。');
