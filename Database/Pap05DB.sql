@@ -1019,8 +1019,8 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BRM_ERR_003', 4, N'エラー', N'バックアッププログラムはすでに起動しています。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BRM_ERR_004', 4, N'エラー', N'{1}は他の端末で使用中のため実行できません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BRM_ERR_005', 4, N'エラー', N'マイナンバー管理入力機能が使用できないため、実行できません。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BS_CONFIRM_001', 2, N'確認', N'設定を変更します。よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BS_CONFIRM_002', 2, N'確認', N'自動バックアップの起動設定を解除します。よろしいですか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BS_CONFIRM_001', 1, N'情報', N'自動バックアップのバックアップ先を変更します。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BS_CONFIRM_002', 1, N'情報', N'バックアップ先が選択されていないため、自動バックアップの起動設定を解除します。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BS_ERR_001', 4, N'エラー', N'識別番号は半角英数字4桁で入力してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('BS_ERR_002', 4, N'エラー', N'暗号化キーは6文字以上16文字以内で入力してください。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Bak_Confirm_CmmDataRcp', 2, N'確認', N'次の共通データを取り込みます。よろしいですか？{vbCrLf}{1}');
@@ -1140,9 +1140,9 @@ INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_User_ValidPassword', 4, N'エラー', N'パスワードが条件を満たしていません。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_User_ValidWinAccount', 4, N'エラー', N'Windowsユーザー名に使用できない文字が含まれています。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_ChangeUserType', 2, N'確認', N'ユーザーの種類を変更します。よろしいですか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_KigyoMenu_EndCheck', 3, N'警告', N'企業メニューを終了します。');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_OtherKomonsakiDataUsed', 2, N'確認', N'他の顧問先ユーザーが使用しているデータがあります。続けますか？');
-INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_OtherKomonsakiUsed', 2, N'確認', N'他の顧問先ユーザーに許可されている顧問先があります。続けますか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_KigyoMenu_EndCheck', 3, N'警告', N'企業メニューは終了できません。強制終了する場合は［強制終了］を押してください。');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_OtherKomonsakiDataUsed', 2, N'確認', N'次の顧問先ユーザーには複数の顧問先が許可されています。{vbCrLf}{KomonsakiList}{vbCrLf}画面に戻りますか？');
+INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_OtherKomonsakiUsed', 2, N'確認', N'次の顧問先は複数の顧問先ユーザーに許可されています。{vbCrLf}{KomonsakiList}{vbCrLf}画面に戻りますか？');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('Cmm_Wrn_OtherUseKomonsaki', 3, N'警告', N'次の顧問先は他のユーザーにも許可されています。{KomonsakiList}');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DABS_ERR_001', 4, N'エラー', N'自動バックアップの設定を読み込めません。画面を終了します。');
 INSERT INTO M_FwkMessage (MessageID, MessageLevel, MessageTitle, MessageContents) VALUES ('DABS_ERR_002', 4, N'エラー', N'バックアップする曜日を選択してください。');
