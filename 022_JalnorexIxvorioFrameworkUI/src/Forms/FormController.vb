@@ -128,6 +128,9 @@ Namespace UI
                 If frm Is root AndAlso Not withRoot Then Continue For
                 If frm.IsDisposed Then Continue For
                 If frm.Modal Then frm.DialogResult = DialogResult.Cancel
+                ' Mono's ShowDialog disables the open screens until its dialogue closes, and Close leaves a disabled
+                ' screen open (Windows closes it): under a dialogue not of this list (the bulk restore's) it is enabled first.
+                If Not frm.Modal Then frm.Enabled = True
                 frm.Close()
                 ' A modal screen given its DialogResult ends once its dialog loop resumes.
                 If Not frm.IsDisposed AndAlso frm.Visible AndAlso Not frm.Modal Then Return False
