@@ -25,6 +25,8 @@ Public Class ClientConnectInfoTests
             fkeys.F8KeyText = "強制終了"
             Assert.True(fkeys.ProcessFunctionKey(Keys.F8))
         End Using
+        ' The login rows would stand for users signed in to this database in the other tests' jobs.
+        Exec("DELETE FROM T_FwkLoginUser WHERE JimushoID = @p0", Office)
         Assert.Equal({"接続を強制終了しますか？"}, shown.ToArray())
     End Sub
 
