@@ -14,19 +14,22 @@ Public Class ClientConnectInfoTests
         Exec("DELETE FROM T_FwkLoginUser WHERE JimushoID = @p0", Office)
         Exec("INSERT INTO T_FwkLoginUser (JimushoID, UserID, LoginAccount, TerminalGuid) VALUES (@p0, 'admin', 'root', 'h48-a'), (@p0, 'tanaka', 'tanaka', 'h48-t')", Office)
         Dim shown As New List(Of String)
-        Using frm As New frmCmmClientConnectInfo With {.UserContext = AdminContext(Office)}, timer As Timer = AnswerYes(shown, DialogResult.No)
-            frm.Show()
-            Dim sheet As Sheet = DirectCast(Find(frm, "shtConnectInfo"), Sheet)
-            Dim fkeys As JalnorexFunctionControl = DirectCast(Find(frm, "uclBaseFunction"), JalnorexFunctionControl)
-            sheet.Focus()
-            Handler(frm, "F8View", 0)
-            Assert.False(fkeys.ProcessFunctionKey(Keys.F8))
-            sheet.ActivePosition = New Position(1, 1)
-            fkeys.F8KeyText = "強制終了"
-            Assert.True(fkeys.ProcessFunctionKey(Keys.F8))
-        End Using
-        ' The login rows would stand for users signed in to this database in the other tests' jobs.
-        Exec("DELETE FROM T_FwkLoginUser WHERE JimushoID = @p0", Office)
+        Try
+            Using frm As New frmCmmClientConnectInfo With {.UserContext = AdminContext(Office)}, timer As Timer = AnswerYes(shown, DialogResult.No)
+                frm.Show()
+                Dim sheet As Sheet = DirectCast(Find(frm, "shtConnectInfo"), Sheet)
+                Dim fkeys As JalnorexFunctionControl = DirectCast(Find(frm, "uclBaseFunction"), JalnorexFunctionControl)
+                sheet.Focus()
+                Handler(frm, "F8View", 0)
+                Assert.False(fkeys.ProcessFunctionKey(Keys.F8))
+                sheet.ActivePosition = New Position(1, 1)
+                fkeys.F8KeyText = "強制終了"
+                Assert.True(fkeys.ProcessFunctionKey(Keys.F8))
+            End Using
+        Finally
+            ' The login rows would stand for users signed in to this database in the other tests' jobs.
+            Exec("DELETE FROM T_FwkLoginUser WHERE JimushoID = @p0", Office)
+        End Try
         Assert.Equal({"接続を強制終了しますか？"}, shown.ToArray())
     End Sub
 
