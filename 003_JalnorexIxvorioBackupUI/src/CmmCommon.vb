@@ -402,13 +402,29 @@ Public Class CmmCommon
     End Function
 
     ''' <summary>
-    ''' Whether a backup in folder holds My Number data: whole database (method 0) the My Number
-    ''' database zip, per client the client's BAKCMMNM_ zip ("*" any client).
+    ''' Whether a backup in folder holds My Number data, as the backup recorded it ([NumberBasicInfo]
+    ''' NumberUmu): whole database (method 0) in ePAPNMDatabase.ini of the My Number database zip, or
+    ''' beside its unpacked .bak; per client in Number.ini of the client's BAKCMMNM_ zip ("*" any client).
     ''' </summary>
     Public Shared Function ChkZipInMyNumUmu(ByVal folder As String, ByVal backupSaki As Object, ByVal method As Object, ByVal komonsakiID As String) As Boolean
         If Not Directory.Exists(folder) Then Return False
-        If CInt(method) = 0 Then Return File.Exists(Path.Combine(folder, "ePAPNMDatabase.zip"))
-        Return Directory.GetFiles(folder, "BAKCMMNM_" & komonsakiID & ".zip").Length > 0
+        If CInt(method) = 0 Then Return NumberUmu(Path.Combine(folder, "ePAPNMDatabase.zip"), Path.Combine(folder, "ePAPNMDatabase.ini"), FileEncoder.DecodeString(RegUtil.GetSettingBytes("Password", "\DataBase\NMDB"), "YOUR_DECODE_KEY"))
+        Return Directory.GetFiles(folder, "BAKCMMNM_" & komonsakiID & ".zip").Any(Function(z) NumberUmu(z, "Number.ini", ""))
+    End Function
+
+    ''' <summary>NumberUmu of the ini (iniPath's name) in the zip, or of iniPath where there is no zip.</summary>
+    Private Shared Function NumberUmu(ByVal zipPath As String, ByVal iniPath As String, ByVal password As String) As Boolean
+        Dim temp As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        If File.Exists(zipPath) Then
+            Dim fz As New FastZip() With {.Password = password}
+            fz.ExtractZip(zipPath, temp, "^" & Regex.Escape(Path.GetFileName(iniPath)) & "$")
+            iniPath = Path.Combine(temp, Path.GetFileName(iniPath))
+        End If
+        Try
+            Return IniFileUtil.GetIni("NumberBasicInfo", "NumberUmu", "False", iniPath) = "True"
+        Finally
+            If Directory.Exists(temp) Then Directory.Delete(temp, True)
+        End Try
     End Function
 
     ''' <summary>The text of the first element of that name in an XML file ("" when there is none).</summary>
