@@ -87,6 +87,26 @@ Partial Public Class frmCmmTopMenu
         RemoveHandler Pap05Main.ShowTopMenu, AddressOf CheckPermission
     End Sub
 
+    ''' <summary>The top menu's online manual (a portal page), as the cloud edition's top (frmCmmCloudKigyoMenu) shows its own.</summary>
+    Private Sub uclBaseFunction_F2KeyDown() Handles uclBaseFunction.F2KeyDown
+        Try
+            Call New DorveraUtil().onLineManual2(Me.UserContext, "CmmTop")
+        Catch ex As Exception
+            UIUtil.ShowErrorMessage("ページを表示できません。", ex)
+        End Try
+    End Sub
+
+    ''' <summary>ログオフ: the user's sign-in ends and every screen closes, the top menu too (the program ends).</summary>
+    Private Sub uclBaseFunction_F11KeyDown() Handles uclBaseFunction.F11KeyDown
+        AccessController.Instance.SetLogOffInfo(Me.UserContext)
+        FormController.Instance.AllLogOff()
+    End Sub
+
+    ''' <summary>閉じる: the top menu closes as by its close box (the program ends and the start signs the user off).</summary>
+    Private Sub uclBaseFunction_F12KeyDown() Handles uclBaseFunction.F12KeyDown
+        Me.Close()
+    End Sub
+
     ''' <summary>Saves the "always open the wizard screen" choice (the setting holds its opposite).</summary>
     Private Sub chkAlwaysReplaceForm2_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkAlwaysReplaceForm2.CheckedChanged
         If LocalSettings.Instance.AlwaysReplaceForm = Not Me.chkAlwaysReplaceForm2.Checked Then Return

@@ -50,6 +50,21 @@ Public Class StartTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM T_FwkLoginUser WHERE JimushoID = @Office")))
     End Sub
 
+    ''' <summary>F12 閉じる on the top menu closes it, as its close box does (the program ends).</summary>
+    <Fact>
+    Public Sub F12ClosesTheTopMenu()
+        Dim ctx As New Framework.Data.UserContextData With {.JimushoID = Office, .SubSystemID = "Cmm"}
+        ctx.User.UserID = "u17"
+        Dim top As FormBase = DirectCast(Program.ShowTopMenu(ctx), FormBase)
+        Try
+            top.PreProcessControlMessage(Message.Create(top.Handle, &H100, New IntPtr(Keys.F12), IntPtr.Zero)) ' WM_KEYDOWN, as from the keyboard
+            Assert.True(top.IsClosed)
+        Finally
+            top.Dispose()
+            SideMenuController.CloseSideMenu()
+        End Try
+    End Sub
+
     ''' <summary>--open: the screen has an owner, as from a menu (frmCmmTodokedeRenkei's Load centres on Me.Owner).</summary>
     <Fact>
     Public Sub AScreenOpenedByItsIDIsOwnedAsFromAMenu()
