@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Starts the program (after `bash test.sh` has built it): the SQL Server stand-in if it is not running,
-# the settings put in place (settings/README.md), the sign-in user loaded once, then Pap05.exe under
-# the current display. Arguments go to Pap05.exe, e.g. `--open <FormID> --client <NaibuID>`.
+# the settings put in place (settings/README.md), the sign-in user loaded once, then Ixvorio.exe under
+# the current display. Arguments go to Ixvorio.exe, e.g. `--open <FormID> --client <NaibuID>`.
 set -uo pipefail
 cd "$(dirname "$0")"
 root=$PWD
@@ -24,7 +24,7 @@ cc -shared -fPIC -o "${bin}libwin32standin.so" stubs/Win32/win32standin.c || exi
 
 # Placeholders of the settings.
 fill() { sed -e "s|\${DB_SERVER}|$DB_SERVER|g" -e "s|\${EPAP_DIR}|$EPAP_DIR|g" -e "s|\${BIN_DIR}|$bin|g" "$1"; }
-for exe in Pap05 AutoBackupData DBRestore; do
+for exe in Ixvorio AutoBackupData DBRestore; do
   [ -f "$bin$exe.exe" ] && fill settings/app.config > "$bin$exe.exe.config"
 done
 fill settings/registry.reg > "${bin}registry.reg"
@@ -33,4 +33,4 @@ fill settings/registry.reg > "${bin}registry.reg"
 bcp "SELECT UserID FROM M_FwkUser WHERE JimushoID = 'Jalnorex00' AND UserID = 'admin'" queryout /tmp/pap05-user.bcp \
   -d Pap05DB -U sa -P Pap05Pass -n | grep -q "^0 rows" && stubs/SqlServer/run script Pap05DB Database/seed-user.sql
 
-exec mono "${bin}Pap05.exe" --registry "${bin}registry.reg" "$@"
+exec mono "${bin}Ixvorio.exe" --registry "${bin}registry.reg" "$@"

@@ -12,7 +12,7 @@ export PATH="$PWD/stubs/SqlServer:$PATH"
 dotnet build Ixvorio.sln -nologo -v q -clp:NoSummary || { echo "0 passed, 1 failed"; exit 1; }
 cc -shared -fPIC -o "bin/${BUILD_TAG:+$BUILD_TAG/}libwin32standin.so" stubs/Win32/win32standin.c || { echo "0 passed, 1 failed"; exit 1; }
 bash stubs/SqlServer/start.sh && bash stubs/WebServices/start.sh || { echo "0 passed, 1 failed"; exit 1; }
-# The registry settings that the start loads (the backup tests load them as Pap05.exe --registry does).
+# The registry settings that the start loads (the backup tests load them as Ixvorio.exe --registry does).
 sed -e 's|${DB_SERVER}|127.0.0.1,14330|g' -e "s|\${EPAP_DIR}|${TMPDIR:-/tmp}/ixvorio-tests-epap/|g" -e "s|\${BIN_DIR}|$PWD/bin/${BUILD_TAG:+$BUILD_TAG/}|g" \
   settings/registry.reg > "bin/${BUILD_TAG:+$BUILD_TAG/}registry.reg"
 runner=$(ls ${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)

@@ -31,8 +31,8 @@ Namespace UI
     End Enum
 
     ''' <summary>
-    ''' What the signed-in user may do: the edition's mode (local, remote station or cloud, from
-    ''' the settings SystemInfo\RemoteKbn and SystemInfo\CloudKbn, "1" = on), the permissions
+    ''' What the signed-in user may do: the edition's mode (cloud, client connections managed: the
+    ''' settings SystemInfo\CloudKbn and SystemInfo\RemoteKbn, "1" = on), the permissions
     ''' (M_FwkUser flags, T_FwkSubSystemPermission, T_FwkFuncPermission) and the licences the
     ''' database holds (M_FwkSystemControl ToKigen/LicenseCount, M_CmmOptionLicenceInfo). The
     ''' common part "Cmm" needs no licence; any other subsystem needs a licence row whose end
@@ -72,12 +72,12 @@ Namespace UI
         End Function
 
         Public Function isRemote(Optional ByVal ctx As UserContextData = Nothing) As Boolean
-            Return RegUtil.GetSettingString("RemoteKbn", "SystemInfo") = "1"
+            Return SystemInformation.TerminalServerSession
         End Function
 
-        ''' <summary>"1" on a remote station, "0" otherwise.</summary>
+        ''' <summary>"1" where the office manages its client connections (the setting SystemInfo\RemoteKbn is "1"), "0" otherwise.</summary>
         Public Function GetRemoteKbn(ByVal ctx As UserContextData) As String
-            Return If(isRemote(ctx), "1", "0")
+            Return If(RegUtil.GetSettingString("RemoteKbn", "SystemInfo") = "1", "1", "0")
         End Function
 
         ''' <summary>The premium cloud contract (none without a cloud licence).</summary>

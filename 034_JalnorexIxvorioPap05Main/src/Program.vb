@@ -6,7 +6,7 @@ Imports Jalnorex.Ixvorio.Framework.UI
 
 ''' <summary>
 ''' The program's start (this program has no sign-in screen): signs in the office and user that
-''' the settings name (appSettings JimushoID and UserID of Pap05.exe.config), opens the top menu
+''' the settings name (appSettings JimushoID and UserID of Ixvorio.exe.config), opens the top menu
 ''' frmCmmTopMenu by its form ID, raises Pap05Main.ShowTopMenu and runs until the top menu closes.
 ''' Arguments: "--registry FILE" first loads a .reg file into the registry (HKCU, HKLM); "--open FormID
 ''' [--client NaibuID]" opens that screen instead of the top menu, with the client chosen, as

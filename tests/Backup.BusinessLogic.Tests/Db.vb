@@ -46,7 +46,7 @@ Friend Module Db
         Next
     End Sub
 
-    ''' <summary>Loads the registry settings that the start puts in place (bin/registry.reg of test.sh) once, as Pap05.exe does.</summary>
+    ''' <summary>Loads the registry settings that the start puts in place (bin/registry.reg of test.sh) once, as Ixvorio.exe does.</summary>
     Public Sub LoadSettings()
         Static loaded As Boolean
         If Not loaded Then Pap05Main.Program.ImportRegistry(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.reg"))

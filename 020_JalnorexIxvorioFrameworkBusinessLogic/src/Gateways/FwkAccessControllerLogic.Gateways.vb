@@ -11,9 +11,9 @@ Namespace BusinessLogic
             Return False
         End Function
 
-        ''' <summary>"1" in a remote desktop session, else "0".</summary>
+        ''' <summary>"1" where the office manages its client connections (the setting SystemInfo\RemoteKbn is "1"), else "0".</summary>
         Public Function GetRemoteKbn(ByVal user As UserContextData) As String
-            Return If(isRemote(user), "1", "0")
+            Return If(Library.RegUtil.GetSettingString("RemoteKbn", "SystemInfo") = "1", "1", "0")
         End Function
 
         ''' <summary>The subsystem's licence count and end date (M_FwkSystemControl); Code 1 when the office has no row.</summary>
