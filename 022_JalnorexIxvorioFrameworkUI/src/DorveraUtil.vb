@@ -61,7 +61,8 @@ Namespace UI
                 UIUtil.ShowErrorMessage("インターネットに接続できないため、ページを表示できません。")
                 Return
             End If
-            Process.Start(url)
+            ' Mono (6.x) hands no URL to the desktop's browser: on Unix the page goes to xdg-open.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start(New ProcessStartInfo("xdg-open", url) With {.UseShellExecute = False}) Else Process.Start(url)
         End Sub
 
         Private Sub ShowPage(ByVal ctx As UserContextData, ByVal site As siteShuruiEnum, ByVal category As String, ByVal item As String)
