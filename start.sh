@@ -29,8 +29,11 @@ for exe in Ixvorio AutoBackupData DBRestore; do
 done
 fill settings/registry.reg > "${bin}registry.reg"
 
-# The sign-in user (app.config JimushoID/UserID) of Database/seed-user.sql, loaded when missing.
-bcp "SELECT UserID FROM M_FwkUser WHERE JimushoID = 'Jalnorex00' AND UserID = 'admin'" queryout /tmp/pap05-user.bcp \
+# The sign-in user (app.config JimushoID/UserID) of Database/seed-user.sql, loaded when missing; each start
+# writes the check to a file of its own (another OS account may start the program on this machine too).
+user_check=$(mktemp)
+bcp "SELECT UserID FROM M_FwkUser WHERE JimushoID = 'Jalnorex00' AND UserID = 'admin'" queryout "$user_check" \
   -d Pap05DB -U sa -P Pap05Pass -n | grep -q "^0 rows" && stubs/SqlServer/run script Pap05DB Database/seed-user.sql
+rm -f "$user_check"
 
 exec mono "${bin}Ixvorio.exe" --registry "${bin}registry.reg" "$@"

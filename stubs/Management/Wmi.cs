@@ -1,8 +1,8 @@
 // Stand-in for Windows' WMI (System.Management), which Mono only declares (NotImplementedException): the members
 // that Common.UI (007) calls. Win32_Process answers from this machine's /proc: Name is the program's file name (for
-// a program run under mono, the .exe on its command line), ProcessId its id, GetOwner its user account. Other
-// classes (Win32_UserAccount, Win32_Share) have no instances here; an object by path (Win32_LogicalDisk) throws as
-// Mono's did.
+// a program run under mono, the .exe on its command line), ProcessId its id, GetOwner its user account (/etc/passwd).
+// Win32_UserAccount answers from the same user accounts: Name the account, FullName the first part of its comment
+// field. Win32_Share has no instances here; an object by path (Win32_LogicalDisk) throws as Mono's did.
 using System.Collections;
 using System.Collections.Generic;
 using System.IO;
@@ -26,9 +26,12 @@ namespace System.Management
             var m = Regex.Match(Query.QueryString, @"^\s*select\s+\*\s+from\s+(\w+)(?:\s+where\s+(.+?))?\s*$", RegexOptions.IgnoreCase);
             if (!m.Success) throw new NotImplementedException(Query.QueryString);
             var items = new List<ManagementObject>();
+            var users = File.ReadAllLines("/etc/passwd").Select(l => l.Split(':')).Where(f => f.Length > 2).ToList();
+            if (m.Groups[1].Value.Equals("Win32_UserAccount", StringComparison.OrdinalIgnoreCase))
+                items.AddRange(users.Select(f => new ManagementObject(new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase)
+                    { { "Name", f[0] }, { "FullName", f.Length > 4 ? f[4].Split(',')[0] : "" } }, null)));
             if (m.Groups[1].Value.Equals("Win32_Process", StringComparison.OrdinalIgnoreCase))
             {
-                var users = File.ReadAllLines("/etc/passwd").Select(l => l.Split(':')).Where(f => f.Length > 2).ToList();
                 foreach (var dir in Directory.GetDirectories("/proc"))
                 {
                     int pid;

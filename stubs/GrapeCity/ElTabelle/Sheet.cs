@@ -850,6 +850,7 @@ namespace GrapeCity.Win.ElTabelle
                 if (value == null) return;
                 if (value.MaxColumns > 0) MaxColumns = value.MaxColumns;
                 if (value.MaxRows > 0) MaxRows = value.MaxRows;
+                if (value.SelectionType.HasValue) SelectionType = value.SelectionType.Value;
                 for (int i = 0; value.ColumnCaptions != null && i < value.ColumnCaptions.Length && i < maxColumns; i++) ColumnHeaders[i].Caption = value.ColumnCaptions[i];
                 for (int i = 0; value.ColumnWidths != null && i < value.ColumnWidths.Length && i < maxColumns; i++) Columns[i].Width = value.ColumnWidths[i];
                 for (int i = 0; value.DataFields != null && i < value.DataFields.Length && i < maxColumns; i++) Columns[i].DataField = value.DataFields[i];

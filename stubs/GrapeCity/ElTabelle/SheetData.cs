@@ -14,6 +14,8 @@ namespace GrapeCity.Win.ElTabelle
         public int[] ColumnWidths;
         public string[] DataFields;
         public Editors.GridEditor[] ColumnEditors;
+        // How cells are selected (a list to pick a row from selects whole rows); left out, as the sheet has it.
+        [System.Runtime.Serialization.OptionalField] public SelectionType? SelectionType;
     }
 
     [Serializable]
