@@ -81,7 +81,7 @@ namespace Jalnorex.Ixvorio.Common.Report
 		{
 			int num = 0;
 			double rowHeight = xls.Cell("A48").RowHeight2;
-			addRowNumber = (int)Interaction.IIf(customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows.Count < 7, checked(customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows.Count - 1), 5);
+			addRowNumber = (int)Interaction.IIf(customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows.Count < 7, checked(System.Math.Max(customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows.Count - 1, 0)), 5);
 			xls.RowInsert(48, addRowNumber);
 			checked
 			{

@@ -71,12 +71,7 @@ public class ReportTests : IDisposable
     [Fact]
     public void ConfirmationSheetAddsALinePerSubsystemAndClient()
     {
-        HSSFWorkbook template = new HSSFWorkbook();
-        ISheet layout = template.CreateSheet("Sheet");
-        layout.CreateRow(2).CreateCell(2).SetCellValue("**UserName");
-        layout.CreateRow(47).CreateCell(4).SetCellValue("-");
-        layout.CreateRow(59).CreateCell(3).SetCellValue("**Tel");
-        Save(template, "CmmUserConfirmation.xls");
+        SaveConfirmationTemplate();
         CmmConfirmationSheetResultData data = NewConfirmationData(3, 2);
 
         // 3 subsystems: 2 lines are inserted after line 48 (the marks below move down 2), the
@@ -90,6 +85,27 @@ public class ReportTests : IDisposable
         Assert.Equal("C1", Text(sheet, 55, 5));
         Assert.Equal("Client1", Text(sheet, 55, 15));
         Assert.Equal("Sheet!$A$1:$AQ$56", book.GetPrintArea(0));
+    }
+
+    [Fact]
+    public void ConfirmationSheetOfAUserWithoutSubsystemsListsTheClientsOnTheirOwnLine()
+    {
+        SaveConfirmationTemplate();
+
+        ISheet sheet = Write(new CmmConfirmationSheetEdit(), ReportSyurui.Cmm, NewConfirmationData(0, 1)).GetSheetAt(0);
+
+        Assert.Equal("", Text(sheet, 51, 5));
+        Assert.Equal("C0", Text(sheet, 52, 5));
+    }
+
+    private void SaveConfirmationTemplate()
+    {
+        HSSFWorkbook template = new HSSFWorkbook();
+        ISheet layout = template.CreateSheet("Sheet");
+        layout.CreateRow(2).CreateCell(2).SetCellValue("**UserName");
+        layout.CreateRow(47).CreateCell(4).SetCellValue("-");
+        layout.CreateRow(59).CreateCell(3).SetCellValue("**Tel");
+        Save(template, "CmmUserConfirmation.xls");
     }
 
     private IWorkbook Write(EditBase edit, ReportSyurui syurui, object data)
