@@ -61,7 +61,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.Data
 				{
 					// A rule is still live if it is new or still has details; an empty collection
 					// counts as all deleted.
-					if(shiwake.DataState == PckaikeiDataStateEnum.Insert ||
+					if((shiwake.DataState & PckaikeiDataStateEnum.Insert) == PckaikeiDataStateEnum.Insert ||
 						shiwake.DtlList.Count > 0)
 					{
 						return false;

@@ -122,6 +122,16 @@ namespace Pckaikei.BusinessLogic.Tests
         }
 
         [Fact]
+        public void ANewRuleEditedBeforeItsFirstSaveIsNoDeletion()
+        {
+            PckaikeiShiwakeDefText rule = new PckaikeiShiwakeDefText(1001, 6);
+            rule.UseTextKetaShitei = true;
+            rules.Add(rule);
+
+            Assert.False(rules.IsDeleteAll);
+        }
+
+        [Fact]
         public void CodesAreMappedByTheConversionMasterAndUnmappedCodesAreErrors()
         {
             dictionary.AddProperty(6, new PckaikeiShiwakeDataProperty("借方勘定科目コード", "1", "1", 10));
