@@ -48,6 +48,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 paramList = new ParameterCollection();
 
                 // 内部ID
+                paramList.Add("@JimushoID", userContext.JimushoID);
                 paramList.Add("@NaibuID", userContext.Komonsaki.NaibuID);
 
                 // Every list returns the same five columns: HenkanMotoCode and HenkanMotoName come
@@ -157,10 +158,10 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 strSQL.Append("CAST(A.").Append("HojoNaibuID").Append(" as VARCHAR) AS ").Append("YosoKbn");
                 strSQL.Append(" FROM ").Append("M_ZaiHojoKamoku").Append(" AS A ");
                 strSQL.Append("INNER JOIN ").Append("M_ZaiKanjoKamoku").Append(" AS B ");
-                // The join matches on NaibuID as well as KamokuNaibuID, so a sub-account is only
-                // paired with an account belonging to the same client.
+                // The join matches on JimushoID and NaibuID as well as KamokuNaibuID, so a
+                // sub-account is only paired with an account belonging to the same client.
                 strSQL.Append("ON A.").Append("KamokuNaibuID").Append(" = B.").Append("KamokuNaibuID").Append(" AND ");
-                strSQL.Append("A.NaibuID = B.NaibuID ");
+                strSQL.Append("A.JimushoID = B.JimushoID AND A.NaibuID = B.NaibuID ");
 
                 //パラメーター
                 ParameterCollection paramList = new ParameterCollection();
@@ -169,7 +170,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 strSQL.Append(" AND ");
                 // NaibuID is written straight into the SQL here instead of using
                 // AppendWhererQuery, because the column needs the table alias A.
-                strSQL.Append("A.NaibuID = @NaibuID");
+                strSQL.Append("A.JimushoID = @JimushoID AND A.NaibuID = @NaibuID");
+                paramList.Add("@JimushoID", userContext.JimushoID);
                 paramList.Add("@NaibuID", userContext.Komonsaki.NaibuID);
 
                 // Sorting by the internal IDs keeps each account's sub-accounts together, in the
@@ -206,6 +208,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 paramList = new ParameterCollection();
 
                 // 内部ID
+                paramList.Add("@JimushoID", userContext.JimushoID);
                 paramList.Add("@NaibuID", userContext.Komonsaki.NaibuID);
 
                 // The tax-category list has no ORDER BY, so its row order is whatever the database
@@ -288,6 +291,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 paramList = new ParameterCollection();
 
                 // 内部ID
+                paramList.Add("@JimushoID", userContext.JimushoID);
                 paramList.Add("@NaibuID", userContext.Komonsaki.NaibuID);
 
                 strSQL = PckaikeiDacUtil.MakeSimpleSelectQuery("M_CmmZaiKomonsakiBumonInfo",                         // テーブル項目名
@@ -338,6 +342,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 paramList = new ParameterCollection();
 
                 // 内部ID
+                paramList.Add("@JimushoID", userContext.JimushoID);
                 paramList.Add("@NaibuID", userContext.Komonsaki.NaibuID);
 
                 strSQL = PckaikeiDacUtil.MakeSimpleSelectQuery("M_ZaiKakuninMark",                         // テーブル項目名
@@ -422,6 +427,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
             {
                 paramList = new ParameterCollection();
 
+                paramList.Add("@JimushoID", userContext.JimushoID);
                 paramList.Add("@NaibuID", userContext.Komonsaki.NaibuID);
                 // yosoKbn is passed as an object, so its type must match the YosoKbn column when
                 // the query runs.

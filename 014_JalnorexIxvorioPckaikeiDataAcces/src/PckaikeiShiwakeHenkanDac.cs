@@ -116,8 +116,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
 
 		#region　便利メソッド
 		/// <summary>
-		/// Filters on the current client's NaibuID and the given YosoKbn only; JimushoID is
-		/// returned as a column but is not filtered on.
+		/// Filters on the current office's JimushoID, the current client's NaibuID and the
+		/// given YosoKbn.
 		/// </summary>
 		public DataTable SelectKanjoKamokuInfo(	UserContextData userContext,
 												object yosoKbn )
@@ -125,6 +125,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
 			try
 			{
 				ParameterCollection parameter = new ParameterCollection();
+				parameter.Add("@JimushoID", userContext.JimushoID);
 				parameter.Add("@NaibuID", userContext.Komonsaki.NaibuID);
 				parameter.Add("@YosoKbn", yosoKbn);
 

@@ -10,6 +10,7 @@ using Jalnorex.Ixvorio.Framework.DataAccess;
 using Jalnorex.Ixvorio.Framework.UI;
 using Jalnorex.Ixvorio.Pckaikei.Data;
 using Jalnorex.Ixvorio.Pckaikei.UI;
+using Jalnorex.Ixvorio.Pckaikei.UI.ServiceGateway;
 using Xunit;
 
 namespace Pckaikei.BusinessLogic.Tests
@@ -82,6 +83,20 @@ namespace Pckaikei.BusinessLogic.Tests
                 form.Close();
             }
             Assert.Equal("A10|普通預金A|110", Sql("SELECT HenkanMotoCode + '|' + HenkanMotoName + '|' + EPAPCode FROM M_CmmPckaikeiHenkanDtlGenpon WHERE JimushoID = @J AND PackageID = @P"));
+        }
+
+        [Fact]
+        public void AClientsAccountsAreOnlyThoseOfItsOwnOffice()
+        {
+            Sql("DELETE FROM M_ZaiKanjoKamoku WHERE NaibuID = @P");
+            Sql("INSERT INTO M_ZaiKanjoKamoku (JimushoID, NaibuID, KamokuNaibuID, KamokuCode, KamokuName, YosoKbn) VALUES (@J, @P, 1, 110, N'普通預金', 2)");
+            Sql("INSERT INTO M_ZaiKanjoKamoku (JimushoID, NaibuID, KamokuNaibuID, KamokuCode, KamokuName, YosoKbn) VALUES ('TestH35X', @P, 1, 999, N'他事務所', 2)");
+            UserContextData ctx = new UserContextData { JimushoID = Office, SubSystemID = "Zai" };
+            ctx.Komonsaki.NaibuID = Package;
+
+            DataTable accounts = new PckaikeiLoadJalnorexMasterBusinessLogicGW().SelectEPAPKanjoKamoku(ctx);
+
+            Assert.Equal("110", string.Join(",", accounts.Rows.Cast<DataRow>().Select(row => row["EPAPCode"].ToString())));
         }
 
         /// <summary>A click on the dialog sheet's row that fits.</summary>
