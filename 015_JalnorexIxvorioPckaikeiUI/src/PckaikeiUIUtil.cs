@@ -168,8 +168,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 
                     while ((strLine = reader.ReadLine()) != null)
                     {
-                        // Each line is split on every comma, with no regard to quotes.
-                        CSVRow = strLine.Split(',');
+                        // Each line is split on commas that lie outside double-quoted fields.
+                        CSVRow = Regex.Split(strLine, ",(?=(?:[^\"]*\"[^\"]*\")*[^\"]*$)");
 
                         //ダブルクォーテーションで囲まれている値からダブルクォーテーションを除去する
                         for (int i = 0; i < CSVRow.Length; i++)
