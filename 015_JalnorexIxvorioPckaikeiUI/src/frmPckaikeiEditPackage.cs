@@ -852,7 +852,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 PckaikeiUIUtil.SheetUpdating(shtPackageList, false);
                 // The list is rebound from scratch and the cursor is placed on the last row, where
                 // the new package was added.
-                packageDataSource.Rows.Add(formEditForm.PackageDef);   // 追加
+                packageDataSource.Rows.Add(formEditForm.PackageDef.PackageName);   // 追加
                 shtPackageList.DataSource = null;                           // PckaikeiPackageDef.DataRow変更検知情報クリア
                 shtPackageList.MaxRows = 0;
                 shtPackageList.DataSource = packageDataSource;
