@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
 using System.Windows.Forms;
 
@@ -112,9 +113,14 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 string filter = "EPAPCode" + " = '{0}' AND " +
                                 "EPAPName" + " = '{1}'";
 
+                HashSet<string> doneKeys = new HashSet<string>();
                 for (int i = 0; i < masterMappingTable.Rows.Count; i++)
                 {
                     DataRow masterMappingRow = masterMappingTable.Rows[i];
+                    if (!doneKeys.Add(masterMappingRow[2].ToString() + "\0" + masterMappingRow[3].ToString()))
+                    {
+                        continue;
+                    }
                     // Columns 2 and 3 are EPAPCode and EPAPName; columns 0 and 1 carry the mapped
                     // codes. Several rows can share the same code and name; all of them are found
                     // here.
@@ -138,10 +144,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                             // 重複行はクリアする
                             outputRows[j][0] = DBNull.Value;
                             outputRows[j][1] = DBNull.Value;
-                            // Skips the next row of the working copy, on the assumption that a
-                            // duplicate here matches the row that follows in the sorted copy. The
-                            // loop count is then fixed by how many duplicates each key has.
-                            i++;
+                            // Later working-copy rows with the same pair are passed over by the
+                            // key check at the top of the loop.
                         }
                     }
                 }
@@ -278,8 +282,11 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                     // value is used to look up the account name in the master.
                     string filter2 = string.Format(filter, "YosoKbn", Strings.EscapeQ((string)henkanKanjoKmkRows[0]["YosoKbn"], false));
                     DataRow[] kanjoKmkRows = zaiKanjoKamokuData.M_ZaiKanjoKamoku.Select(filter2);
-                    // This takes the first master row without checking whether any row was found,
-                    // so a YosoKbn with no master entry makes the indexer throw.
+                    // A YosoKbn with no master entry is skipped; otherwise the first master row is used.
+                    if (kanjoKmkRows.Length == 0)
+                    {
+                        continue;
+                    }
                     string kamokuName = ((ZaiKanjoKamokuData.M_ZaiKanjoKamokuRow)kanjoKmkRows[0]).KamokuName;
 
                     // Target names have the form account name, hyphen, sub-account name, and the
