@@ -31,6 +31,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 			// The order below matters: cleanup in finally runs only when the close was not
 			// cancelled, so every path that keeps the form open must set e.Cancel before
 			// returning.
+			int previousPackageID = deleteShiwakePackageID;
 			try {
 				// 連動ハンドラ内でキャンセルされていたら何もしない
 				if (Mode == FormMode.ComboBoxMode && cboMaster.SelectedIndex < 0) {
@@ -78,6 +79,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				editingHenkanDef.ResetDataState();
 				PckaikeiUIUtil.SheetUpdating(this.shtMasterMapping, false);
 			} catch (Exception ex) {
+				e.Cancel = true;
+				deleteShiwakePackageID = previousPackageID;
 				PckaikeiUIUtil.ShowErrorMessage(ex);
 			} finally {
 				// 閉じるときに仕訳を削除
