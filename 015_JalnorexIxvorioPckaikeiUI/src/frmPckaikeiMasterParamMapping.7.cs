@@ -173,7 +173,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
             ArrayList list = (ArrayList)repeatTable[yosoKbn];
 
             //指定行の行番号がリストに含まれているか
-            if (!list.Contains(rowIndex))
+            // The list holds only rows with a target code, so a row without one joins no list.
+            if (!list.Contains(rowIndex) && shtMasterMapping[1, rowIndex].Text.Length != 0)
             {
                 // When a second row joins a kind that already has exactly one row, the first row
                 // is painted as well, so both halves of the new duplicate pair are highlighted.
@@ -187,8 +188,11 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 }
 
                 //リストに含まれている場合は更新しない
-                shtMasterMapping.Controller.SetCellBackColor(new Position(0, rowIndex), PckaikeiUIUtil.RepeatedMappingColor);
-                shtMasterMapping.Controller.SetCellBackColor(new Position(1, rowIndex), PckaikeiUIUtil.RepeatedMappingColor);
+                if (list.Count > 0)
+                {
+                    shtMasterMapping.Controller.SetCellBackColor(new Position(0, rowIndex), PckaikeiUIUtil.RepeatedMappingColor);
+                    shtMasterMapping.Controller.SetCellBackColor(new Position(1, rowIndex), PckaikeiUIUtil.RepeatedMappingColor);
+                }
 
                 //リストに行番号追加
                 list.Add(rowIndex);
@@ -199,19 +203,13 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 //入力者がキーを消した場合にハマる可能性があるので
                 if (shtMasterMapping[1, rowIndex].Value == null)
                 {
-                    // This branch only runs when the row is already in the list and its target
-                    // code (column 1) has been cleared. In that case the row's duplicate highlight
-                    // is removed.
+                    // A row whose target code (column 1) is empty, cleared or never set, loses its
+                    // duplicate highlight and leaves the list.
                     shtMasterMapping.Controller.SetCellBackColor(new Position(0, rowIndex), Color.Empty);
                     shtMasterMapping.Controller.SetCellBackColor(new Position(1, rowIndex), Color.Empty);
 
-                    // The row is removed only while other rows remain, so a kind's list never
-                    // becomes empty. The last row stays even after its code is cleared.
-                    if (list.Count > 1)
-                    {
-                        //Listから重複セルを削除
-                        list.Remove(rowIndex);
-                    }
+                    //Listから重複セルを削除
+                    list.Remove(rowIndex);
 
                     // Once a single row is left, it is no longer a duplicate, so its highlight is
                     // cleared too.
@@ -235,16 +233,19 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         private void SetRepeatedMapping(int current, ref int targetIndex)
         {
 
-            // Column 4 holds the kind that rows are grouped by. Every row is registered under its
-            // kind the first time that kind is seen, even when the row has no target code.
+            // Column 4 holds the kind that rows are grouped by. Each kind gets a list the first
+            // time it is seen, and only rows with a target code are added to it.
             object currentYosaKbn = shtMasterMapping[4, current].Value;
 
             //指定行の要素区分で初めての場合
             if (!repeatTable.ContainsKey(currentYosaKbn))
             {
-                ArrayList list = new ArrayList();
-                list.Add(current);
-                repeatTable[currentYosaKbn] = list;
+                repeatTable[currentYosaKbn] = new ArrayList();
+            }
+            ArrayList currentList = (ArrayList)repeatTable[currentYosaKbn];
+            if (shtMasterMapping[1, current].Text.Length != 0 && !currentList.Contains(current))
+            {
+                currentList.Add(current);
             }
 
             // The guard compares targetIndex, not current, because the recursion walks forward
@@ -320,8 +321,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 this.btnReadFreeeData.Visible = true;
                 this.uclBaseFunction.F2Enabled = true;
                 this.uclBaseFunction.F2KeyText = "freee" + Environment.NewLine + "ﾃﾞｰﾀ取込";
-                // Each call that takes this branch adds another handler. If it is taken twice in a
-                // row without the else branch in between, one F2 press runs the import twice.
+                // Any handler already attached is removed first, so only one handler is bound.
+                this.uclBaseFunction.F2KeyDown -= new JalnorexFunctionControl.F2KeyDownEventHandler(uclBaseFunction_F2KeyDown);
                 this.uclBaseFunction.F2KeyDown += new JalnorexFunctionControl.F2KeyDownEventHandler(uclBaseFunction_F2KeyDown);
             }
             else
@@ -740,6 +741,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                     return;
                 }
 
+                int previousPackageID = deleteShiwakePackageID;
                 if (!ConfirmArrowEdit(henkanDef))
                 {
                     return;
@@ -749,7 +751,15 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                 // is only removed from the list.
                 if (henkanDef.DataState != PckaikeiDataStateEnum.Insert)
                 {
-                    HenkanGW.DeleteHenkanAll(this.UserContext, henkanDef);
+                    try
+                    {
+                        HenkanGW.DeleteHenkanAll(this.UserContext, henkanDef);
+                    }
+                    catch
+                    {
+                        deleteShiwakePackageID = previousPackageID;
+                        throw;
+                    }
                 }
 
                 this.henkanDefList.Remove(henkanDef);
