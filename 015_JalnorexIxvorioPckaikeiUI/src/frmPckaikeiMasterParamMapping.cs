@@ -666,11 +666,11 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
                         dr["EPAPName"] = values[2];
                     }
                 } else if (dr.RowState == DataRowState.Added) {
-                    // An added row without the prefix ends the whole loop, not just this row, so
-                    // rows after it keep their joined codes.
+                    // An added row without the prefix is skipped, and the rows after it are
+                    // still processed.
                     bool isAdded = dr["EPAPCode"].ToString().Split('-').Length == 2;
                     if (!isAdded) {
-                        return;
+                        continue;
                     }
                     // Example: "100-5" is stored back as "5".
                     dr["EPAPCode"] = dr["EPAPCode"].ToString().Split('-')[1];
