@@ -345,12 +345,21 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
                     return;
                 }
 
+                int previousPackageID = deleteShiwakePackageID;
                 if (!ConfirmArrowEdit(henkanDef))
                 {
                     return;
                 }
 
-                HenkanGW.DeleteHenkanAll(this.UserContext, henkanDef);
+                try
+                {
+                    HenkanGW.DeleteHenkanAll(this.UserContext, henkanDef);
+                }
+                catch
+                {
+                    deleteShiwakePackageID = previousPackageID;
+                    throw;
+                }
 
                 this.henkanList.RemoveAt(rowIndex);
 
