@@ -2188,8 +2188,9 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				}
 				//仕訳データ取得状況確認
 				bool flag = false;
+				DateTime pollLimit = DateTime.Now.AddMinutes(10);
 				// The status is polled every 5 seconds until it reads "uploaded". The UI thread
-				// blocks during the wait, and no timeout is applied.
+				// blocks during the wait, and polling stops once the time limit has passed.
 				do {
 					PckaikeiFreeeApiData.CsvStatus csvStatus = this.api.ConfirmCsvStatus(requestCsv.journals.id, companyId);
 					if(csvStatus == null || !csvStatus.status
@@ -2204,6 +2205,13 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 
 					if(csvStatus.journals.status.Equals("uploaded")) {
 						flag = true;
+					} else if(DateTime.Now > pollLimit) {
+						ProgressDialogClose();
+						PckaikeiUIUtil.ShowMessage("E030", MessageState.Error, "freeeのステータス確認", "仕訳データCSV", "参照");
+						SetRefreshToken(this.api.RefreshToken);
+						this.btnReadFreeeData.Enabled = true;
+						this.uclBaseFunction.F2Enabled = true;
+						return;
 					} else {
 						//アップロード完了までループする
 						Thread.Sleep(5000);
