@@ -1246,6 +1246,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 			}
 			catch (System.Exception excp) 
 			{
+				e.Cancel = true;
 				PckaikeiUIUtil.ShowErrorMessage(excp);
 			} 
 			finally
