@@ -11,7 +11,7 @@ Namespace Library.CSV
 
 End Namespace
 
-' The parts name the CSV classes Global.Framework.Library.CSV (003 frmCmmDataListProgress.19) and
+' The parts name the CSV classes Global.Framework.Library.CSV (003 frmCmmDataListProgress.StructuresAndTextRestore) and
 ' import Framework.Library.CSV (six files of 003/007), so they live in that namespace.
 Namespace Global.Framework.Library.CSV
 
