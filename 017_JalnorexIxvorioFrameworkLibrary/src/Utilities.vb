@@ -119,7 +119,7 @@ Namespace Library
         Public Property ShogaiKbn As Boolean
     End Class
 
-    ''' <summary>Imported by 007 frmCmmKojinMenu.7; none of its members is used.</summary>
+    ''' <summary>Imported by 007 frmCmmKojinMenu.YearTransferAndHelpers; none of its members is used.</summary>
     Public Module AssemblyVersion
     End Module
 
