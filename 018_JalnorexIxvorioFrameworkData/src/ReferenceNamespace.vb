@@ -1,4 +1,4 @@
-' 015 frmPckaikeiMasterParamMapping.3.cs writes "using Jalnorex.Ixvorio.Framework.Data.Reference;" and
+' 015 frmPckaikeiMasterParamMapping.MasterSelectionAndRowEditing.cs writes "using Jalnorex.Ixvorio.Framework.Data.Reference;" and
 ' uses nothing from it; C# needs the namespace to exist, so it holds this one internal marker.
 Namespace Data.Reference
 
