@@ -4,7 +4,7 @@ using Xunit;
 
 namespace Pckaikei.BusinessLogic.Tests
 {
-    /// <summary>J36 without the screen: PckaikeiFreeeApi against the freee stand-in (App.config FreeeUrl).</summary>
+    /// <summary>The freee import without the screen: PckaikeiFreeeApi against the freee stand-in (App.config FreeeUrl).</summary>
     public class FreeeApiTests
     {
         [Fact]

@@ -11,7 +11,7 @@ using Xunit;
 
 namespace Pckaikei.BusinessLogic.Tests
 {
-    /// <summary>Issue 38: the shipped freee package (ID 10) taken by a client, its columns mapped and its accounts converted, converts the journal file that the freee import downloads.</summary>
+    /// <summary>The shipped freee package (ID 10) taken by a client, its columns mapped and its accounts converted, converts the journal file that the freee import downloads.</summary>
     public class FreeePackageTests
     {
         private const int Freee = 10;

@@ -10,7 +10,7 @@ using Xunit;
 
 namespace Pckaikei.BusinessLogic.Tests
 {
-    /// <summary>J35 through the gateways: a package, its mapping and account conversion saved for a client, then a CSV converted and saved.</summary>
+    /// <summary>Journal conversion through the gateways: a package, its mapping and account conversion saved for a client, then a CSV converted and saved.</summary>
     public class ShiwakeHenkanDbTests
     {
         private const string Office = "TestH15";
@@ -99,7 +99,7 @@ namespace Pckaikei.BusinessLogic.Tests
             Assert.Equal(new[] { "年月日,借方勘定科目コード,借方金額", "2020/04/01,111,1001" }, File.ReadAllLines(output, ShiftJis));
         }
 
-        /// <summary>J34: the client's package choice copies the office template mapping (INSERT ... (SELECT ...)); the template stays.</summary>
+        /// <summary>The client's package choice copies the office template mapping (INSERT ... (SELECT ...)); the template stays.</summary>
         [Fact]
         public void ClientTakesTheTemplateMappingAndTheTemplateStays()
         {

@@ -7,7 +7,7 @@ using Xunit;
 
 namespace Pckaikei.BusinessLogic.Tests
 {
-    /// <summary>J37 バージョンアップコンバート: 導入時のコンバート管理の行をトップメニューと同じく実行します。</summary>
+    /// <summary>バージョンアップコンバート: 導入時のコンバート管理の行をトップメニューと同じく実行します。</summary>
     public class VersionUpConvertTests
     {
         private const string Office = "TestC27";
