@@ -1,11 +1,8 @@
 using System.Data;
-using System.Runtime.CompilerServices;
 using ExcelCreator;
 using Jalnorex.Ixvorio.Common.Data;
 using Jalnorex.Ixvorio.Framework.Library.Attribute;
 using Jalnorex.Ixvorio.Framework.Report.Engine;
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 
 namespace Jalnorex.Ixvorio.Common.Report
 {
@@ -37,7 +34,7 @@ namespace Jalnorex.Ixvorio.Common.Report
 			try
 			{
 				CmmConfirmationSheetResultData cmmConfirmationSheetResultData = (CmmConfirmationSheetResultData)info.Customize;
-				report.FormOpen("CmmUserConfirmation", true);
+				report.FormOpen(Form, true);
 				XlsCreator xlsCreator = ((EngineExcel)report).xlsCreator;
 				xlsCreator.Cell("A54").Break = false;
 				SetHeader(report, cmmConfirmationSheetResultData, xlsCreator);
@@ -46,8 +43,8 @@ namespace Jalnorex.Ixvorio.Common.Report
 				SetMeisai3(report, cmmConfirmationSheetResultData, xlsCreator);
 				checked
 				{
-					xlsCreator.PrintArea(0, 0, 42, 53 + addRowNumber + cmmConfirmationSheetResultData.KomonsakiPermissionData.Tables["KomonsakiPermission"].Rows.Count - 2);
-					if (5 <= cmmConfirmationSheetResultData.KomonsakiPermissionData.Tables["KomonsakiPermission"].Rows.Count)
+					xlsCreator.PrintArea(0, 0, 42, 53 + addRowNumber + cmmConfirmationSheetResultData.KomonsakiPermissionData.Tables[KomonsakiTableName].Rows.Count - 2);
+					if (5 <= cmmConfirmationSheetResultData.KomonsakiPermissionData.Tables[KomonsakiTableName].Rows.Count)
 					{
 						xlsCreator.Cell("A" + (50 + addRowNumber).ToString()).Break = true;
 					}
@@ -79,53 +76,51 @@ namespace Jalnorex.Ixvorio.Common.Report
 
 		private void SetMeisai2(EngineBase report, CmmConfirmationSheetResultData customInfo, XlsCreator xls)
 		{
-			int num = 0;
+			int index = 0;
 			double rowHeight = xls.Cell("A48").RowHeight2;
-			addRowNumber = (int)Interaction.IIf(customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows.Count < 7, checked(System.Math.Max(customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows.Count - 1, 0)), 5);
+			addRowNumber = customInfo.SubSystemPermissionData.Tables[SubSystemTableName].Rows.Count < 7 ? System.Math.Max(customInfo.SubSystemPermissionData.Tables[SubSystemTableName].Rows.Count - 1, 0) : 5;
 			xls.RowInsert(48, addRowNumber);
 			checked
 			{
-				int num2 = 1;
-				int num3 = addRowNumber;
-				for (int i = num2; i <= num3; i++)
+				for (int i = 1; i <= addRowNumber; i++)
 				{
-					xls.Cell("E" + 48 + ":W" + Conversions.ToString(48)).Copy("E" + (48 + i).ToString());
+					xls.Cell("E48:W48").Copy("E" + (48 + i).ToString());
 					xls.Cell("A" + (48 + i).ToString()).RowHeight2 = rowHeight;
 				}
-				foreach (DataRow row in customInfo.SubSystemPermissionData.Tables["SubSystemPermission"].Rows)
+				foreach (DataRow row in customInfo.SubSystemPermissionData.Tables[SubSystemTableName].Rows)
 				{
-					if (num < 6)
+					if (index < 6)
 					{
-						xls.Cell("E" + (48 + num).ToString()).Value = RuntimeHelpers.GetObjectValue(row["SubSystemName"]);
+						xls.Cell("E" + (48 + index).ToString()).Value = row[SubSystemNameColumn];
 					}
 					else
 					{
-						xls.Cell("W" + (48 + num - 6).ToString()).Value = RuntimeHelpers.GetObjectValue(row["SubSystemName"]);
+						xls.Cell("W" + (48 + index - 6).ToString()).Value = row[SubSystemNameColumn];
 					}
-					num++;
+					index++;
 				}
 			}
 		}
 
 		private void SetMeisai3(EngineBase report, CmmConfirmationSheetResultData customInfo, XlsCreator xls)
 		{
-			int num = 0;
+			int index = 0;
 			double rowHeight = xls.Cell("A" + checked(53 + addRowNumber).ToString()).RowHeight2;
-			foreach (DataRow row in customInfo.KomonsakiPermissionData.Tables["KomonsakiPermission"].Rows)
+			foreach (DataRow row in customInfo.KomonsakiPermissionData.Tables[KomonsakiTableName].Rows)
 			{
-				if (num != 0)
+				if (index != 0)
 				{
 					checked
 					{
-						xls.Cell("E" + (53 + addRowNumber) + ":AI" + Conversions.ToString(53 + addRowNumber)).Copy("E" + (53 + addRowNumber + num).ToString());
-						xls.Cell("A" + (53 + addRowNumber + num).ToString()).RowHeight2 = rowHeight;
+						xls.Cell("E" + (53 + addRowNumber) + ":AI" + (53 + addRowNumber)).Copy("E" + (53 + addRowNumber + index).ToString());
+						xls.Cell("A" + (53 + addRowNumber + index).ToString()).RowHeight2 = rowHeight;
 					}
 				}
 				checked
 				{
-					xls.Cell("F" + (53 + addRowNumber + num).ToString()).Value = RuntimeHelpers.GetObjectValue(row["KomonsakiID"]);
-					xls.Cell("P" + (53 + addRowNumber + num).ToString()).Value = RuntimeHelpers.GetObjectValue(row["KomonsakiName"]);
-					num++;
+					xls.Cell("F" + (53 + addRowNumber + index).ToString()).Value = row[KomonsakiIDColumn];
+					xls.Cell("P" + (53 + addRowNumber + index).ToString()).Value = row[KomonsakiNameColumn];
+					index++;
 				}
 			}
 		}

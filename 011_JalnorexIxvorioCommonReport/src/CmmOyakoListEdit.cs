@@ -16,9 +16,9 @@ namespace Jalnorex.Ixvorio.Common.Report
 
 		public override void OutputEdit(EngineBase report, OutputInfoItem info)
 		{
-			bool flag = true;
+			bool formClosed = true;
 			CmmOyakoKmnListData cmmOyakoKmnListData = (CmmOyakoKmnListData)info.Customize;
-			int num = 1;
+			int pageNo = 1;
 			try
 			{
 				TotalRowCnt = 0;
@@ -27,21 +27,21 @@ namespace Jalnorex.Ixvorio.Common.Report
 					report.SubSystemID = "Cmm";
 					report.SubSystemVersion = 0;
 					report.FormOpen("CmmOyakoList", true);
-					flag = false;
+					formClosed = false;
 					report.LayerSet("A,B");
 					this.PositionSetting(report, info);
 					report.Text("ShoriNendo", cmmOyakoKmnListData.ShoriNendo);
-					report.Text("PageNo", num);
-					num = checked(num + 1);
+					report.Text("PageNo", pageNo);
+					pageNo = checked(pageNo + 1);
 					this.EditDataSet(report, info);
 					report.FormClose();
-					flag = true;
+					formClosed = true;
 				}
 				while (TotalRowCnt != cmmOyakoKmnListData.KomonsakiID.Length);
 			}
 			finally
 			{
-				if (!flag)
+				if (!formClosed)
 				{
 					report.FormClose();
 				}
@@ -50,49 +50,47 @@ namespace Jalnorex.Ixvorio.Common.Report
 
 		private void EditDataSet(EngineBase report, OutputInfoItem info)
 		{
-			int num = 1;
-			int num2 = 1;
+			int line = 1;
+			int clearLine = 1;
 			checked
 			{
 				do
 				{
-					report.Text("KomonnsakiID_" + num2.ToString().PadLeft(2, '0'), string.Empty);
-					report.Text("KomonnsakiName_" + num2.ToString().PadLeft(2, '0'), string.Empty);
-					report.Visible("ChildMark_" + num2.ToString().PadLeft(2, '0'), false);
-					report.Visible("Ln_" + num2.ToString().PadLeft(2, '0'), false);
-					num2++;
+					report.Text("KomonnsakiID_" + clearLine.ToString().PadLeft(2, '0'), string.Empty);
+					report.Text("KomonnsakiName_" + clearLine.ToString().PadLeft(2, '0'), string.Empty);
+					report.Visible("ChildMark_" + clearLine.ToString().PadLeft(2, '0'), false);
+					report.Visible("Ln_" + clearLine.ToString().PadLeft(2, '0'), false);
+					clearLine++;
 				}
-				while (num2 <= 40);
+				while (clearLine <= 40);
 				CmmOyakoKmnListData cmmOyakoKmnListData = (CmmOyakoKmnListData)info.Customize;
-				int num3 = TotalRowCnt;
-				int num4 = cmmOyakoKmnListData.KomonsakiID.Length - 1;
-				int i = num3;
-				while (i <= num4)
+				int i = TotalRowCnt;
+				while (i <= cmmOyakoKmnListData.KomonsakiID.Length - 1)
 				{
-					report.Text("KomonnsakiID_" + num.ToString().PadLeft(2, '0'), cmmOyakoKmnListData.KomonsakiID[i]);
+					report.Text("KomonnsakiID_" + line.ToString().PadLeft(2, '0'), cmmOyakoKmnListData.KomonsakiID[i]);
 					if (cmmOyakoKmnListData.ParentChildKbn[i] == 0)
 					{
-						report.Visible("ChildMark_" + num.ToString().PadLeft(2, '0'), false);
-						report.Text("KomonnsakiName_" + num.ToString().PadLeft(2, '0'), cmmOyakoKmnListData.KomonsakiName[i]);
+						report.Visible("ChildMark_" + line.ToString().PadLeft(2, '0'), false);
+						report.Text("KomonnsakiName_" + line.ToString().PadLeft(2, '0'), cmmOyakoKmnListData.KomonsakiName[i]);
 					}
 					else if (cmmOyakoKmnListData.ParentChildKbn[i] == 1)
 					{
-						report.Visible("ChildMark_" + num.ToString().PadLeft(2, '0'), true);
-						report.Text("ChildMark_" + num.ToString().PadLeft(2, '0'), "  ∟ ");
-						report.Text("KomonnsakiName_" + num.ToString().PadLeft(2, '0'), "     " + cmmOyakoKmnListData.KomonsakiName[i]);
+						report.Visible("ChildMark_" + line.ToString().PadLeft(2, '0'), true);
+						report.Text("ChildMark_" + line.ToString().PadLeft(2, '0'), "  ∟ ");
+						report.Text("KomonnsakiName_" + line.ToString().PadLeft(2, '0'), "     " + cmmOyakoKmnListData.KomonsakiName[i]);
 					}
-					report.Visible("Ln_" + num.ToString().PadLeft(2, '0'), cmmOyakoKmnListData.LineKbn[i] != 0);
-					num++;
-					if (num == 41)
+					report.Visible("Ln_" + line.ToString().PadLeft(2, '0'), cmmOyakoKmnListData.LineKbn[i] != 0);
+					line++;
+					if (line == 41)
 					{
-						TotalRowCnt = TotalRowCnt + num - 1;
+						TotalRowCnt = TotalRowCnt + line - 1;
 						break;
 					}
 					i++;
 				}
-				if (num < 41)
+				if (line < 41)
 				{
-					TotalRowCnt = TotalRowCnt + num - 1;
+					TotalRowCnt = TotalRowCnt + line - 1;
 				}
 			}
 		}
