@@ -13,8 +13,8 @@ DB_SERVER=${DB_SERVER:-127.0.0.1,14330}
 EPAP_DIR=${EPAP_DIR:-$HOME/ePAP/}
 mkdir -p "$EPAP_DIR/Application2/Zai" "$EPAP_DIR/Application2/Cmm"
 # Report, form and document templates that the screens open or copy from [ePAPFolder]Application2\<subsystem>\.
-cp 015_JalnorexIxvorioPckaikeiUI/Application2/Zai/*.xls "$EPAP_DIR/Application2/Zai/"
-cp 007_JalnorexIxvorioCommonUI/Application2/Cmm/* "$EPAP_DIR/Application2/Cmm/"
+cp Jalnorex.Ixvorio.Pckaikei.UI/Application2/Zai/*.xls "$EPAP_DIR/Application2/Zai/"
+cp Jalnorex.Ixvorio.Common.UI/Application2/Cmm/* "$EPAP_DIR/Application2/Cmm/"
 bash stubs/SqlServer/start.sh || exit 1
 bash stubs/WebServices/start.sh || exit 1
 bash stubs/Programs/install.sh "$EPAP_DIR" "$bin"

@@ -1,5 +1,5 @@
-// Stand-in for ExcelCreator's XlsCreator: the members the reports (011) and the report engine
-// (023 EngineExcel) call, on an .xls workbook read and written by NPOI.
+// Stand-in for ExcelCreator's XlsCreator: the members the reports (Common.Report) and the report engine
+// (Framework.Report's EngineExcel) call, on an .xls workbook read and written by NPOI.
 // Addresses: "A1", "E48:W48", or "**Name" for the template cell whose text is "**Name".
 // Row and column numbers of RowInsert and PrintArea count from 0.
 using System;

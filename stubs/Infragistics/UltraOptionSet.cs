@@ -1,4 +1,4 @@
-// Stand-in for Infragistics.Win.UltraWinEditors: the Pckaikei forms (015) import this namespace
+// Stand-in for Infragistics.Win.UltraWinEditors: the Pckaikei forms (Pckaikei.UI) import this namespace
 // but call none of its types, so it holds only the option-set editor's name.
 namespace Infragistics.Win.UltraWinEditors
 {

@@ -1,5 +1,5 @@
 // Stand-in for Windows' WMI (System.Management), which Mono only declares (NotImplementedException): the members
-// that Common.UI (007) calls. Win32_Process answers from this machine's /proc: Name is the program's file name (for
+// that Common.UI calls. Win32_Process answers from this machine's /proc: Name is the program's file name (for
 // a program run under mono, the .exe on its command line), ProcessId its id, GetOwner its user account (/etc/passwd).
 // Win32_UserAccount answers from the same user accounts: Name the account, FullName the first part of its comment
 // field. Win32_Share has no instances here; an object by path (Win32_LogicalDisk) throws as Mono's did.

@@ -1,5 +1,5 @@
 // Stand-in for the COM interop of Microsoft Internet Controls (SHDocVw), which is not to be had
-// here: frmCmmBackupSettei (003) creates an InternetExplorerClass and never uses it.
+// here: frmCmmBackupSettei (Backup.UI) creates an InternetExplorerClass and never uses it.
 namespace SHDocVw
 {
     public interface InternetExplorer { }

@@ -1,4 +1,4 @@
-// Stand-in for the file web API of the cloud service (017 CloudUtil; registry SystemInfo\CloudServiceURL =
+// Stand-in for the file web API of the cloud service (Framework.Library's CloudUtil; registry SystemInfo\CloudServiceURL =
 // [base]/cloud): webapi/File/Download?path=P answers the file P of the cloud's program folder, which this
 // stand-in holds in data/cloud/files/ (404 when it holds none); webapi/File/ZipUpload (POST, body: a zip)
 // unpacks the zip into a new folder under the temp folder, where the database stand-in reads it, and

@@ -1,4 +1,4 @@
-// Stand-in for the office's online service (022 DorveraUtil): [base]/[operation]?JimushoID=[office]&[the call's values],
+// Stand-in for the office's online service (Framework.UI's DorveraUtil): [base]/[operation]?JimushoID=[office]&[the call's values],
 // answered as DataSet XML with its schema. For each office it holds, in memory, what earlier calls sent: its client link
 // kind, its clients and their link with the office's program (client number, the program's client code, the update
 // time that the last update stamped). An office it has no contract with has no custody key and no unlimited contract;

@@ -1,4 +1,4 @@
-// Stand-in for the news/download service (022 DownloadLibrary): its notices, categories and notice-board items
+// Stand-in for the news/download service (Framework.UI's DownloadLibrary): its notices, categories and notice-board items
 // are its own files (data/download/[operation].xml, DataSet XML with schema), the same for every installation.
 // GetNewsInfo answers the installation that the program names (the values of its ePAPInfo: JimushoID, UserID; none
 // is refused) with the notices of the year asked (Nendo yyyy) or the latest n (Nendo n); GetJuyoInfo answers the

@@ -1,5 +1,5 @@
 // Stand-in for the online accounting service's sign-in pages and API that Pckaikei's PckaikeiFreeeApi
-// calls (015): the sign-in and authorize pages, the OAuth token endpoint (authorization_code and
+// calls (Pckaikei.UI): the sign-in and authorize pages, the OAuth token endpoint (authorization_code and
 // refresh_token grants; the refresh token rotates), users/me, companies, walletables, account_items
 // and the journal CSV report (request, status, download in Shift_JIS). Data in data/freee/.
 using System.Collections.Concurrent;

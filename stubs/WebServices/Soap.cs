@@ -1,4 +1,4 @@
-// Stand-in for the two SOAP 1.1 services of Common.UI's proxies (007 net/): the filing-form provider
+// Stand-in for the two SOAP 1.1 services of Common.UI's proxies (net/): the filing-form provider
 // (formprovider: getCategoryList, getFormList; a DataSet each) and the cloud service CloudServiceService
 // (getEmployeeType, getCompanyList; a portal user's kind and companies). Document/literal, wrapped.
 using System.Data;

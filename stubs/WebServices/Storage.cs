@@ -1,4 +1,4 @@
-// Stand-in for the online storage's REST API (003 SmartStorageAPI and frmCmmDownload): the storage
+// Stand-in for the online storage's REST API (Backup.UI's SmartStorageAPI and frmCmmDownload): the storage
 // account of a portal ID, an account's folder tree, the database backup file in a folder, and the file
 // download behind Basic authentication. The portal IDs that sign in are in data/storage/accounts.json;
 // each storage account's files are the folder data/storage/files/[account]/. No ID is subscribed: the

@@ -6,7 +6,7 @@ Imports Jalnorex.Ixvorio.Framework.Report.Engine
 Imports Xunit
 
 ''' <summary>
-''' The two Common reports (011) written by the Excel engine onto plain forms (no template file:
+''' The two Common reports (Common.Report) written by the Excel engine onto plain forms (no template file:
 ''' each field becomes a line of its own), as ReportController hands them their data.
 ''' </summary>
 Public Class ReportTests

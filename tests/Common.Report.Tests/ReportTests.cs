@@ -1,4 +1,4 @@
-// The Common reports (011) written through the report engine (Framework.Report) and the
+// The Common reports (Common.Report) written through the report engine (Framework.Report) and the
 // ExcelCreator stand-in: real .xls files, read back with NPOI.
 using System;
 using System.Data;

@@ -32,11 +32,11 @@ Public Class TodokedeTests
 
         ' [ePAPFolder] as start.sh fills it: the shipped Application2 folder of Common.UI.
         Dim root As String = PathInfo.GetProgramFolder()
-        Do Until Directory.Exists(Path.Combine(root, "007_JalnorexIxvorioCommonUI", "Application2"))
+        Do Until Directory.Exists(Path.Combine(root, "Jalnorex.Ixvorio.Common.UI", "Application2"))
             root = Path.GetDirectoryName(root)
         Loop
         Dim old As String = RegUtil.GetSettingString("ePAPFolder", "SystemInfo")
-        RegUtil.SaveSettingString("ePAPFolder", Path.Combine(root, "007_JalnorexIxvorioCommonUI"), "SystemInfo")
+        RegUtil.SaveSettingString("ePAPFolder", Path.Combine(root, "Jalnorex.Ixvorio.Common.UI"), "SystemInfo")
         Try
             Using frm As New frmCmmTodokedeRenkei With {.UserContext = ctx}
                 GetType(frmCmmTodokedeRenkei).GetMethod("SendForm", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {"T01010001"})

@@ -1,5 +1,5 @@
 // Stand-in for ESMCOMM.EXE, the custody service's transfer tool that the online-custody backup screens
-// start with the path of their instruction file COMM.TXT (003 CmmDorveraDataCommunication). It reads
+// start with the path of their instruction file COMM.TXT (Backup.UI's CmmDorveraDataCommunication). It reads
 // PARAM (BACKUP, RESTORE, DELETE...), ID, COMNO and NAME, copies the backup file to or from the custody
 // folder ([CustodyFolder]/yurikago/[ID]/, CustodyFolder from ESMCOMM.EXE.config, else "custody" beside the
 // tool) and appends RESULT=0 (done) or RESULT=1 (failed) to the file; the exit code is the same number.

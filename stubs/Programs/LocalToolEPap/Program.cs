@@ -1,5 +1,5 @@
 // Stand-in for LocalToolEPap.exe, the portal custody service's local tool that the online-custody
-// backup screens start without arguments (003 CmmDorveraDataCommunication). It reads
+// backup screens start without arguments (Backup.UI's CmmDorveraDataCommunication). It reads
 // %APPDATA%\oazukari(e-pap)\SystemLinkParam.xml (Mode ul/ulNoGui = upload the file Param1, dl = download
 // into the folder Param1, del = delete; UserId names the user's custody folder
 // [CustodyFolder]/oazukari/[UserId]/, CustodyFolder from LocalToolEPap.exe.config, else "custody" beside

@@ -1,5 +1,5 @@
 // Stand-in for ePAPJohmon.exe, the finger-vein tool that the password and vein-login screens start
-// (007 frmCmmUserPasswordSettei, frmCmmePAPJohmonMaintenance). They write its request to
+// (Common.UI's frmCmmUserPasswordSettei, frmCmmePAPJohmonMaintenance). They write its request to
 // [ApplicationData]/JalnorexSoftware/ePAP/Temp/JohmonParams.xml and read its answer from the same file:
 // Mode "0" asks for the reader, "2" captures a finger (not one of the FingerveinsData templates sent),
 // "3" verifies a finger against the one template sent; ReturnCD "00" is success, "11" no reader,

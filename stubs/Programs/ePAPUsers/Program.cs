@@ -1,5 +1,5 @@
 // Stand-in for ePAPUsers.exe, the tool that adds or updates a local Windows account
-// (/q /add|/update "account" "password" "full name" "0|1"; 007 CommonUIUtil.AddWindowsAccount).
+// (/q /add|/update "account" "password" "full name" "0|1"; Common.UI's CommonUIUtil.AddWindowsAccount).
 // There are no Windows accounts here: it ends with exit code 1, which the caller reports as
 // "not registered" / "not changed".
 using System;
