@@ -315,7 +315,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
         {
             // The freee import button and F2 are offered only for account-level mapping and only
             // when the package ID is 10. In every other case they are hidden and unbound.
-            if (showKanjoKamoku && selectPackageID.Equals(10))
+            if (showKanjoKamoku && selectPackageID.Equals(PckaikeiConst.PackageIDfreee))
             {
                 this.btnReadFreeeData.Enabled = true;
                 this.btnReadFreeeData.Visible = true;

@@ -806,7 +806,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI {
 				//会計パッケージがfreeeの場合、F2キーにfreeeデータ取込を表示する。
 				//会計パッケージがfreee以外の場合、「取込月：」「取込月入力エリア（コンボボックス２つ）」と
 				//「freeeデータ取込」ボタンを非表示にして、F2キーを無効にする。
-				if (ret.Tables["KomonsakiPackage"].Rows[0]["PackageID"].NInt() == 10)
+				if (ret.Tables["KomonsakiPackage"].Rows[0]["PackageID"].NInt() == PckaikeiConst.PackageIDfreee)
 				{
 					//F2キーテキストにfreee表示
 					uclBaseFunction.F2KeyText = "freee" + Environment.NewLine + "ﾃﾞｰﾀ取込";					
