@@ -378,7 +378,7 @@ Public Class CmmDataBaseBackupRestoreDeleteLogic
 		Dim outputData As New CmmDataBaseBackupRestoreDeleteData
 
 		Dim storeConnect As New SqlConnection
-		Dim storeTransaction As SqlTransaction
+		Dim storeTransaction As SqlTransaction = Nothing
 		Try
 			'データベースに接続.
 			storeConnect = Connection.Create("Pap05DB")
@@ -399,9 +399,9 @@ Public Class CmmDataBaseBackupRestoreDeleteLogic
 
 			If iDataCount >= 500000 Then
 				' For example, 499,990 logged rows plus 20 new ones give iDataCount 500,010.
-				' The loop then runs from 500,010 down to 499,980 and calls
-				' DeleteDBDataHistory 31 times. Below 500,000 in total it makes no call.
-				For i = iDataCount To 500000 - ArgDHDS.Tables(0).Select.Length Step -1
+				' The loop then runs from 500,010 down to 500,001 and calls
+				' DeleteDBDataHistory 10 times. Below 500,000 in total it makes no call.
+				For i = iDataCount To 500001 Step -1
 					' The deletes share the transaction with the insert below, so a failed
 					' insert rolls them back as well.
 					InstDBDac.DeleteDBDataHistory(storeConnect, storeTransaction, 0)
@@ -414,7 +414,9 @@ Public Class CmmDataBaseBackupRestoreDeleteLogic
 			storeTransaction.Commit()
 
 		Catch ex As Exception
-			storeTransaction.Rollback()
+			If storeTransaction IsNot Nothing Then
+				storeTransaction.Rollback()
+			End If
 			InstDssErrLogLogic.WriteErrLog(ex, "")
 			Throw ex
 		Finally
@@ -517,7 +519,7 @@ Public Class CmmDataBaseBackupRestoreDeleteLogic
 															) As CmmDataBaseBackupRestoreDeleteData
 
 		Dim storeConnect As New SqlConnection
-		Dim storeTransaction As SqlTransaction
+		Dim storeTransaction As SqlTransaction = Nothing
 		Dim i As Integer
 
 		Dim ImportExportDac As New CmmImportExportDac
@@ -547,9 +549,16 @@ Public Class CmmDataBaseBackupRestoreDeleteLogic
 
 		Catch ex As Exception
 			'トランザクションロールバック.
-			storeTransaction.Rollback()
+			If storeTransaction IsNot Nothing Then
+				storeTransaction.Rollback()
+			End If
 			InstDssErrLogLogic.WriteErrLog(ex, "")
 			Throw ex
+		Finally
+			'データベース接続を閉じる
+			If storeConnect IsNot Nothing Then
+				storeConnect.Close()
+			End If
 		End Try
 
 	End Function
