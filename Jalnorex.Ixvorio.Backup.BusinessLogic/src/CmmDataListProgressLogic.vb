@@ -62,7 +62,7 @@ Public Class CmmDataListProgressLogic
             Tn.Commit()
             Return "SUCCESS"
         Catch ex As Exception
-            Tn.Rollback()
+            If Not Tn Is Nothing Then Tn.Rollback()
             Throw ex
         Finally
             If Not Cn Is Nothing Then
@@ -497,7 +497,7 @@ Public Class CmmDataListProgressLogic
             Dac.UpdateZennenNaibuID(UserContext.JimushoID, NaibuID, Cn, Tn, 0)
             Tn.Commit()
         Catch ex As Exception
-            Tn.Rollback()
+            If Not Tn Is Nothing Then Tn.Rollback()
             Throw ex
         Finally
             If Tn IsNot Nothing Then
@@ -539,7 +539,7 @@ Public Class CmmDataListProgressLogic
             Tn.Commit()
             Return "SUCCESS"
         Catch ex As Exception
-            Tn.Rollback()
+            If Not Tn Is Nothing Then Tn.Rollback()
             Throw ex
         Finally
             If Not Cn Is Nothing Then
@@ -613,8 +613,13 @@ Public Class CmmDataListProgressLogic
             Next
             Tn.Commit()
         Catch ex As Exception
-            Tn.Rollback()
+            If Not Tn Is Nothing Then Tn.Rollback()
             Throw ex
+        Finally
+            If Not Cn Is Nothing Then
+                Cn.Close()
+                Cn.Dispose()
+            End If
         End Try
 
 
@@ -657,7 +662,7 @@ Public Class CmmDataListProgressLogic
             tn.Commit()
 
         Catch ex As Exception
-            tn.Rollback()
+            If Not tn Is Nothing Then tn.Rollback()
             Throw ex
 
         Finally
