@@ -261,7 +261,7 @@ Public Class CmmImportExportLogic
                                     ' CsvImportSwk fills dsSwkImportInfo before CsvImportFusen
                                     ' reads it for the slip table. The other files keep their
                                     ' relative order.
-                                    txtFileList.Add(txtFile.FirstOrDefault(Function(x) x.ToUpper.EndsWith("M_ZAIHISTORY.TXT")))
+                                    txtFileList.AddRange(txtFile.Where(Function(x) x.ToUpper.EndsWith("M_ZAIHISTORY.TXT")).Take(1))
                                     txtFileList.AddRange(txtFile.Where(Function(x) Not x.ToUpper.EndsWith("M_ZAIHISTORY.TXT")).ToList())
 
                                     '配列変換
@@ -431,7 +431,7 @@ Public Class CmmImportExportLogic
                         ' stays empty.
                         If ArgZaiChkData IsNot Nothing Then
                             Dim SwkWhere As String = ""
-                            If CDbl(ArgZaiChkData.MstSwkKbn) = 1 Then
+                            If blnZaimu AndAlso CDbl(ArgZaiChkData.MstSwkKbn) = 1 Then
                                 '指定範囲が年度内(月指定の月数取得)
                                 SwkWhere = daImportData.SetSwkTsukiRange(ArgZaiChkData)
                             End If
@@ -462,7 +462,7 @@ Public Class CmmImportExportLogic
 
             '一時フォルダ削除
             If blnSystemConfig AndAlso blnCloud = False Then
-                Dim di As New DirectoryInfo(bulkPath)
+                Dim di As New DirectoryInfo(strMeltLocal)
                 di.Delete(True)
             End If
 
@@ -474,29 +474,29 @@ Public Class CmmImportExportLogic
         Catch ex As Pap05DBException
             ' When the entry has no SubSystemID, characters 3 to 5 of the table name are used
             ' instead. For example, "M_ZaiHistory" gives "Zai".
-            If ImportData(i).SubSystemID.Trim().Length > 0 Then
+            If i < ImportData.Count AndAlso ImportData(i).SubSystemID.Trim().Length > 0 Then
                 '対象テーブル列よりサブシステムを取得
                 ImportData.ErrSubSystemID = ImportData(i).SubSystemID()
-            Else
+            ElseIf tableName IsNot Nothing Then
                 ' 対象のSubSystemを取得
                 ImportData.ErrSubSystemID = tableName.Substring(2, 3)
             End If
 
-            oraTrans.Rollback()
+            If oraTrans IsNot Nothing Then oraTrans.Rollback()
 
             ' A Pap05DBException passes through unchanged; any other exception is wrapped below.
             Throw ex
 
         Catch ex As Exception
-            If ImportData(i).SubSystemID.Trim().Length > 0 Then
+            If i < ImportData.Count AndAlso ImportData(i).SubSystemID.Trim().Length > 0 Then
                 '対象テーブル列よりサブシステムを取得
                 ImportData.ErrSubSystemID = ImportData(i).SubSystemID()
-            Else
+            ElseIf tableName IsNot Nothing Then
                 ' 対象のSubSystemを取得
                 ImportData.ErrSubSystemID = tableName.Substring(2, 3)
             End If
 
-            oraTrans.Rollback()
+            If oraTrans IsNot Nothing Then oraTrans.Rollback()
 
             Throw New Pap05DBException("データベースアクセス時にエラーが発生しました。", ex)
 
@@ -679,7 +679,7 @@ Public Class CmmImportExportLogic
 
         Catch ex As Exception
 
-            transaction.Rollback()
+            If transaction IsNot Nothing Then transaction.Rollback()
 
             Throw New Pap05DBException("データベースアクセス時にエラーが発生しました。", ex)
 
@@ -938,7 +938,7 @@ Public Class CmmImportExportLogic
             transaction.Commit()
 
         Catch ex As Exception
-            transaction.Rollback()
+            If transaction IsNot Nothing Then transaction.Rollback()
             Throw ex
         Finally
             If transaction IsNot Nothing Then
