@@ -41,13 +41,13 @@ Public Class CmmProgramListHistoryLogic
         Dim con As SqlConnection = Nothing
         Dim tran As SqlTransaction = Nothing
 
-        con = Framework.DataAccess.Connection.Create("Pap05DB")
-        con.Open()
-        ' The history list and all three menus are read from PAP05LOGDB over this one
-        ' connection, even though it is created from the Pap05DB setting.
-        con.ChangeDatabase("PAP05LOGDB")
-        ' tran stays Nothing, so the four reads below are not grouped in a transaction.
         Try
+            con = Framework.DataAccess.Connection.Create("Pap05DB")
+            con.Open()
+            ' The history list and all three menus are read from PAP05LOGDB over this one
+            ' connection, even though it is created from the Pap05DB setting.
+            con.ChangeDatabase("PAP05LOGDB")
+            ' tran stays Nothing, so the four reads below are not grouped in a transaction.
             '履歴テーブルのデータ取得
             cmmBackupProgramHistoryLogData = cmmBackupProgramHistoryDac.GetBackupProgramHistory(userContext.JimushoID, brKbn, con, tran, 0)
             ' The log variable is reused for every query, so each DataSet is copied out before
