@@ -68,11 +68,11 @@ Public Class CmmProgramListProgressLogic
 
         'データベースに接続
         con = Framework.DataAccess.Connection.Create("Pap05DB")
-        con.Open()
-        ' The insert goes to PAP05LOGDB, the same database CmmProgramListHistoryLogic reads
-        ' and deletes history from.
-        con.ChangeDatabase("PAP05LOGDB")
         Try
+            con.Open()
+            ' The insert goes to PAP05LOGDB, the same database CmmProgramListHistoryLogic reads
+            ' and deletes history from.
+            con.ChangeDatabase("PAP05LOGDB")
 
             ' The registration time comes from Date.Now on the machine running this code, not
             ' from the caller. JimushoID is the parameter value, not taken from UserContext.
