@@ -88,7 +88,7 @@ Public Class CmmZaimuCheckLogic
 
                 VZaimuDs = VDac.ExistsZaimu(ArgUserContext.JimushoID, CStr(VDRow("NaibuID")), ArgZaiFromJigyoNendo, ArgZaiToJigyoNendo, ArgUserContext.SubSystemID, Nothing, Nothing)
 
-                If VKmnDs IsNot Nothing OrElse VZaimuDs.Tables(0).Select.Length > 0 Then
+                If VZaimuDs IsNot Nothing AndAlso VZaimuDs.Tables(0).Select.Length > 0 Then
                     For Each VZaimuRow In VZaimuDs.Tables(0).Select
                         ReDim Preserve VResult(VIdx)
                         VResult(VIdx) = CStr(VZaimuRow("NaibuID"))
@@ -494,7 +494,7 @@ Public Class CmmZaimuCheckLogic
 
                             VDS = CType(VDac.GetCSVImpDS(VTableName, VTxtDir), DataSet)
 
-                            If Not (VDS Is Nothing) OrElse (VDS.Tables(0).Select.Length > 0) Then
+                            If Not (VDS Is Nothing) AndAlso (VDS.Tables(0).Select.Length > 0) Then
                                 ReDim Preserve VResultDS(VResultDSIdx)
                                 VResultDS(VResultDSIdx) = VDS
                                 ' The table is renamed to the file name so callers can tell the
@@ -517,9 +517,9 @@ Public Class CmmZaimuCheckLogic
             'ローカル用処理
             If (VSourceType) AndAlso (Not (VTheCloudkbn)) Then
 
-                ' Removes VTempDir with every subfolder, including those under other user IDs, not
-                ' only VKomonsakiDir. The next local import recreates the user folder at 410.
-                VDeletedest = New DirectoryInfo(VTempDir)
+                ' Removes only VKomonsakiDir, the current user's folder, and leaves the folders of
+                ' other user IDs in place. The next local import recreates the user folder at 410.
+                VDeletedest = New DirectoryInfo(VKomonsakiDir)
 
                 'ソースフォルダーを完全に削除する
                 VDeletedest.Delete(True)
