@@ -133,7 +133,9 @@ Imports System.Text
 
         Catch ex As Exception
             ' ロールバック
-            trans.Rollback()
+            If Not trans Is Nothing Then
+                trans.Rollback()
+            End If
             Dim cel As New CmmErrLogDac
             cel.WriteErrLog(ex, "")
             cel = Nothing
@@ -197,7 +199,8 @@ Imports System.Text
 
         Dim sql As String = _
           "select backupDrive" & _
-        " from M_CmmBackupInfo"
+        " from M_CmmBackupInfo" & _
+        " where JimushoID = @jimushoid"
 
         params.Add("@jimushoid", User.JimushoID)
 
