@@ -171,6 +171,9 @@ Public Class CmmBackupRestoreMenuDac
                 ' ,@LastUpdateUserID ,getdate())".
                 sql = paramSQL.ToString() & ") " & paramValues.ToString() & ")"
 
+                '既存のレコードを削除
+                DeleteCmmBackupRestoreMenu(User, CmmBackupRestoreMenuData, con, trans)
+
                 '前処理用データセットの行分、登録
                 For Each row In CmmBackupRestoreMenuData.CmmBackupRestoreMenuDataDs.Tables(0).Rows
 
@@ -193,8 +196,6 @@ Public Class CmmBackupRestoreMenuDac
                     Next
 
                     '前処理用データセット行をDBに登録
-                    '既存のレコードを削除
-                    DeleteCmmBackupRestoreMenu(User, CmmBackupRestoreMenuData, con, trans)
 
                     ' One Params object is reused for every row, and each row overwrites the
                     ' ordinary column values before its insert. The delete above runs on the
