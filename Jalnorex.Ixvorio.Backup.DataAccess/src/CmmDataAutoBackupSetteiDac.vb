@@ -225,7 +225,9 @@ Public Class CmmDataAutoBackupSetteiDac
             sqlTrans.Commit()
         Catch ex As Exception
             'ロールバック
-            sqlTrans.Rollback()
+            If Not sqlTrans Is Nothing Then
+                sqlTrans.Rollback()
+            End If
 
             'エラー出力
             Dim errDac As New CmmErrLogDac()
@@ -337,7 +339,7 @@ Public Class CmmDataAutoBackupSetteiDac
         Dim params As ParameterCollection = New ParameterCollection
 
         'SQL文
-        Dim sql As String = "select backupDrive from M_CmmBackupInfo"
+        Dim sql As String = "select backupDrive from M_CmmBackupInfo where JimushoID = @jimushoid"
 
         'パラメータ設定
         params.Add("@jimushoid", User.JimushoID)
