@@ -105,6 +105,7 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
         Dim InstPrms As ParameterCollection
         Dim InsSql As String
         Dim FwkLoginUserDR() As DataRow = ArgFwkLoginUserDT.Select()
+        Dim InsCount As Integer = 0
 
 
         Try
@@ -150,13 +151,13 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
                 ' Without ArgSqlCon each insert runs on the default connection, outside any
                 ' caller transaction. The data version is always passed as 0 here.
                 If ArgSqlCon Is Nothing Then
-                    ExecInsert(InsSql, InstPrms, 0)
+                    InsCount += ExecInsert(InsSql, InstPrms, 0)
                 Else
-                    ExecInsert(ArgSqlCon, ArgSqltrans, InsSql, InstPrms, 0)
+                    InsCount += ExecInsert(ArgSqlCon, ArgSqltrans, InsSql, InstPrms, 0)
                 End If
             Next
 
-            Exit Function
+            Return InsCount
 
         Catch ex As Exception
             InstCmmErrLogDac.WriteErrLog(ex, "")
@@ -261,6 +262,7 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
                 sCmd.CommandText = CommandText
                 sCmd.ExecuteNonQuery()
                 ArgSqlCon.Close()
+                TempDBDelete = True
 
             Catch ex As Exception
                 ArgSqlCon.Close()
@@ -421,6 +423,10 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
         Catch ex As Exception
             InstCmmErrLogDac.WriteErrLog(ex, "")
             Throw ex
+        Finally
+            If sqlcon IsNot Nothing Then
+                sqlcon.Dispose()
+            End If
         End Try
         Return InstData
     End Function
@@ -442,20 +448,21 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
         Dim dr() As DataRow
         Dim i As Integer
         Try
-            sql = "SELECT  FROM T_CmmBackupDataHistory " _
-           & " WHERE Min(BRUpdate)"
-            dr = ExecSelect(sqlcon, ArgSqlTrans, sql, prms, AddressOf GetDHDataSet, ArgDataVersion).Tables(0).Select()
+            sql = "SELECT * FROM T_CmmBackupDataHistory " _
+           & " WHERE BRUpdate = (SELECT Min(BRUpdate) FROM T_CmmBackupDataHistory)"
+            dr = ExecSelect(ArgSqlCon, ArgSqlTrans, sql, prms, AddressOf GetDHDataSet, ArgDataVersion).Tables(0).Select()
 
             sql = "DELETE  FROM T_CmmBackupDataHistory " _
-             & " WHERE Min(BRUpdate)"
-            ExecDelete(sqlcon, ArgSqlTrans, sql, prms, ArgDataVersion)
+             & " WHERE BRUpdate = (SELECT Min(BRUpdate) FROM T_CmmBackupDataHistory)"
+            ExecDelete(ArgSqlCon, ArgSqlTrans, sql, prms, ArgDataVersion)
             sql = "DELETE FROM T_CmmBackupSubSystemDataHistory " _
            & " WHERE JimushoID = @JimushoID AND DatahistoryID = @DataHistoryID"
 
             For i = 0 To dr.Length - 1
+                prms.Clear()
                 prms.Add("@JimushoID", dr(i)("JimushoID"))
                 prms.Add("@DataHistoryID", dr(i)("DataHistoryID"))
-                ExecDelete(sqlcon, ArgSqlTrans, sql, prms, ArgDataVersion)
+                ExecDelete(ArgSqlCon, ArgSqlTrans, sql, prms, ArgDataVersion)
             Next
         Catch ex As Exception
             InstCmmErrLogDac.WriteErrLog(ex, "")
@@ -543,7 +550,7 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
                                 ' À·³ÊÄÞÚ×²Ý“ú•t
                                 InstPrms.Add("@" & InsertField, Now)
                             Case Else
-                                InstPrms.Add("@" & InsertField, ArgDHDS.Tables(0).Rows(k)(InsertField))
+                                InstPrms.Add("@" & InsertField, DHDR(k)(InsertField))
                         End Select
                     End If
                 Next
@@ -562,7 +569,7 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
                 ' drawn per row.
                 SQL = SQL & "(JimushoID,DataHistoryID,SubSystemDataHistoryID,LastUpdateUserID,LastUpdateTime)"
                 SQL = SQL & " VALUES(@JimushoID,@DataHistoryID,@SubSystemDataHistoryID,@LastUpdateUserID,@LastUpdateTime)"
-                InstPrms1.Add("@JimushoID", ArgDHDS.Tables(0).Rows(k)("JimushoID"))
+                InstPrms1.Add("@JimushoID", DHDR(k)("JimushoID"))
                 InstPrms1.Add("@DataHistoryID", DataHistoryIDValue)
                 InstPrms1.Add("@SubSystemDataHistoryID", SubSaibanLogic.GetLogNumber(ArgUserContext, "BackupSubDataHistory"))
                 InstPrms1.Add("@LastUpdateUserID", ArgUserContext.User.UserID)
@@ -1109,6 +1116,9 @@ Partial Public Class CmmDataBaseBackupRestoreDeleteDac
             While myProcess.HasExited = False
                 System.Threading.Thread.Sleep(10)
             End While
+            If myProcess.ExitCode <> 0 Then
+                Throw New ApplicationException("bcp exited with code " & CStr(myProcess.ExitCode))
+            End If
 
 
         Catch ex As Exception
