@@ -117,6 +117,9 @@ Public Class CmmDataListHistoryDac
                     params.Items(sParam).Value = CInt(DataListHistoryID(i))
                 Next
                 strWhere.Append(" ) ")
+            Else
+                params = Nothing
+                Return retValue
             End If
 
             'パラメータの設定
