@@ -418,18 +418,17 @@ Optional ByVal DataVersion As Integer = Nothing) As Integer
         Dim count As Integer
         Dim subcount As Integer
 
-        ' The statement is built from row 0's ItemArray length, so an empty DataTable fails
-        ' here before anything is inserted.
+        ' The statement is built from the column count, so an empty DataTable inserts nothing.
         Sqlstring = " insert "
         Sqlstring += QuoteTableName(ImportData.TableName)
         Sqlstring += "("
         ' RowVersion is left out of the column list, and no parameter exists for it.
-        For subcount = 0 To ImportData.Rows(0).ItemArray.Length - 1
+        For subcount = 0 To ImportData.Columns.Count - 1
             If ImportData.Columns(subcount).ColumnName = "RowVersion" Then
                 Continue For
             End If
             Sqlstring += QuoteName(ImportData.Columns(subcount).ColumnName)
-            If subcount <> ImportData.Rows(0).ItemArray.Length - 1 Then
+            If subcount <> ImportData.Columns.Count - 1 Then
                 Sqlstring += ","
             End If
         Next
@@ -438,11 +437,11 @@ Optional ByVal DataVersion As Integer = Nothing) As Integer
         ' columns bind to @P plus their column index, so numbers skip RowVersion's position.
         ' Columns (JimushoID, NaibuID, RowVersion, LastUpdateTime) give
         ' "([JimushoID],[NaibuID],[LastUpdateTime])VALUES(@P0,@P1,getdate())".
-        For subcount = 0 To ImportData.Rows(0).ItemArray.Length - 1
+        For subcount = 0 To ImportData.Columns.Count - 1
             If ImportData.Columns(subcount).ColumnName = "RowVersion" Then
                 Continue For
             End If
-            If subcount = ImportData.Rows(0).ItemArray.Length - 1 Then
+            If subcount = ImportData.Columns.Count - 1 Then
                 Sqlstring += "getdate())"
             Else
                 Sqlstring += "@P" & subcount.ToString
@@ -874,11 +873,11 @@ Optional ByVal DataVersion As Integer = Nothing) As Integer
 
 
                 If con Is Nothing Then
-                    ' cnt is overwritten on each pass, so the result is only the last insert's
-                    ' count, or 0 when nothing was inserted.
-                    cnt = ExecInsert(strSql, pc, DataVersion)
+                    ' cnt accumulates on each pass, so the result is the total of all inserts,
+                    ' or 0 when nothing was inserted.
+                    cnt += ExecInsert(strSql, pc, DataVersion)
                 Else
-                    cnt = ExecInsert(con, trans, strSql, pc, DataVersion)
+                    cnt += ExecInsert(con, trans, strSql, pc, DataVersion)
                 End If
             Next
 
