@@ -662,6 +662,9 @@ Public Class CmmKomonsakiInfoDac
                 Next
             Else
                 sql += " AND KomonsakiID" & PubFuncKMNOrNEN(ArgStrKomonsakiID)
+                For i As Integer = 0 To ArgStrKomonsakiID.Length - 1
+                    Params.Add("@FromJigyoNendo" & CStr(i + 1), ArgStrKomonsakiID(i))
+                Next
             End If
         Else
             If Not Trim(ArgStrNendo(0)) = "すべて" And Not Trim(ArgStrNendo(0)) = "最新年度" Then
