@@ -392,6 +392,11 @@ Public Class CmmZaimuCheckDac
                             End If
                             strSQL.Append(")")
                         End If
+                        If strSQL.ToString().EndsWith(" AND (") Then
+                            ' With neither a date nor a closing type, no slip lies outside the
+                            ' range or has a listed closing type, so the group selects none.
+                            strSQL.Append("1 = 0")
+                        End If
                         strSQL.Append(")")
                 End Select
             End If
@@ -544,7 +549,7 @@ Public Class CmmZaimuCheckDac
 
             Return ds
         Catch ex As Exception
-            sql_trans.Rollback()
+            If Not IsNothing(sql_trans) Then sql_trans.Rollback()
             Throw ex
         Finally
             dp = Nothing
