@@ -155,6 +155,9 @@ Public Class DorveraBackupFileInfoSetteiDac
 
                 sql = sb.ToString & ") " & sbVal.ToString & ")"
 
+                '// 登録前の既存レコードを削除。
+                DeleteCmmBackupInfo(User, BackupInfoData, con, trans, 0)
+
                 Dim DRow As DataRow
                 ' Each row reuses the same parameter collection and overwrites its values.
                 ' With no rows, nothing is deleted or inserted, and 0 is returned after the
@@ -179,9 +182,6 @@ Public Class DorveraBackupFileInfoSetteiDac
                         End If
                     Next
 
-
-                    '// 登録前の既存レコードを削除。
-                    DeleteCmmBackupInfo(User, BackupInfoData, con, trans, 0)
 
                     '// 登録実行【INSERT】
                     ret += ExecInsert(con, trans, sql, p, DataVersion)
@@ -275,7 +275,7 @@ Public Class DorveraBackupFileInfoSetteiDac
         '件数取得用
         wkPc = New ParameterCollection
 
-        Dim sql As String = "select backupDrive from M_CmmBackupInfo"
+        Dim sql As String = "select backupDrive from M_CmmBackupInfo where jimushoid = @jimushoid"
 
         wkPc.Add("@jimushoid", User.JimushoID)
 
