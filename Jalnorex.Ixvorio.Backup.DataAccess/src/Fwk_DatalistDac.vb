@@ -202,7 +202,7 @@ Public Class Fwk_DatalistDac
             Throw ex
         End Try
 
-        Return strRtn
+        Return CStr(intcount)
     End Function
 
     Private Function PrvFuncExistField(ByVal ArgStrTable As String, ByVal ArgStrField As String) As Boolean
@@ -464,7 +464,7 @@ Public Class Fwk_DatalistDac
                     intInsCnt = intInsCnt + MyBase.ExecInsert(con, trans, strSQL, iParams, 0)
                 End If
             Catch
-                intInsCnt = -1
+                Return -1
             End Try
         Next
 
@@ -587,7 +587,7 @@ Public Class Fwk_DatalistDac
                 oDs = MyBase.ExecSelect(con, trans, strSQL_FWK, inParam, AddressOf Me.ComGetDataConverter, Nothing)
             End If
 
-            If Not oDs Is Nothing Then
+            If Not oDs Is Nothing AndAlso oDs.Tables.Count > 0 AndAlso oDs.Tables(0).Rows.Count > 0 Then
                 intDataVersion = oDs.Tables(0).Rows(0).Item(0)
             End If
         Catch ex As Exception
@@ -707,7 +707,7 @@ Public Class Fwk_DatalistDac
                 For iCnt = 0 To ArgObjCsvDT.Columns.Count - 4
                     For pCnt = 0 To iParams.Length - 1
                         If "@" & Trim(UCase(CStr(ArgObjCsvDT.Rows(0)(iCnt)))) = Trim(UCase(iParams(pCnt).ParameterName)) Then
-                            iParams(pCnt).Value = ChgTypes(CStr(row(iCnt)), tbl.Columns(iCnt))
+                            iParams(pCnt).Value = ChgTypes(CStr(row(iCnt)), tbl.Columns(iParams(pCnt).ParameterName.Substring(1)))
                         End If
                     Next
                 Next
@@ -723,7 +723,7 @@ Public Class Fwk_DatalistDac
             Throw ex
         End Try
 
-        Return strRtn
+        Return CStr(intInsCnt)
     End Function
 
     ''' <summary>
