@@ -347,6 +347,10 @@ Partial Public Class ClassIkkatsuUIController
                                     If Trim(UCase(Me.ProgramBackupDataHolder.ShoriKbn)) = "DELETE" Then
 
                                         ShoriResult = PrvObjCmmDorveraDataUpDown.PubFuncDorveraDataBackupRestoreDelete(Me, Trim(UCase(Me.ProgramBackupDataHolder.ShoriKbn)), CmmBackupInfoData, Nothing, Nothing)
+                                        If ShoriResult <> 0 Then
+                                            IkkatsuEnd(ShoriKbn, ShoriResult, OwnerForm)
+                                            Exit Function
+                                        End If
                                     End If
                                 Case 4
                                     CmmCommon.ShowMessage(UserContext, "BAK_ALL_ERR_004", Nothing, Nothing)
