@@ -247,7 +247,9 @@ Public Class CmmBackupZaiShori
                     strZipName(0) = "M_ZaiShiwakeDenpyo.txt"
                     strFolderName(0) = "ZAI.ZIP"
                     Dim ds() As DataSet = GetDSRecvData(ArgUserContext, 1, "ZAI", strFolderName, strZipName)
-                    dsZaiSwk = ds(0)
+                    If ds IsNot Nothing AndAlso ds.Length > 0 Then
+                        dsZaiSwk = ds(0)
+                    End If
                 Case "2"　'仕訳コピー
                     dsZaiSwk = objZaiChkGW.GetZaiSwkDenpyo(ArgUserContext, 1, ArgNaibuID, ZaiChkData)
             End Select
