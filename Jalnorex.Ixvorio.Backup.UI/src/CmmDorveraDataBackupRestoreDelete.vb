@@ -159,7 +159,7 @@ Public Class CmmDorveraDataBackupRestoreDelete '11.1.2
             PrvStBakFile = Directory.GetFiles(PrvFolderPath)
 
             '10.1.4↓
-            If Trim(yuriShoriKbn) = "DBBACKUP" Then
+            If Trim(UCase(yuriShoriKbn)) = "DBBACKUP" Then
                 Dim strDBBackupFile() As String
                 ' DBBACKUP needs ePAPDatabase.bak itself; the other database files are
                 ' optional.
@@ -192,7 +192,7 @@ Public Class CmmDorveraDataBackupRestoreDelete '11.1.2
             End If
 
 
-            If Trim(yuriShoriKbn) = "DBBACKUP" Then
+            If Trim(UCase(yuriShoriKbn)) = "DBBACKUP" Then
                 '10.1.4↓
                 Dim intBackupFileNum As Integer
                 intBackupFileNum = 0
@@ -241,10 +241,10 @@ Public Class CmmDorveraDataBackupRestoreDelete '11.1.2
                 PrvStBakFile(2) = PrvFolderPath & "BAKCMMDT*"   '共通データバックアップファイル
             End If
 
-            ' Example: number "1234" with no CS number gives "PAPWinbac_ _1234.ZIP", with a
-            ' space between the underscores. CS number "A01" gives "PAPWinbac_A01_1234.ZIP".
+            ' Example: number "1234" with no CS number gives "PAPWinbac__1234.ZIP", with
+            ' nothing between the underscores. CS number "A01" gives "PAPWinbac_A01_1234.ZIP".
             If PrvBangou2 = "" Or PrvBangou2.Length = 0 Then
-                strCompressFileName = PrvFolderPath & "PAPWinbac_ _" & PrvBangou & ".ZIP" '圧縮ファイル（Zip)名称設定
+                strCompressFileName = PrvFolderPath & "PAPWinbac__" & PrvBangou & ".ZIP" '圧縮ファイル（Zip)名称設定
             Else
                 strCompressFileName = PrvFolderPath & "PAPWinbac_" & PrvBangou2 & "_" & PrvBangou & ".ZIP" '圧縮ファイル（Zip)名称設定
             End If
@@ -922,7 +922,7 @@ Public Class CmmDorveraDataBackupRestoreDelete '11.1.2
             GC.Collect()
             'ファイル解凍処理
             If objZip.Melt(PrvFilePath & "CHKDATA" & "\" & PrvCheckFileName & ".ZIP", PrvFilePath & "CHKDATA") = False Then
-                Directory.Delete(PrvFilePath & "CHKDATA")
+                Directory.Delete(PrvFilePath & "CHKDATA", True)
                 Return 2
             End If
             GC.Collect()
