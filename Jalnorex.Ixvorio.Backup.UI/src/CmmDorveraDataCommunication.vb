@@ -367,7 +367,7 @@ Imports Jalnorex.Ixvorio.Framework.Library
                 strCommand = strCommunicationInstrDir + EsmcommExeFileName
                 ' Shell waits for ESMCOMM to exit before the result is read. Its own return value
                 ' is overwritten by the RESULT= code below.
-                IntReturn = Shell(strCommand & " " & strComTextFileName, vbNormalFocus, True)
+                IntReturn = Shell("""" & strCommand & """ """ & strComTextFileName & """", vbNormalFocus, True)
 
                 'ゆりかご通信処理後の通信結果ファイルが存在しない場合
                 Dim srReadResultTextFile As IO.StreamReader
