@@ -378,7 +378,7 @@ Public Class LogUtil
         'ログファイルにログ出力
         '-----------------------------------------
         If logarray Is Nothing Then Return
-        If logarray.Length <= 0 Then Return
+        If logarray.Length <= 1 Then Return
 
         Dim replaceString As String = ""
 
