@@ -62,6 +62,7 @@ Public Class frmAutoBackupData
     Private Declare Function GetCurrentProcess Lib "kernel32" () As Integer
     Private Declare Function AdjustTokenPrivileges Lib "advapi32" (ByVal TokenHandle As Integer, ByVal DisableAllPrivileges As Integer, ByRef NewState As TOKEN_PRIVILEGES, ByVal BufferLength As Integer, ByRef PreviousState As TOKEN_PRIVILEGES, ByRef ReturnLength As Integer) As Integer
     Private Declare Function ExitWindowsEx Lib "user32" (ByVal uFlags As Integer, ByVal dwReserved As Integer) As Integer
+    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
 
 
 #End Region
@@ -113,6 +114,7 @@ Public Class frmAutoBackupData
         Dim SakiMsg As String
         Dim frmDataListProgress As New frmCmmDataListProgress
         Dim frmDataListSituation As New frmCmmDataListSituation
+        Dim DataBackupRestoreDelete As frmCmmDataBaseBackupRestoreDelete = Nothing
         Dim DataBackupDataHolder As New DataBackupDataHolder
         Dim BackupInfoDataLogicGW As New CmmBackupInfoLogicGW
 
@@ -157,27 +159,30 @@ Public Class frmAutoBackupData
             ' Saved again as False after the dialog closes.
             BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ExecutionChk") = True
 
-            BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
+            Try
+                BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
 
-            Dim DataBackupRestoreDelete As New frmCmmDataBaseBackupRestoreDelete
-            DataBackupRestoreDelete.MyFormBase = Me
-            DataBackupRestoreDelete.KmnLib = False
-            DataBackupRestoreDelete.JimCmm = False
-            DataBackupRestoreDelete.ResFolPath = ""   '合致しなかったフォルダパス
-            '自動バックアップ処理区分()
-            DataBackupRestoreDelete.ShoriKbn = "AUTOBACKUP"
-            If NStr(BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item(BackupBakSaki)) = "0" Then
-                'データお預かり所の場合
-                DataBackupRestoreDelete.YuriDrvKbn = "YURI"
-            Else
-                DataBackupRestoreDelete.YuriDrvKbn = "DRV"
-            End If
+                DataBackupRestoreDelete = New frmCmmDataBaseBackupRestoreDelete
+                DataBackupRestoreDelete.MyFormBase = Me
+                DataBackupRestoreDelete.KmnLib = False
+                DataBackupRestoreDelete.JimCmm = False
+                DataBackupRestoreDelete.ResFolPath = ""   '合致しなかったフォルダパス
+                '自動バックアップ処理区分()
+                DataBackupRestoreDelete.ShoriKbn = "AUTOBACKUP"
+                If NStr(BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item(BackupBakSaki)) = "0" Then
+                    'データお預かり所の場合
+                    DataBackupRestoreDelete.YuriDrvKbn = "YURI"
+                Else
+                    DataBackupRestoreDelete.YuriDrvKbn = "DRV"
+                End If
 
-            DataBackupRestoreDelete.ShowDialog()
+                DataBackupRestoreDelete.ShowDialog()
 
-            BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ExecutionChk") = False
+            Finally
+                BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ExecutionChk") = False
 
-            BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
+                BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
+            End Try
 
             ' 0 is success and the only case that may shut down. 1 means interrupted. 2 means
             ' the backup was not made.
@@ -222,6 +227,12 @@ Public Class frmAutoBackupData
             '自分を閉じる処理
             CloseMe()
 
+        Finally
+            frmDataListProgress.Dispose()
+            frmDataListSituation.Dispose()
+            If DataBackupRestoreDelete IsNot Nothing Then
+                DataBackupRestoreDelete.Dispose()
+            End If
         End Try
 
     End Sub
@@ -343,6 +354,7 @@ Public Class frmAutoBackupData
         Dim logstr As String
         Dim AutoBackupTime As DateTime
         Dim AutoDownloadTime As DateTime
+        Dim NoDownloadTime As DateTime
 
         Try
 
@@ -363,19 +375,20 @@ Public Class frmAutoBackupData
 
                 '初期値を設定
                 AutoBackupTime = Now.AddMonths(1)   'バックアップ再実行時間
-                AutoDownloadTime = Now.AddMonths(1) 'ダウンロード実行時間
+                NoDownloadTime = Now.AddMonths(1)
+                AutoDownloadTime = NoDownloadTime 'ダウンロード実行時間
                 logstr = ""
 
                 'バックアップ：月曜日 - 日曜日
                 logstr = Now.DayOfWeek.ToString() & "Chk"
                 If NBool(CompDrDr.Item(logstr)) Then
                     logstr = Now.DayOfWeek.ToString() + "Time"
-                    AutoBackupTime = CDate(CompDrDr.Item(logstr))
+                    AutoBackupTime = Now.Date.Add(CDate(CompDrDr.Item(logstr)).TimeOfDay)
                 End If
 
                 'バックアップ：毎日
                 If NBool(CompDrDr.Item("EverydayChk")) Then
-                    AutoBackupTime = CDate(CompDrDr.Item("EverydayTime"))
+                    AutoBackupTime = Now.Date.Add(CDate(CompDrDr.Item("EverydayTime")).TimeOfDay)
                 End If
 
                 'ダウンロード：月曜日 - 日曜日
@@ -385,7 +398,7 @@ Public Class frmAutoBackupData
                 End If
                 ' If today's download is absent or already past, tomorrow's is used. If there
                 ' is none tomorrow either, the download counts as done.
-                If AutoDownloadTime = Now.AddMonths(1) OrElse Now > AutoDownloadTime Then
+                If AutoDownloadTime = NoDownloadTime OrElse Now > AutoDownloadTime Then
                     '翌日
                     '明日以降でダウンロード曜日設定されているか確認
                     logstr = "Download" + Now.AddDays(1).DayOfWeek.ToString()
@@ -499,22 +512,26 @@ Public Class frmAutoBackupData
             Exit Sub
         End If
 
-        rtn = LookupPrivilegeValue(vbNullString, SE_SHUTDOWN_NAME, luid)
-        If rtn = 0 Then
-            Exit Sub
-        End If
+        Try
+            rtn = LookupPrivilegeValue(vbNullString, SE_SHUTDOWN_NAME, luid)
+            If rtn = 0 Then
+                Exit Sub
+            End If
 
-        tp.PrivilegeCount = 1
-        tp.TheLuid = luid
-        tp.Attributes = SE_PRIVILEGE_ENABLED
+            tp.PrivilegeCount = 1
+            tp.TheLuid = luid
+            tp.Attributes = SE_PRIVILEGE_ENABLED
 
-        ' One privilege in tp matches PrivilegeCount = 1. The previous state is received into
-        ' tp2, whose size is passed as the buffer length.
-        rtn = AdjustTokenPrivileges(hToken, 0, tp, Len(tp2), tp2, 0)
-        If rtn = 0 Then
-            Exit Sub
-        End If
-        ExitWindowsEx(ShutdownMsec, 0)
+            ' One privilege in tp matches PrivilegeCount = 1. The previous state is received into
+            ' tp2, whose size is passed as the buffer length.
+            rtn = AdjustTokenPrivileges(hToken, 0, tp, Len(tp2), tp2, 0)
+            If rtn = 0 Then
+                Exit Sub
+            End If
+            ExitWindowsEx(ShutdownMsec, 0)
+        Finally
+            CloseHandle(hToken)
+        End Try
 
     End Sub
 
