@@ -94,6 +94,7 @@ Public Class frmCmmAllShoriSelect : Inherits FormBase
         Try
             '共通項目を設定
             PrvObjDataHolder = DataHolder
+            PrvObjDataHolder.PrtIntResult = 1
 
             'SELECT処理の呼び出し
             cmmBackupInfoData = cmmAllShoriSelectLogic.GetCmmAllShoriSelectLogic(UserContext)
@@ -153,8 +154,10 @@ Public Class frmCmmAllShoriSelect : Inherits FormBase
             Me.Close()
         Finally
             ' Runs after both success and error, so the held result is left at 1 once loading
-            ' ends, until Start or Close sets it again.
-            PrvObjDataHolder.PrtIntResult = 1
+            ' ends unless a system error (2) was set, until Start or Close sets it again.
+            If PrvObjDataHolder.PrtIntResult <> 2 Then
+                PrvObjDataHolder.PrtIntResult = 1
+            End If
         End Try
     End Sub
 
