@@ -29,16 +29,20 @@ Imports Jalnorex.Ixvorio.Framework.UI
 
             ' Only the first row is read; an empty table throws and ends in the Catch below.
             Dim drs As DataRow() = CmmBackupInfoDS.Tables("CmmBackupInfo").Select
-            ' This null check comes before the CBool conversions below, which cannot convert
-            ' DBNull.
+            ' This null check comes before the conversions below; the capacity flag goes through
+            ' CBool, which cannot convert DBNull.
             If Not (IsDBNull(drs(0)("BackupSakiHirobaChk")) AndAlso IsDBNull(drs(0)("BackupSakiYuriChk"))) AndAlso Not IsDBNull(drs(0)("BackupCapacityChk")) Then
             Else
-                Me.Dispose()
+                CType(DataHolder, DorveraBackupDataHolder).Status = FormStatus.Success
+                Me.Close()
+                Exit Sub
             End If
 
-            If Not (Not CBool(drs(0)("BackupSakiHirobaChk")) AndAlso Not CBool(drs(0)("BackupSakiYuriChk"))) AndAlso CBool(drs(0)("BackupCapacityChk")) Then
+            If Not (Not Jalnorex.Ixvorio.Framework.Library.NullReplace.NBool(drs(0)("BackupSakiHirobaChk")) AndAlso Not Jalnorex.Ixvorio.Framework.Library.NullReplace.NBool(drs(0)("BackupSakiYuriChk"))) AndAlso CBool(drs(0)("BackupCapacityChk")) Then
             Else
-                Me.Dispose()
+                CType(DataHolder, DorveraBackupDataHolder).Status = FormStatus.Success
+                Me.Close()
+                Exit Sub
             End If
 
             ' Both labels sit on the same row, so each is hidden first and shown only when its
