@@ -245,6 +245,16 @@ Public Class frmCmmBackupRestoreMenu
 	End Sub
 
 	''' <summary>
+	''' フォームがクローズした後
+	''' </summary>
+	''' <param name="sender"></param>
+	''' <param name="e"></param>
+	''' <remarks></remarks>
+	Private Sub frmCmmBackupRestoreMenu_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+		RemoveHandler Application.Idle, AddressOf Me.Application_Idle
+	End Sub
+
+	''' <summary>
 	''' フォームがクローズする前
 	''' </summary>
 	''' <param name="sender"></param>
