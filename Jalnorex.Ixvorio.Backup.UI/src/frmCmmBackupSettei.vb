@@ -108,6 +108,10 @@ Partial Public Class frmCmmBackupSettei
         Catch ex As Exception
             UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
             PrvObjCommon.PubSubWriteLog(ex, "")
+        Finally
+            If Not wIexbl Is Nothing Then
+                wIexbl.Quit()
+            End If
         End Try
     End Sub
 

@@ -1,8 +1,15 @@
 // Stand-in for the COM interop of Microsoft Internet Controls (SHDocVw), which is not to be had
-// here: frmCmmBackupSettei (Backup.UI) creates an InternetExplorerClass and never uses it.
+// here: frmCmmBackupSettei (Backup.UI) creates an InternetExplorerClass and quits it unused. The stand-in
+// starts no browser, so Quit has nothing to end.
 namespace SHDocVw
 {
-    public interface InternetExplorer { }
+    public interface InternetExplorer
+    {
+        void Quit();
+    }
 
-    public class InternetExplorerClass : InternetExplorer { }
+    public class InternetExplorerClass : InternetExplorer
+    {
+        public void Quit() { }
+    }
 }
