@@ -50,6 +50,7 @@ Partial Public Class frmCmmDataAutoBackupSettei
 
                 CmmCommon.ShowMessage(UserContext, "DABS_ERR_002", Nothing, Nothing)
                 e.Cancel = True
+                Exit Sub
 
             Else
                 ' If anything from here down throws, the Catch shows an error without setting
@@ -254,6 +255,7 @@ Partial Public Class frmCmmDataAutoBackupSettei
                         ' The dialog is modal with OK only. The close continues after it is
                         ' dismissed.
                         frmFwkMessageInfo.ShowDialog()
+                        frmFwkMessageInfo.Dispose()
                     End If
                 End If
 
