@@ -133,7 +133,8 @@ Partial Public Class frmCmmDataAutoBackupSettei
             ' the process. A new one starts only when the box is checked.
             If chkAutoBackup.Checked = True Then
                 ' 自動バックアッププロセス起動
-                System.Diagnostics.Process.Start(ArgExePath)
+                Using StartedProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(ArgExePath)
+                End Using
             End If
         Catch ex As Exception
             PrvObjCommon.PubSubWriteLog(ex, "")
