@@ -164,6 +164,11 @@ Imports Jalnorex.Ixvorio.Framework.Library.Attribute
             pageIndexMaxCount = RoundDown(wPageCount, 0)
         End If
 
+        ' A page past the new last index moves back to the last page.
+        If pageIndex > pageIndexMaxCount Then
+            pageIndex = Math.Max(pageIndexMaxCount, 0)
+        End If
+
         '現在のページのデータ表示する
         cmmBackupDataHistoryData = cmmDataListHistryLogic.GetCmmDataListHistory(Me.UserContext, processShubetu, pageIndex, pageRowMaxCount, dataMaxCount, hojinKojin, device, nendo)
 
@@ -204,12 +209,17 @@ Imports Jalnorex.Ixvorio.Framework.Library.Attribute
     '
     Private Sub JalnorexFunctionControl1_F5KeyDown() Handles JalnorexFunctionControl1.F5KeyDown
         ' The index is decremented first and restored at the first page, so F5 there does nothing.
-        pageIndex = pageIndex - 1
-        If pageIndex >= 0 Then
-            DataLoad()
-        Else
-            pageIndex = 0
-        End If
+        Try
+            pageIndex = pageIndex - 1
+            If pageIndex >= 0 Then
+                DataLoad()
+            Else
+                pageIndex = 0
+            End If
+        Catch ex As Exception
+            UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            PrvObjCommon.PubSubWriteLog(ex, "")
+        End Try
     End Sub
     '-----------------------------------------------------------------------
     '	機能：F6キー
@@ -218,12 +228,17 @@ Imports Jalnorex.Ixvorio.Framework.Library.Attribute
     Private Sub JalnorexFunctionControl1_F6KeyDown() Handles JalnorexFunctionControl1.F6KeyDown
         ' The same pattern applies here: past the last index, the index is put back and nothing
         ' reloads.
-        pageIndex = pageIndex + 1
-        If pageIndex <= pageIndexMaxCount Then
-            DataLoad()
-        Else
-            pageIndex = pageIndexMaxCount
-        End If
+        Try
+            pageIndex = pageIndex + 1
+            If pageIndex <= pageIndexMaxCount Then
+                DataLoad()
+            Else
+                pageIndex = pageIndexMaxCount
+            End If
+        Catch ex As Exception
+            UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            PrvObjCommon.PubSubWriteLog(ex, "")
+        End Try
     End Sub
     '-----------------------------------------------------------------------
     '	機能：F8キー
@@ -305,7 +320,8 @@ Imports Jalnorex.Ixvorio.Framework.Library.Attribute
                 cboHojinKojinSelect.Text = hojinKojinControlText
                 cboDeviceSelect.Text = deviceControlText
 
-                ' pageIndex is kept, so the same page is read again with the new count.
+                ' pageIndex is kept, so the same page is read again with the new count, or the
+                ' last page if the count now ends before it.
                 Call DataLoad()
             End If
         Catch ex As Exception
