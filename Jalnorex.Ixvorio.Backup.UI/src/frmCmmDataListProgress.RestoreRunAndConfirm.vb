@@ -48,6 +48,7 @@ Partial Public Class frmCmmDataListProgress
         retCode = True
         HenkoKakutei = False
         InitSubSystemID = UserContext.SubSystemID
+        InitNaibuID = UserContext.Komonsaki.NaibuID
 
         UpdSubSystemIDList = New ArrayList
         UpdNaibuIDList = New ArrayList
@@ -117,7 +118,6 @@ Partial Public Class frmCmmDataListProgress
 
                 'リビジョンに食い違いがないか
                 If Not CmmDataRevCompareCheck(shtDataList(1, i).Text, CommonAction.DateToStringForFileName(CmmCommon.ChgSeireki(Split(shtDataList(3, i).Text, "～")(0)))) Then
-                    retCode = True
                     PrvSubSetListRowColor(i, "CANCEL")
                     GoTo SKIP_NO_Save
                 End If
@@ -299,10 +299,13 @@ SKIP_NO_Save:
                 End Select
 
             Catch ex As Pap05InvalidOperationException
+                UserContext.Komonsaki.NaibuID = InitNaibuID
                 HaitaEnd()
-                ' The row is left unmarked and the loop goes on with the next row.
+                ' The row is left unmarked and the run ends as for a CANCEL status.
                 PrvStrErrMsg = "CANCEL,PrvFuncDataListMeltShori"
+                GoTo JUMP_RET_False
             Catch ex As Exception
+                UserContext.Komonsaki.NaibuID = InitNaibuID
                 PrvObjCommon.PubSubWriteLog(ex, shtDataList(1, i).Text & ":" & shtDataList(2, i).Text & ":" & shtDataList(3, i).Text)
 
                 ' Errors in single financial data always take the detailed message path. Other
