@@ -296,6 +296,9 @@ Partial Public Class frmCmmDataListProgress
         Catch ex As Exception
             Throw ex
 
+        Finally
+            ObjDr.Close()
+
         End Try
 
     End Function
@@ -459,6 +462,7 @@ Partial Public Class frmCmmDataListProgress
             Dim strFromTo As String                         ' 'FROM-TO'の時に格納する変数
             Dim strParenGroupId As String
             Dim blnSuru As Boolean
+            Dim strMojNaibuIDArr3() As String = Nothing
 
             ' 全顧問先・全事業年度を対象に取得する
             StrKomonsakiID(0) = "すべて"
@@ -532,6 +536,7 @@ Partial Public Class frmCmmDataListProgress
 
                                 If StrNaibuIDRow.Length > 0 Then
                                     intMoj = True
+                                    strMojNaibuIDArr3 = strNaibuIDArr3
 
                                     ' 顧問先を一旦退避する
                                     StrSetKomonsakiID(0) = strNaibuIDArr3(1)
@@ -574,12 +579,13 @@ Partial Public Class frmCmmDataListProgress
                         ' ChgSeireki. The KomonsakiID always comes from column 1.
                         StrSetFromJigyoNendo(0) = NullReplace.NStr(CmmCommon.ChgSeireki(StrNaibuIDArr2(0)))
 
-                        ' strNaibuIDArr3 still holds the last entry the loop above went
-                        ' through, which is not necessarily the one that matched. For the
+                        ' strNaibuIDArr3 is set back to the last entry that matched in the
+                        ' loop above. For the
                         ' child the flag meaning is reversed: "0" links it under the parent's
                         ' NaibuID and GroupID, and any other flag gives it no parent.
                         If intMoj = True Then
                             ' 顧問先を一旦退避するやつから再度取得
+                            strNaibuIDArr3 = strMojNaibuIDArr3
                             If strNaibuIDArr3(0) = "0" Then
                                 strFrom = "0"
                                 strFromt = "1"
