@@ -74,9 +74,9 @@ Partial Public Class frmCmmDataListProgress
                         ReDim Preserve StrArgDelMessage(4)
                         StrArgDelMessage(0) = "顧問先データの削除中"
                         StrArgDelMessage(1) = "顧問先情報ファイルの削除中"
-                        StrArgDelMessage(2) = "履歴の更新中"
-                        StrArgDelMessage(3) = "顧問先共通データの削除中"
-                        StrArgDelMessage(4) = "マイナンバーデータの削除中"
+                        StrArgDelMessage(2) = "マイナンバーデータの削除中"
+                        StrArgDelMessage(3) = "履歴の更新中"
+                        StrArgDelMessage(4) = "顧問先共通データの削除中"
 
                         IsMyNumberDataAri = False
 
@@ -196,7 +196,7 @@ Partial Public Class frmCmmDataListProgress
         Dim DeleteCheck As Boolean
         Dim FileName As String
         Dim szExtension As String
-        Dim Reader As StreamReader
+        Dim Reader As StreamReader = Nothing
 
         Try
             '変数の初期化
@@ -301,6 +301,8 @@ Partial Public Class frmCmmDataListProgress
             PrvStrErrMsg = "CANCEL,PrvFuncDelCmmData"
         Catch ex As Exception
             Throw
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
     End Function
 
@@ -391,8 +393,8 @@ Partial Public Class frmCmmDataListProgress
     ''' <remarks>顧問先情報を作成する。</remarks>
     Private Function KomonsakiBackupInfoFile(ByVal path As String, ByVal row As Integer, ByVal kosin As DateTime) As Integer
         Dim filename As String
-        Dim fs As FileStream
-        Dim sw As StreamWriter
+        Dim fs As FileStream = Nothing
+        Dim sw As StreamWriter = Nothing
         Dim column As Integer
         Dim strKikan() As String
         Dim subsystemcnt As Integer = 1
@@ -405,6 +407,7 @@ Partial Public Class frmCmmDataListProgress
             filename &= CommonAction.NullChangestr(shtDataList(5, row).Value)
             path &= filename
             fs = File.OpenWrite(path)
+            fs.SetLength(0)
             sw = New StreamWriter(fs, Encoding.Default)
 
             ' 顧問先名称からグループコードを取得する
@@ -470,6 +473,9 @@ Partial Public Class frmCmmDataListProgress
             Throw New Pap05Exception("バックアップ情報ファイルの入出力障害が発生しました。画面表示処理からやり直してください。", ex)
         Catch ex As Exception
             Throw New Pap05Exception("ファイルの書き込み時にエラーが発生しました。", ex)
+        Finally
+            If sw IsNot Nothing Then sw.Close()
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         ' Always 0; failures surface only as Pap05Exception.
