@@ -482,7 +482,7 @@ NextTable:
                     '出力
                     Case "BACKUP"
                         StrDrive = "バックアップ先の"
-                    Case "BACKUP"
+                    Case Else
                         StrDrive = "送信・出力先の"
                 End Select
                 DrDNextprocess = Jalnorex.Ixvorio.Framework.UI.UIUtil.ShowConfirmMessage(StrDrive & "ドライブに媒体をセットしてください。",
@@ -508,6 +508,10 @@ NextTable:
             '処理フォルダ 配下にファイルが存在するかチェックを行う
             '３．１．２．存在しない場合、エラーになる。
             StrFileNameS = Directory.GetFiles(PrvStrShoriFolPath)
+            If StrFileNameS.Length = 0 Then
+                PrvStrErrMsg = "ERR_EXISTDATA,PrvFuncMoveDataFile"
+                Exit Try
+            End If
             For IntLoop = 0 To StrFileNameS.Length - 1
                 If Not File.Exists(StrFileNameS(IntLoop)) Then
                     PrvStrErrMsg = "ERR_EXISTDATA,PrvFuncMoveDataFile"
@@ -530,7 +534,7 @@ NextTable:
             Next
             PrvStrErrMsg = "SUCCESS"
         Catch ex As Pap05InvalidOperationException
-            PrvStrErrMsg = "CANCE,PrvFuncMoveDataFile"
+            PrvStrErrMsg = "CANCEL,PrvFuncMoveDataFile"
         Catch ex As Exception
             Throw ex
         End Try
