@@ -411,29 +411,34 @@ Partial Public Class frmCmmDataListProgress
         PrvObjEsmPrgDlog.Minimum = 1
 
         PrvObjEsmPrgDlog.Show()
-        ' This never exits by itself and runs until PrvSubClsoeProgressThread aborts the
-        ' thread. A changed message restarts the bar from the start, and each step waits 0.5
-        ' seconds.
-        While (True)
+        Try
+            ' This never exits by itself and runs until PrvSubClsoeProgressThread aborts the
+            ' thread. A changed message restarts the bar from the start, and each step waits 0.5
+            ' seconds.
+            While (True)
 
-            '次の処理を始めるまで
-            For count = 0 To 10
+                '次の処理を始めるまで
+                For count = 0 To 10
 
-                'メッセージが変わったかどうか
-                If strMsg <> PrvObjEsmPrgDlog.Message Then
-                    strMsg = PrvObjEsmPrgDlog.Message
-                    '初期化
-                    Exit For
-                End If
+                    'メッセージが変わったかどうか
+                    If strMsg <> PrvObjEsmPrgDlog.Message Then
+                        strMsg = PrvObjEsmPrgDlog.Message
+                        '初期化
+                        Exit For
+                    End If
 
-                'メッセージが変わらなければプログレスバーを進める
-                PrvObjEsmPrgDlog.Value = count + 1
-                ' Lets the dialog repaint between waits.
-                Application.DoEvents()
-                '0.5秒待つ
-                System.Threading.Thread.Sleep(500)
-            Next
-        End While
+                    'メッセージが変わらなければプログレスバーを進める
+                    PrvObjEsmPrgDlog.Value = count + 1
+                    ' Lets the dialog repaint between waits.
+                    Application.DoEvents()
+                    '0.5秒待つ
+                    System.Threading.Thread.Sleep(500)
+                Next
+            End While
+        Finally
+            ' The dialog is closed on the thread that showed it.
+            PrvObjEsmPrgDlog.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -471,7 +476,7 @@ Partial Public Class frmCmmDataListProgress
                 PrvObjThread.Abort()
                 PrvObjThread.Join()
                 'ダイアログを閉じます
-                PrvObjEsmPrgDlog.Close()
+                If Not PrvObjEsmPrgDlog.IsDisposed Then PrvObjEsmPrgDlog.Close()
             End If
         End If
 
@@ -611,6 +616,7 @@ Partial Public Class frmCmmDataListProgress
                                                 '退避一覧に保存されている内部IDを選択した内部IDに変換
                                                 If RestoreData.Tables(0).Rows.Item(subCnt).Item(columnName) = CType(naibuCol(count), String) Then
                                                     RestoreData.Tables(0).Rows.Item(subCnt).Item(columnName) = naibusakiID(count)
+                                                    Exit For
                                                 End If
                                             Next count
                                         Case "LASTUPDATEUSERID"
