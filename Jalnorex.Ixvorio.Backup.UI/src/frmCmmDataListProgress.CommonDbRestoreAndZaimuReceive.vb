@@ -524,9 +524,9 @@ Partial Public Class frmCmmDataListProgress
             strPressFile = ZaiTxtPress("MST", ArgShoriKbn)
 
             strSplit = Split(PrvStrErrMsg, ",")
-            If Trim(UCase(strSplit(0))) <> "CANCEL" OrElse Trim(UCase(strSplit(0))) <> "ERR_PRESSZIP" Then
-                ' An MST archive that failed to build is left out of the outer ZIP, and the export
-                ' still goes on.
+            If Trim(UCase(strSplit(0))) <> "CANCEL" AndAlso Trim(UCase(strSplit(0))) <> "ERR_PRESSZIP" Then
+                ' An MST step that found no data leaves its archive out of the outer ZIP, and the
+                ' export still goes on. A cancel or a failed packing ends the export.
                 If Trim(strPressFile).Length > 0 Then
                     ReDim Preserve zipFiles(zipFiles.Length)
                     zipFiles(zipFiles.Length - 1) = strPressFile
@@ -537,6 +537,11 @@ Partial Public Class frmCmmDataListProgress
                     DelComFile(ArgRowCnt)
                     Exit Function
                 End If
+            Else
+                strErrMsgSave = PrvStrErrMsg
+                DelComFile(ArgRowCnt)
+                PrvStrErrMsg = strErrMsgSave
+                Exit Function
             End If
 
             If PrvIntBKSakiDrvKbn = 2 Then
