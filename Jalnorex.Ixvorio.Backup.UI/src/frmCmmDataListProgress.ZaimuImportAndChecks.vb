@@ -306,6 +306,7 @@ Partial Public Class frmCmmDataListProgress
         Dim PrvStrBakNaibuID As String
         Dim PrvStrUpdateNaibuID As String
         Dim PrvIntKomonsakiChgData As Integer
+        Dim PrvBlnKomonsakiChg As Boolean = False
 
         Dim TmpSubSysInfo As New CmmImportExportLogicGW
         Dim PrvObjImportInfoCol As New CmmImportInfoCollection
@@ -455,6 +456,7 @@ Partial Public Class frmCmmDataListProgress
                         PrvObjImportInfoCol.DelKomonsakiID = PrvIntKomonsakiNaibuID
                     Case 1
                         PrvIntKomonsakiChgData = UserContext.Komonsaki.NaibuID
+                        PrvBlnKomonsakiChg = True
                         UserContext.Komonsaki.NaibuID = -1
                 End Select
             End If
@@ -497,6 +499,9 @@ Partial Public Class frmCmmDataListProgress
             ' This is set in Finally so that ErrSubSysID reflects every exit path, including
             ' cancel and early exits.
             ErrSubSysID = PrvObjImportInfoCol.ErrSubSystemID
+            If PrvBlnKomonsakiChg Then
+                UserContext.Komonsaki.NaibuID = PrvIntKomonsakiChgData
+            End If
             TmpSubSysInfo = Nothing
             PrvObjImportInfoCol = Nothing
             PrvObjZaiCheckData = Nothing
