@@ -182,7 +182,7 @@ Partial Public Class frmCmmDataListProgress
 				'テンポラリテーブルから当該サブシステムのレコードを取得
 				StrRecordFil = "SubSystemID = '" + StrZaimu + "' AND Option3 = '0'"
 				PrvTableList = DataSet.Tables(0).Select(StrRecordFil)
-				If PrvTableList Is Nothing AndAlso PrvTableList.Length = 0 Then
+				If PrvTableList Is Nothing OrElse PrvTableList.Length = 0 Then
 					'レコードが見つからない場合は処理なし
 					IntPrvSendDataCnt = IntPrvSendDataCnt + 1
 
@@ -239,9 +239,9 @@ Partial Public Class frmCmmDataListProgress
 			Next
 
 			'全てのサブシステムに対して復元するファイルがなかった場合
-			If IntPrvSendDataCnt = PrvStrSaveSubSysInf.Length Then
+			If IntPrvSendDataCnt = PrvStrSaveSubSysInf.Length + 1 Then
 				PrvStrErrMsg = "ERR_IMP" + "," + "RestoreDBKmnData"
-			ElseIf IntDataCnt = PrvStrSaveSubSysInf.Length Then
+			ElseIf IntPrvSendDataCnt + IntDataCnt = PrvStrSaveSubSysInf.Length + 1 Then
 				PrvStrErrMsg = "ERR_IMP" + "," + "RestoreDBKmnData"
 			Else
 				'CSVインポート処理を起動（移動先からインポート）
@@ -343,7 +343,7 @@ Partial Public Class frmCmmDataListProgress
 
 					'バックアップした年度のデータを元に年度に応じたテンポラリ内のテーブル数だけ回す
 					PrvTableList = DataSet.Tables(0).Select(StSQLfilter)
-					If PrvTableList Is Nothing AndAlso PrvTableList.Length = 0 Then
+					If PrvTableList Is Nothing OrElse PrvTableList.Length = 0 Then
 						'レコードが見つからない場合
 						IntPrvSendDataCnt = IntPrvSendDataCnt + 1
 
@@ -397,11 +397,11 @@ Partial Public Class frmCmmDataListProgress
 				End If
 			Next
 			'全てのテーブルがデータなしの場合
-			If IntPrvSendDataCnt = PrvStrSaveDataVersion.Length Then
+			If IntPrvSendDataCnt = PrvStrSaveDataVersion.Length + 1 Then
 				PrvStrErrMsg = "ERR_TABLE" + "," + "RestoreDBCmmData"
 			ElseIf IntDataCnt = PrvStrSaveDataVersion.Length Then
 				PrvStrErrMsg = "ERR_CMMDATA" + "," + "RestoreDBCmmData"
-			ElseIf IntImpErrCnt = PrvStrSaveDataVersion.Length Then
+			ElseIf IntImpErrCnt = PrvStrSaveDataVersion.Length + 1 Then
 				PrvStrErrMsg = "ERR_IMP" + "," + "RestoreDBCmmData"
 			End If
 
@@ -432,14 +432,14 @@ Partial Public Class frmCmmDataListProgress
 			Dim ShoriIDAry() As String = Split(numberShoriID, " ")
 			Dim SubSystemIDAry() As String = Nothing
 
-			' A later recognized ID replaces the list from an earlier one. If no ID is recognized,
+			' Each recognized ID adds its subsystems to the list. If no ID is recognized,
 			' the list stays Nothing and the loop below throws into the outer Catch.
 			For lngRow As Integer = 0 To ShoriIDAry.Length - 1
 				Select Case ShoriIDAry(lngRow)
 					Case "Jug"
-						SubSystemIDAry = New String() {"Nen", "Nky"}
+						SubSystemIDAry = If(SubSystemIDAry Is Nothing, New String() {"Nen", "Nky"}, SubSystemIDAry.Concat(New String() {"Nen", "Nky"}).ToArray())
 					Case "Trh"
-						SubSystemIDAry = New String() {"Hcs", "Htt"}
+						SubSystemIDAry = If(SubSystemIDAry Is Nothing, New String() {"Hcs", "Htt"}, SubSystemIDAry.Concat(New String() {"Hcs", "Htt"}).ToArray())
 				End Select
 			Next
 
@@ -466,7 +466,7 @@ Partial Public Class frmCmmDataListProgress
 				' When the subsystem reports a version, the loop walks down to 2005. For example,
 				' 2008 tries the 2008, 2007, 2006 and 2005 DLLs. With both values at 0, only the
 				' unversioned DLL is tried.
-				If LowestSubSystemVersion <> 0 Then ZaimuKinyuLowestSubSystemVersion = 2005
+				ZaimuKinyuLowestSubSystemVersion = If(LowestSubSystemVersion <> 0, 2005, 0)
 
 				For j As Integer = LowestSubSystemVersion To ZaimuKinyuLowestSubSystemVersion Step -1
 					If j = 0 Then
@@ -491,7 +491,7 @@ Partial Public Class frmCmmDataListProgress
 						Try
 							Framework.Library.InstanceUtil.ExcuteInstanceMethod(UI,
 																				   "ReplaceMyNumberID",
-																				 New Object() {UserContext})
+																				 New Object() {UCIO})
 						Catch ex As Exception
 
 							Exit For
