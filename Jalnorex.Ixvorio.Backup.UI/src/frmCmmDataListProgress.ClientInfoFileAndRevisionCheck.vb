@@ -92,6 +92,7 @@ Partial Public Class frmCmmDataListProgress
     ''' <remarks></remarks>
     Private Function PrvFuncGetKmnInfoFileData(ByVal ArgStrKmnInfFile As String _
                                                , ByVal ArgObjKmnInfDataTable As DataTable) As DataTable
+        Dim reader As StreamReader = Nothing
         Try
             Dim IntCntr As Integer
             Dim StrTmpFiList As String = Dir(ArgStrKmnInfFile)
@@ -139,7 +140,7 @@ Partial Public Class frmCmmDataListProgress
 
 
             'フォーマットファイルをチェックするためのリーダー
-            Dim reader As New StreamReader(ArgStrKmnInfFile, System.Text.Encoding.Default)
+            reader = New StreamReader(ArgStrKmnInfFile, System.Text.Encoding.Default)
             Dim strCode As String
             Dim strtmp As String
             Dim strSubSysChcKey As String
@@ -169,7 +170,7 @@ Partial Public Class frmCmmDataListProgress
                     strName = strtmp.Substring(intIndex + 1)
 
                     'コード名称取得
-                    strSubSysChcKey = Mid(Trim(strCode), 1, Len(Trim(strCode)) - 1)
+                    strSubSysChcKey = Trim(strCode).TrimEnd("0123456789".ToCharArray())
 
                     '経理情報データの場合のみ判定
                     If Trim(UCase(MyDataHolder.ShoriKbn)).Equals("RECEPTION_ZEI") Then
@@ -182,9 +183,9 @@ Partial Public Class frmCmmDataListProgress
                                 ' set, the values that follow, including the SubSystemID line
                                 ' itself, are stored blank.
                                 blnNenZenFlg = True
-                                ' This keeps the last character of the key, so "SubSystemID3=NEN"
+                                ' This keeps the numeric suffix of the key, so "SubSystemID3=NEN"
                                 ' records "3".
-                                strZenNenZaiNum = Mid(Trim(strCode), Len(Trim(strCode)), 1)
+                                strZenNenZaiNum = Mid(Trim(strCode), Len(strSubSysChcKey) + 1)
                             Else
                                 blnNenZenFlg = False
                             End If
@@ -234,6 +235,11 @@ Partial Public Class frmCmmDataListProgress
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If Not reader Is Nothing Then
+                reader.Close()
+                reader = Nothing
+            End If
         End Try
     End Function
 
@@ -455,8 +461,12 @@ Partial Public Class frmCmmDataListProgress
                     ' Other files are matched on their first column. Column 2 is the revision and
                     ' column 3 the display text.
                     drsCheckCurrent = dtCmmSp.Select(String.Format("{0} = '{1}'", columnName, ErrSubSysID))
-                    strCurrentRev = NullReplace.NStr(drsCheckCurrent(0)(2))
-                    SbCheckMsg.Append(NullReplace.NStr(drsCheckCurrent(0)(3)))
+                    If drsCheckCurrent.Length > 0 Then
+                        strCurrentRev = NullReplace.NStr(drsCheckCurrent(0)(2))
+                        SbCheckMsg.Append(NullReplace.NStr(drsCheckCurrent(0)(3)))
+                    Else
+                        strCurrentRev = "-1"
+                    End If
                 End If
             Else
                 ' "-1" stands for an unreadable file in the revision comparison.
