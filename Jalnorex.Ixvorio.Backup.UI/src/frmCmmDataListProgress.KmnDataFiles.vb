@@ -88,7 +88,7 @@ Partial Public Class frmCmmDataListProgress
                         End If
 
                         '内部ＩＤが取得されていない場合
-                        If PrvFuncHasDataVersion(PrvStrSaveNaibuID, StrNaibuDataName) = False Then
+                        If PrvFuncHasNaibuName(PrvStrSaveNaibuID, StrNaibuDataName) = False Then
                             '内部ＩＤの配列に追加
                             ReDim Preserve PrvStrSaveNaibuID(PrvIntNIDCnt)
                             PrvStrSaveNaibuID(PrvIntNIDCnt) = StrNaibuDataName
@@ -163,6 +163,18 @@ Partial Public Class frmCmmDataListProgress
     End Function
 
     ''' <summary>
+    ''' 内部ＩＤ名称の重複チェック（"_"以降を除いて比較）
+    ''' </summary>
+    Private Function PrvFuncHasNaibuName(ByVal ArgStrTarget() As String, _
+                                          ByVal ArgStrChkItem As String) As Boolean
+        If ArgStrTarget Is Nothing Then Return False
+        For Each StrItem As String In ArgStrTarget
+            If Split(StrItem, "_")(0) = ArgStrChkItem Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
     ''' KMNDatファイル生成処理
     ''' </summary>
     ''' <param name="ArgIntRowCnt">処理対象の行数</param>
@@ -185,6 +197,7 @@ Partial Public Class frmCmmDataListProgress
 
             Dim ZipPathList() As String      '圧縮したファイル名一覧
             Dim IntCnt As Integer
+            Dim IntPassCnt As Integer = PrvStrSaveSubSysInf.Length + 1
 
             'サブシステム数分ループ
             For IntCnt = 0 To PrvStrSaveSubSysInf.Length
@@ -200,6 +213,7 @@ Partial Public Class frmCmmDataListProgress
                     ' and the loop ends.
                     If Trim(UCase(MyDataHolder.ShoriKbn)).Equals("TRANSMISSION_ZEI") AndAlso MyDataHolder.ExecKbn = 1 Then
                         'INF作成でCSVデータ指定の場合は処理しない
+                        IntPassCnt -= 1
                         Exit For
                     End If
 
@@ -279,19 +293,19 @@ Partial Public Class frmCmmDataListProgress
 
             PrvStrErrMsg = "SUCCESS"
             '全てのサブシステムが失敗した場合
-            If IntFLErrCnt = PrvStrSaveSubSysInf.Length + 1 Then
+            If IntFLErrCnt = IntPassCnt Then
                 PrvStrErrMsg = "ERR_TABLE,PrvFuncCreateKMNDTFile"
             End If
 
-            If IntDBErrCnt = PrvStrSaveSubSysInf.Length + 1 Then
+            If IntDBErrCnt = IntPassCnt Then
                 PrvStrErrMsg = "ERR_RECORD,PrvFuncCreateKMNDTFile"
             End If
 
-            If IntWTErrCnt = PrvStrSaveSubSysInf.Length + 1 Then
+            If IntWTErrCnt = IntPassCnt Then
                 PrvStrErrMsg = "ERR_TXTFILE,PrvFuncCreateKMNDTFile"
             End If
 
-            If IntZipErrCnt = PrvStrSaveSubSysInf.Length + 1 Then
+            If IntZipErrCnt = IntPassCnt Then
                 PrvStrErrMsg = "ERR_PRESSZIP,PrvFuncCreateKMNDTFile"
             End If
 
@@ -299,7 +313,7 @@ Partial Public Class frmCmmDataListProgress
             ' above matches. This sum catches that case. For example, 2 table errors, 1 record
             ' error and 1 zip error out of 4 passes gives ERR_KMNDATA.
             If (Trim(UCase(PrvStrErrMsg)) = "SUCCESS") And _
-                IntFLErrCnt + IntDBErrCnt + IntWTErrCnt + IntZipErrCnt = PrvStrSaveSubSysInf.Length + 1 Then
+                IntFLErrCnt + IntDBErrCnt + IntWTErrCnt + IntZipErrCnt = IntPassCnt Then
 
                 PrvStrErrMsg = "ERR_KMNDATA,PrvFuncCreateKMNDTFile"
             End If
