@@ -204,8 +204,8 @@ Partial Public Class frmCmmDataListProgress
     ''' <param name="ArgStrFilePath">ファイルパス</param>
     ''' <remarks></remarks>
     Private Sub CreateZAISPFile(ByVal ArgStrFilePath As String)
-        Dim fs As System.IO.FileStream
-        Dim sw As System.IO.StreamWriter
+        Dim fs As System.IO.FileStream = Nothing
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim ZaiSysLogicGW As New CmmDataListProgressLogicGW()
         Dim RtnWriteData As String = ""
         Try
@@ -236,6 +236,13 @@ Partial Public Class frmCmmDataListProgress
 
         Catch ex As Exception
             Throw
+        Finally
+            If sw IsNot Nothing Then
+                sw.Close()
+            End If
+            If fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
 
     End Sub
@@ -332,8 +339,8 @@ Partial Public Class frmCmmDataListProgress
         Dim StrSplitDataVersion() As String
         Dim StrWorkSplit() As String
         Dim StrReturn As String
-        Dim FileStream As System.IO.FileStream
-        Dim StreamWriter As System.IO.StreamWriter
+        Dim FileStream As System.IO.FileStream = Nothing
+        Dim StreamWriter As System.IO.StreamWriter = Nothing
 
         Dim ShoriDataSelect As CmmDataShoriSelectLogicGW
         ShoriDataSelect = New CmmDataShoriSelectLogicGW
@@ -477,6 +484,7 @@ Partial Public Class frmCmmDataListProgress
                                 StrWork = "1_" & StrWork
                             End If
                         Else
+                            StrWork = ""
                             If CBool(PrvObjCmmDataComInfoRow("MstChk")).Equals(True) Then
                                 StrWork = "0___" & StrWork
                             End If
@@ -520,7 +528,7 @@ Partial Public Class frmCmmDataListProgress
                         ' "1_200_5,1_201_5". Pairs with a blank ID or year are dropped.
                         For I = 0 To StrLoopSplit.Length - 1
                             If Trim(StrLoopSplit(I)) <> "" And Trim(StrFromNendoSplit(I)) <> "" Then
-                                If I = 0 Then
+                                If StrWriteFileData = "" Then
                                     StrWriteFileData = StrParentKbn & "_" & StrLoopSplit(I) & "_" & StrFromNendoSplit(I)
                                 Else
                                     StrWriteFileData = StrWriteFileData & "," & StrParentKbn & "_" & StrLoopSplit(I) & "_" & StrFromNendoSplit(I)
@@ -556,6 +564,12 @@ Partial Public Class frmCmmDataListProgress
         Catch ex As Exception
             Throw ex
         Finally
+            If StreamWriter IsNot Nothing Then
+                StreamWriter.Close()
+            End If
+            If FileStream IsNot Nothing Then
+                FileStream.Close()
+            End If
             ShoriDataSelect = Nothing
         End Try
 
