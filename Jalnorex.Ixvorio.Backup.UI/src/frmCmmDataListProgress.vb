@@ -24,7 +24,7 @@ Imports Jalnorex.Ixvorio.Framework.UI.ServiceGateway
     ''' Declared with the kernel32 entry name "Sleep"; the call blocks the calling thread for
     ''' the given number of milliseconds.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Long)
+    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
     '-----------------------------------------------------------------------------'
     '▼画面コントロールされたフィールドの定義					                  '
     '-----------------------------------------------------------------------------'
