@@ -169,6 +169,12 @@ Public Class frmCmmDataListSituation
             'プログラムを異常終了した時、dataListSituationのファイルを消す
         Catch io As IOException
             UIUtil.ShowErrorMessage("DataListSituation.TXTファイルの入出力障害が発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
+            If Not objReadFile Is Nothing Then
+                objReadFile.Close()
+            End If
+            If Not objFileStream Is Nothing Then
+                objFileStream.Close()
+            End If
             PrvObjCommon.PubSubWriteLog(io, "")
             io = Nothing
             Me.Close()
@@ -214,7 +220,7 @@ Public Class frmCmmDataListSituation
             UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
             PrvObjCommon.PubSubWriteLog(excb, "")
             excb = Nothing
-            Me.Close()
+            e.Cancel = False
         End Try
     End Sub
 
