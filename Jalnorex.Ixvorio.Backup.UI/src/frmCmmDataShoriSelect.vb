@@ -985,6 +985,8 @@ Public Class frmCmmDataShoriSelect
 
                     If PrvSrArry(1) = SelectType Then
 
+                        SR.Close()
+
                         Return 0
 
                     End If
@@ -2675,8 +2677,12 @@ Public Class frmCmmDataShoriSelect
 
             ' The progress window opened here is closed straight after the discernment.
             PrvObjCommon.DialogThread(optBackupSaki.Items(0).DisplayText + "に保管されているバックアップデータの調査中です。")
-            Dim ResultDorvera As Integer = CmmDorveraDataBackupRestoreDeleteInstance.DorveraDataDiscernment(Me, CmmDorveraDataBackupRestoreDeleteInstance.ComTextInfo)
-            PrvObjCommon.ClsoeProgressThread()
+            Dim ResultDorvera As Integer
+            Try
+                ResultDorvera = CmmDorveraDataBackupRestoreDeleteInstance.DorveraDataDiscernment(Me, CmmDorveraDataBackupRestoreDeleteInstance.ComTextInfo)
+            Finally
+                PrvObjCommon.ClsoeProgressThread()
+            End Try
 
             Return ResultDorvera
 
@@ -2798,7 +2804,9 @@ Public Class frmCmmDataShoriSelect
                 TargetFileName = "ePAPDatabase.bak"
             Case 1
                 'ドライブ指定の場合
-                If Trim(PrvFuncGetDriveType(RowsArrayData(0)("BackupDrive"))) = "固定ディスク" AndAlso _
+                Dim DriveRoot As String = CommonActionObj.NullChangestr(RowsArrayData(0)("BackupDrive"))
+                If Not DriveRoot.EndsWith("\") Then DriveRoot = DriveRoot & "\"
+                If Trim(PrvFuncGetDriveType(DriveRoot)) = "固定ディスク" AndAlso _
                     AccessController.Instance.GetRemoteKbn(UserContext) = "1" Then
                     TargetDrive = CommonActionObj.NullChangestr(RowsArrayData(0)("BackupDrive")) + "\PAPBACK" & "\"
                 Else
