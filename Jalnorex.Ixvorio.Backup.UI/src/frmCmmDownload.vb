@@ -43,7 +43,7 @@ Public Class frmCmmDownload
 
         wc = New WebClient
         wc.Credentials = New NetworkCredential("BasicAuthUser", "YOUR_PASSWORD")  ' Basic認証のID・パスワード
-        Dim q As String = String.Format(Path.Combine(SmartStorageAPI.ApiURL, "Download/FileDownload?storageAccount={0}&fileName={1}"), StorageAccount, InputFile)
+        Dim q As String = String.Format(Path.Combine(SmartStorageAPI.ApiURL, "Download/FileDownload?storageAccount={0}&fileName={1}"), StorageAccount, Uri.EscapeDataString(InputFile))
         StartTime = Date.Now
         ' Writes to OutputFile plus .tmp so the existing local file is kept until a completed
         ' download replaces it.
