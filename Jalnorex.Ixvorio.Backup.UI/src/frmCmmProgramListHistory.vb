@@ -482,6 +482,8 @@ Public Class frmCmmProgramListHistory
         Catch ex As Exception
             ' Any failure here returns Nothing, and the caller then leaves the sheet with zero
             ' rows.
+            UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            PrvObjCommon.PubSubWriteLog(ex, "")
             sortedData = Nothing
         End Try
         Return sortedData
@@ -551,11 +553,12 @@ Public Class frmCmmProgramListHistory
 
             '履歴削除処理
             Try
-                ' A failure releases logicGW and is rethrown. The outer Catch then shows the
-                ' error.
+                ' A failure releases logicGW, replaces it with a new gateway and is rethrown. The
+                ' outer Catch then shows the error.
                 logicGW.DeleteProgramListHistoryData(Me.UserContext, prgHistoryIDList, brKbn)
             Catch ex2 As Exception
                 Me.Finish()
+                logicGW = New CmmProgramListHistoryLogicGW
                 Throw New Pap05DBException(ex2.Message, ex2)
             End Try
 
