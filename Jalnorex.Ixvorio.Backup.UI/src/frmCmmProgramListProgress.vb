@@ -238,13 +238,14 @@ Public Class frmCmmProgramListProgress
         Array.Sort(arrInt)
         Array.Reverse(arrInt)
 
-        ' Each sorted key is mapped back to the first original entry with the same key and carried
+        ' Each sorted key is mapped back to the first unused original entry with the same key and carried
         ' as "ID_DataVersion", e.g. "ZAI_2015".
         For intLoops = 0 To arrInt.Length - 1
             For IdxSub = 0 To arrBasInt.Length - 1
                 If arrInt(intLoops) = arrBasInt(IdxSub) Then
                     arrBack(intLoops) = ArgObjSubSys(IdxSub).SubSystemID
                     arrBack(intLoops) &= "_" & ArgObjSubSys(IdxSub).DataVersion
+                    arrBasInt(IdxSub) = Integer.MinValue
                     Exit For
                 End If
             Next IdxSub
@@ -473,6 +474,7 @@ Public Class frmCmmProgramListProgress
                     ' media too.
                     If IsDriveChanged Then
                         CopyBackduppathPressCMMPG = m_install_path & "\PAPBACK\PRESS\"
+                        Directory.CreateDirectory(CopyBackduppathPressCMMPG)
                         PrvFuncDelFile(CopyBackduppathPressCMMPG, "*.ZIP")
                         PrvFuncDelFile(CopyBackduppathPressCMMPG, "*.TXT")
                     End If
@@ -663,9 +665,9 @@ Public Class frmCmmProgramListProgress
 
             If IsDriveChanged Then
 
-                ' With the drive switched, m_backupdrive holds the install drive letter, so this
-                ' empties that drive's PAPBACK\PRESS.
-                inputSpecFolder = m_backupdrive & "\PAPBACK\PRESS\"
+                ' With the drive switched, this empties the staging folder PAPBACK\PRESS under the
+                ' install path.
+                inputSpecFolder = m_install_path & "\PAPBACK\PRESS\"
 
                 If Directory.Exists(inputSpecFolder) Then
 
@@ -1131,6 +1133,7 @@ Public Class frmCmmProgramListProgress
                         flg = True
                     End If
                 Next
+                zc.Close()
 
                 If Not flg Then
                     Logger.Instance.WriteLine(Framework.Library.LogLevel.Warn, "2014年10月サービスパック以前のバックアップデータのため復旧できません。" & vbCrLf & InFolder & InFile)
