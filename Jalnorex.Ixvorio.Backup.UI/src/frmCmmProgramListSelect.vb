@@ -425,15 +425,21 @@ Public Class frmCmmProgramListSelect
         Dim index As Integer
         Dim itemData As String
 
-        For i As Integer = 0 To m_SheetRowCount - 1
+        For i As Integer = 0 To shtSystemList.Rows.Count - 1
 
             ' データシートにキーの値がセットされている前提でデータ取得
-            itemData = shtSystemList(2, i).Text
+            If m_ProcessShubetu = processBackup Then
+                itemData = shtSystemList(2, i).Text
+            ElseIf m_BackupNendo(i) = "0" Then
+                itemData = ""
+            Else
+                itemData = CmmCommon.ChgWareki(CmmCommon.NullReplaceDate(m_BackupNendo(i)), 2)
+            End If
 
             ' 保持数を1項目分増加
             ReDim Preserve m_ComboNendo(i)
-            ' Keeps the raw year text of each sheet row. SetSheetList compares m_Nendo with this
-            ' array at the same index it uses for m_BackupFiles.
+            ' Keeps the year text of each row, taken in m_BackupFiles order for restore and delete.
+            ' SetSheetList compares m_Nendo with this array at the same index it uses for m_BackupFiles.
             m_ComboNendo(i) = itemData
             ' データが存在する場合（NULLま未入力でない場合）
             If Not itemData Is Nothing AndAlso itemData.Trim().Length > 0 Then
@@ -1110,7 +1116,7 @@ Public Class frmCmmProgramListSelect
                 ' of each group.
                 If m_Nendo = freshNendo Then
                     sortItem1 = New GrapeCity.Win.ElTabelle.SortItem(0, True, GrapeCity.Win.ElTabelle.SortOrder.Descending)   'サブシステム名（降順）
-                    sortItem2 = New GrapeCity.Win.ElTabelle.SortItem(2, True, GrapeCity.Win.ElTabelle.SortOrder.Ascending)  '年度（昇順）
+                    sortItem2 = New GrapeCity.Win.ElTabelle.SortItem(2, True, GrapeCity.Win.ElTabelle.SortOrder.Descending)  '年度（降順）
                     gcsortitem(0) = sortItem1
                     gcsortitem(1) = sortItem2
                     shtSystemList.Sort(gcsortitem)
