@@ -20,12 +20,12 @@ Imports GrapeCity.Win.ElTabelle
     Private PrvObjCommon As New CmmCommon()
 
     Private Sub frmCmmProgramListSituation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim objRead As StreamReader = Nothing
+        Dim Fsm As FileStream = Nothing
         Try
             Dim DateUtil As New DateUtil
             Dim strSplit() As String
             Dim strProgList As String
-            Dim objRead As StreamReader
-            Dim Fsm As FileStream
             Dim ToDate As String
             Dim introw As Integer
 
@@ -57,6 +57,8 @@ Imports GrapeCity.Win.ElTabelle
                 Catch ex As Exception
                     Framework.UI.UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
                     PrvObjCommon.PubSubWriteLog(ex, "")
+                    objRead.Close()
+                    Fsm.Close()
                     Me.Close()
                     Exit Sub
                 End Try
@@ -85,6 +87,12 @@ Imports GrapeCity.Win.ElTabelle
         Catch ex As Exception
             Framework.UI.UIUtil.ShowErrorMessage("エラーが発生しました。処理を中断します。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
             PrvObjCommon.PubSubWriteLog(ex, "")
+            If Not objRead Is Nothing Then
+                objRead.Close()
+            End If
+            If Not Fsm Is Nothing Then
+                Fsm.Close()
+            End If
             Me.Close()
             Exit Sub
         End Try
