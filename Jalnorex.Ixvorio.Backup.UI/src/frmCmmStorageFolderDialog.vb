@@ -64,6 +64,9 @@ Public Class frmCmmStorageFolderDialog
 
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
+        If Me.treSsFolder.SelectedNode Is Nothing Then
+            Return
+        End If
         ' "\a\b" comes back as "a\b", the form Shown expects.
         Me.SelectedPath = Me.treSsFolder.SelectedNode.Name.TrimStart("\"c)
         Me.DialogResult = Windows.Forms.DialogResult.OK
