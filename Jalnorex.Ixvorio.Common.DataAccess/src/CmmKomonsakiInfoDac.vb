@@ -139,7 +139,7 @@ Public Class CmmKomonsakiInfoDac
         SQL.Append("declare @MinDate datetime,@MaxDate datetime,@KomonsakiID varchar(20);")
         ' The range starts as the span of the used subsystem periods (subsystemUseFlg=1) for
         ' NaibuID.
-        SQL.Append("select @MinDate=min(FromJigyoNendo),@MaxDate=max(ToJigyoNendo) from M_CmmKomonsakiShoriKbn where NaibuID=@NaibuID and subsystemUseFlg=1;")
+        SQL.Append("select @MinDate=min(FromJigyoNendo),@MaxDate=max(ToJigyoNendo) from M_CmmKomonsakiShoriKbn where JimushoID=@JimushoID and NaibuID=@NaibuID and subsystemUseFlg=1;")
 
         SQL.Append("select @KomonsakiID=KomonsakiID,")
         ' The range widens to include the client's own fiscal-year dates, and @KomonsakiID is
@@ -161,7 +161,7 @@ Public Class CmmKomonsakiInfoDac
         SQL.Append("from M_CmmKomonsakiInfo as t0 ")
         SQL.Append("left outer join M_CmmKomonsakiInfo as t1 on ")
         SQL.Append("t1.JimushoID = t0.JimushoID And t1.NaibuID = t0.ZennenNaibuID ")
-        SQL.Append("where t0.KomonsakiID=@KomonsakiID and ")
+        SQL.Append("where t0.JimushoID=@JimushoID and t0.KomonsakiID=@KomonsakiID and ")
         ' When Mode is True the lower bound is dropped, so every earlier year of the client up
         ' to @MaxDate is checked.
         If Not Mode Then
