@@ -145,11 +145,11 @@ Public Class CmmKomonsakiPermissionDac
         Next rwSelectDatas
 
         If con Is Nothing Then
-            ExecInsert(tmpDS _
+            InsertCount = ExecInsert(tmpDS _
                         , "T_FwkKomonsakiPermission", "T_FwkKomonsakiPermission" _
                         , DataVersion)
         Else
-            ExecInsert(tmpDS _
+            InsertCount = ExecInsert(tmpDS _
                         , "T_FwkKomonsakiPermission", "T_FwkKomonsakiPermission" _
                         , con, trans, DataVersion)
         End If
