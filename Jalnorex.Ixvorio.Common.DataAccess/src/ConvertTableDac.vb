@@ -94,6 +94,7 @@ Public Class ConvertTableDac
             End If
             Dim naibuID As Integer
             Dim zennenUser2 As UserContextData = ZennenUser
+            Dim zennenNaibuID As Integer = ZennenUser.Komonsaki.NaibuID
 
             For rowCnt As Integer = 0 To ds.Tables(0).Rows.Count - 1
                 Param.Clear()
@@ -118,7 +119,11 @@ Public Class ConvertTableDac
                 ' Walks the ZennenNaibuID chain one link at a time, for example A to B to C
                 ' when the code changed twice. It stops at ToNaibuID or when no later record
                 ' points back.
-                UpdateTransferedDataVersion(zennenUser2, ToVersion, con, Trans, ToNaibuID)
+                Try
+                    UpdateTransferedDataVersion(zennenUser2, ToVersion, con, Trans, ToNaibuID)
+                Finally
+                    zennenUser2.Komonsaki.NaibuID = zennenNaibuID
+                End Try
             Next
 
         End If
@@ -270,7 +275,7 @@ Public Class ConvertTableDac
                 For DataCnt = 0 To ConvertedData.Tables(TableDataCnt).Columns.Count - 1
                     ' RowVersionでなければ(かならず）自動更新のため不要｀）
                     If ConvertedData.Tables(TableDataCnt).Columns(DataCnt).ColumnName <> "RowVersion" Then
-                        If DataCnt > 0 Then
+                        If ValueSql <> " VALUES(" Then
                             InsertSql &= ","
                             ValueSql &= ","
                         End If
