@@ -246,9 +246,9 @@ Public Class KomonsakiSelectDac
             sqlcmd.CommandText &= "      THEN DATEADD(year, -1, A.FromJigyoNendo) "
             sqlcmd.CommandText &= " ELSE A.FromJigyoNendo "
             sqlcmd.CommandText &= " END AS KensakuNen, "
-            ' MaxNendo is the latest FromJigyoNendo of any row with the same KomonsakiID, so every
+            ' MaxNendo is the latest FromJigyoNendo of any row with the same JimushoID and KomonsakiID, so every
             ' period of one client carries the same value.
-            sqlcmd.CommandText &= "(select Max(FromJigyoNendo) from M_CmmKomonsakiInfo as M where M.KomonsakiID = A.KomonsakiID ) as MaxNendo,"
+            sqlcmd.CommandText &= "(select Max(FromJigyoNendo) from M_CmmKomonsakiInfo as M where M.JimushoID = A.JimushoID and M.KomonsakiID = A.KomonsakiID ) as MaxNendo,"
             ' KessanTuki is the month of the period end, for example 3 for a period ending
             ' 2024-03-31. MySortNo is null unless the user has this client in
             ' M_CmmMyKomonsakiInfo.
