@@ -137,6 +137,7 @@ Public Class MylinkDac
             mylinkTable = Nothing
 
         Catch ex As Exception
+            Throw
         Finally
         End Try
 
@@ -192,6 +193,8 @@ Public Class MylinkDac
 
                     'コミット
                     Trans.Commit()
+
+                    Return True
 
                 Catch ex As SqlException
 
