@@ -193,10 +193,12 @@ Public Class PrintItemTransferDac
                     ' JigyoNendo and ItemID, as the FindBy method name shows.
                     Dim DSM_FwkPrintItemSettingUser As New FwkPrintItemSettingUserData
 
-                    ' Reads every row of the table with no filter, and each row is stamped with
-                    ' the current office's JimushoID below.
+                    ' Reads the current office's rows, and each row is stamped with the current
+                    ' office's JimushoID below.
                     cmd.CommandText = "select UserID, ClassName, JigyoNendo, ItemID, " _
-                        & "TeishutsuPrintUmu, HikaePrintUmu from M_FwkPrintItemSettingUser"
+                        & "TeishutsuPrintUmu, HikaePrintUmu from M_FwkPrintItemSettingUser " _
+                        & "where (JimushoID = @JimushoID)"
+                    cmd.Parameters.Add("@JimushoID", SqlDbType.VarChar).Value = userContext.JimushoID
 
                     reader = cmd.ExecuteReader()
 
@@ -217,6 +219,7 @@ Public Class PrintItemTransferDac
 
                     ' The reader must be closed before the second query runs on the same command.
                     reader.Close()
+                    cmd.Parameters.Clear()
 
                     cmd.CommandText = "select UserID, ClassName, JigyoNendo, ItemID, " _
                         & "TeishutsuPrintUmu, HikaePrintUmu from M_FwkPrintItemSettingUser " _
