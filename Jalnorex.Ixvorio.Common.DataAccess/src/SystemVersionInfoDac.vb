@@ -200,9 +200,8 @@ Public Class SystemVersionInfoDac
 
     'M_CmmCommonVersionCheckListからSELECT
     Dim Cols As New ParameterCollection
-    ' Rows are selected by TargetAssemblyFileName only, so matches under any JimushoID can be
-    ' returned. They land in table ZaiAssemblyName.
-    Dim sqlText As String = "SELECT TargetAssemblyFileName,TargetAssemblyDisplayName,SortNumber, OptionID FROM M_CmmCommonVersionCheckList WHERE TargetAssemblyFileName = @TargetAssemblyFileName "
+    ' Rows are selected by JimushoID and TargetAssemblyFileName. They land in table ZaiAssemblyName.
+    Dim sqlText As String = "SELECT TargetAssemblyFileName,TargetAssemblyDisplayName,SortNumber, OptionID FROM M_CmmCommonVersionCheckList WHERE JimushoID = @JimushoID AND TargetAssemblyFileName = @TargetAssemblyFileName "
     Cols.Add("@JimushoID", JimushoID)
     Cols.Add("@TargetAssemblyFileName", TargetAssemblyFileName)
     Dim Ds As DataSet = ExecSelect(sqlText, Cols, AddressOf GetZaiDataSet, 0)
@@ -307,8 +306,10 @@ Public Class SystemVersionInfoDac
 
     Ds = ExecSelect(sqlText, Coli, AddressOf GetCommonVersionCheckListDataset, 0)
 
-    ' Expects at least one matching row. With none, Rows(0) has no row to read and an exception
-    ' is raised.
+    ' With no matching row, 0 is returned.
+    If Ds.Tables("CommonVersionCheckList").Rows.Count = 0 Then
+      Return 0
+    End If
     Return NullReplace.NInt(Ds.Tables("CommonVersionCheckList").Rows(0)("SortNumber"))
 
   End Function
