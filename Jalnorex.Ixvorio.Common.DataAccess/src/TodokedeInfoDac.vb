@@ -601,10 +601,10 @@ Public Class TodokedeInfoDac
         '　SQL実行
         If con Is Nothing Then
             'コネクションを生成（接続文字でデータベースに接続）
-            Return ExecSelect(strSQL, ParaList, AddressOf GetKomonsakiDataSet, 0)
+            Return ExecSelect(strSQL, ParaList, AddressOf GetKomonsakiDataSet, DataVersion)
         Else
             'コネクションを生成（既にあるコネクションを使用）
-            Return ExecSelect(con, trans, strSQL, ParaList, AddressOf GetKomonsakiDataSet, 0)
+            Return ExecSelect(con, trans, strSQL, ParaList, AddressOf GetKomonsakiDataSet, DataVersion)
         End If
 
     End Function
@@ -646,10 +646,10 @@ Public Class TodokedeInfoDac
         '　SQL実行
         If con Is Nothing Then
             'コネクションを生成（接続文字でデータベースに接続）
-            Return ExecSelect(strSQL, ParaList, AddressOf GetOfficeDataSet, 0)
+            Return ExecSelect(strSQL, ParaList, AddressOf GetOfficeDataSet, DataVersion)
         Else
             'コネクションを生成（既にあるコネクションを使用）
-            Return ExecSelect(con, trans, strSQL, ParaList, AddressOf GetOfficeDataSet, 0)
+            Return ExecSelect(con, trans, strSQL, ParaList, AddressOf GetOfficeDataSet, DataVersion)
         End If
 
     End Function
@@ -682,10 +682,10 @@ Public Class TodokedeInfoDac
         '　SQL実行
         If con Is Nothing Then
             'コネクションを生成（接続文字でデータベースに接続）
-            Return ExecSelect(strSQL, ParaList, AddressOf GetOfficeDataSet, 0)
+            Return ExecSelect(strSQL, ParaList, AddressOf GetOfficeDataSet, DataVersion)
         Else
             'コネクションを生成（既にあるコネクションを使用）
-            Return ExecSelect(con, trans, strSQL, ParaList, AddressOf GetOfficeDataSet, 0)
+            Return ExecSelect(con, trans, strSQL, ParaList, AddressOf GetOfficeDataSet, DataVersion)
         End If
 
     End Function
@@ -1080,6 +1080,7 @@ Public Class TodokedeInfoDac
         Catch ex As Exception
             ' TagInfo.txt is deleted only after a commit; when this path rethrows, the file stays
             ' in place.
+            sr.Close()
             If Not trans Is Nothing Then
                 trans.Rollback()
             End If
