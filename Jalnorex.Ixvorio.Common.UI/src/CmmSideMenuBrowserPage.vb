@@ -415,7 +415,7 @@ Public Class CmmSideMenuBrowserPage
                     Dim header As String = "Content-Type: application/x-www-form-urlencoded"
                     ' The user ID and password are sent as the form fields cbi and cba in the POST
                     ' body, with the form content type header.
-                    Dim strPostData As String = String.Format("cbi={0}&cba={1}", webMenuContext.UserID, webMenuContext.Password)
+                    Dim strPostData As String = String.Format("cbi={0}&cba={1}", Uri.EscapeDataString(webMenuContext.UserID), Uri.EscapeDataString(webMenuContext.Password))
                     Dim bytePostData As Byte() = System.Text.Encoding.ASCII.GetBytes(strPostData)
 
                     Me.webBrowser.Navigate(webMenuContext.AutoLoginUrl, Nothing, bytePostData, header)
