@@ -93,12 +93,12 @@ Public Class CmmSideMenuLoungeSearch
                     End If
                 End If
                 ' SearchUrl receives {0} the comma-joined blog IDs, {1} BlogID, {2} the category
-                ' value and {3} the untrimmed search text. None of these is escaped on its own.
+                ' value and {3} the untrimmed search text. Only the search text is escaped on its own.
                 Dim url As String = String.Format(m_LoungeSearchInfo.SearchUrl, _
                                                   Join(listCkecked.ToArray(), ","), _
                                                   m_LoungeSearchInfo.BlogID, _
                                                   cboCategory.SelectedItem.Value, _
-                                                  txtSearchText.Text)
+                                                  System.Uri.EscapeDataString(txtSearchText.Text))
                 ' With no category value, this strips every literal "&category=" from the URL. It
                 ' only works if SearchUrl spells the parameter exactly that way.
                 If String.IsNullOrEmpty(NullReplace.NStr(cboCategory.SelectedItem.Value)) Then
