@@ -24,11 +24,12 @@ Partial Public Class CommonExclusionUtil
             ''会員ファイルをメモリにロードする場合排他解除
             If Not GyomuExclusionCheck(userContext, detailFunc) Then
                 ' If another feature for this client is in use, the new lock is released with
-                ' the option flag True. False is returned only when that release fails. After
-                ' a successful release the method still reaches True.
+                ' the option flag True. False is returned whether or not that release
+                ' succeeds.
                 If Not ExclusionDelOptTrue(userContext, prm) Then
                     Return False
                 End If
+                Return False
             End If
         Catch ex As Exception
             ' Errors from the register, check and release calls are all wrapped here. Callers
