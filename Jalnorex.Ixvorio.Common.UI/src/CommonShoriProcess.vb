@@ -16,9 +16,9 @@ Public Class CommonShoriProcess
         For Each strFilePath In aryFiles
 
             strFileName = Dir(strFilePath)
-            ' ArgStrExtension must be uppercase, since it is searched for in the uppercased
+            ' ArgStrExtension is uppercased too, since it is searched for in the uppercased
             ' name. For example, "ABC.exe" with ".EXE" gives process name "ABC".
-            strFileName = Left(strFileName, InStr(UCase(strFileName), ArgStrExtension) - 1)
+            strFileName = Left(strFileName, InStr(UCase(strFileName), UCase(ArgStrExtension)) - 1)
 
             processes = Process.GetProcessesByName(strFileName)
             If processes.Length > 0 Then
