@@ -261,7 +261,8 @@ Public NotInheritable Class CommonUIUtil
                                             ) As String
 
         ' Repaints the active form before the UI thread blocks on the external tool.
-        Call Form.ActiveForm.Refresh()
+        Dim activeFrm As Form = Form.ActiveForm
+        If activeFrm IsNot Nothing Then Call activeFrm.Refresh()
 
         Const FILENAME As String = "ePAP\Tools\ePAPUsersAddTool\ePAPUsers.exe"
 
