@@ -225,6 +225,7 @@ Public Class frmCmmSubsystemPasswordSetti : Inherits FormBase
                 "終了時にシステムエラーが発生しました。" & ControlChars.NewLine & ex.Message, _
                 MessageBoxButtons.OK, MessageBoxIcon.Hand, False _
                 )
+            e.Cancel = True
         Finally
             SF12Flag = False
 
