@@ -75,6 +75,7 @@ Public Class TransferSettingDataHoloder
         CreateSettingDataTableInstance()
 
         '設定
+        If SettingDataSet.Tables(TransferSettingDataHoloder.SettingTableNameSozokuZoyo) IsNot dest Then SettingDataSet.Tables(TransferSettingDataHoloder.SettingTableNameSozokuZoyo).Clear()
         SettingDataSet.Tables(TransferSettingDataHoloder.SettingTableNameSozokuZoyo).Merge(dest)
 
         '内容変更をコミット
