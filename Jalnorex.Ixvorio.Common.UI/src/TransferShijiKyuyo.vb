@@ -49,9 +49,12 @@ Public Class TransferShijiKyuyo
         '給与伝票の使用環境設定がある場合
         If CType(Me.ParentForm, frmCmmTransferWizard).IsKyuyoDenSet Then
             '年末調整
+            aciData.SubSystemID = "Nen"
+            aciData.ControlID = chkNen.Name
             ckNen = CType(Me.ParentForm, frmCmmTransferWizard).IsUseSubSystemKomons( _
             CType(CType(Me.ParentForm, FormBase).DataHolder, TransferShijiDataHolder).ShoriKbnCollectionList, _
-            "Nen")
+            "Nen") _
+             And AccessController.Instance.HasPermission(userContextData, aciData).Valid
         Else
             '給与伝票の使用環境設定がない場合
             Me.chkNen.Visible = False
