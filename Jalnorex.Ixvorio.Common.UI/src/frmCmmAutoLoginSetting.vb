@@ -451,6 +451,8 @@ Public Class frmCmmAutoLoginSetting
                     Catch ex As Exception
                         UIUtil.ShowMessage(UserContext, "Cmm_Inf_AutoLoginSetting_ConnectFailure")
                         Logger.Instance.WriteTrace(LogLevel.Error, ex.ToString)
+                        e.Cancel = True
+                        Exit Sub
                     End Try
                 End If
 
@@ -597,12 +599,12 @@ Public Class frmCmmAutoLoginSetting
                 If attestation <> "" Then
                     Try
                         'ゆりかごサービスを有効にする
-                        Dim sc As New System.ServiceProcess.ServiceController("ePAPDorveraService")
-                        If sc.Status <> ServiceProcess.ServiceControllerStatus.Running Then
-                            sc.Start()
-                        End If
-                        sc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
-                        sc.Dispose()
+                        Using sc As New System.ServiceProcess.ServiceController("ePAPDorveraService")
+                            If sc.Status <> ServiceProcess.ServiceControllerStatus.Running Then
+                                sc.Start()
+                            End If
+                            sc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
+                        End Using
                         UIUtil.ShowMessage(UserContext, "Cmm_Inf_AutoLoginSetting_ConnectSuccess")
                         Exit Sub
                     Catch ex As Exception
