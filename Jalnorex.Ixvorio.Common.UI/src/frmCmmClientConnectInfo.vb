@@ -245,8 +245,8 @@ Public Class frmCmmClientConnectInfo
                     KillProcess(acc)
                     'e-PAPログイン情報テーブルのデータを削除する
                     Dim clientLogin As New FwkLoginLogicGW
-                    ' This runs even if KillProcess found or killed nothing, because KillProcess
-                    ' logs its own errors and never throws. The login record is removed by
+                    ' This runs even if KillProcess found or killed nothing. An error in
+                    ' KillProcess is logged and rethrown, so this is skipped. The login record is removed by
                     ' terminal GUID from column 7.
                     clientLogin.DeleteLoginUser(Me.UserContext, ter)
 
@@ -554,30 +554,35 @@ Public Class frmCmmClientConnectInfo
         Dim ret As Boolean = False
 
         Try
-            Dim search As New ManagementObjectSearcher() '検索条件管理(Interface)
-            Dim pros As ManagementObjectCollection '検索結果管理(Interface)
-            '戻り値用のオブジェクト管理用
-            Dim returnValue(0) As Object
+            Using search As New ManagementObjectSearcher() '検索条件管理(Interface)
+                Dim pros As ManagementObjectCollection '検索結果管理(Interface)
+                '戻り値用のオブジェクト管理用
+                Dim returnValue(0) As Object
 
-            'WmiServiceに検索条件を渡す
-            search.Query.QueryString = _
-              "SELECT * FROM Win32_Process WHERE " + _
-              "Name='Ixvorio.exe' or Name='ePAPR.exe'"
+                'WmiServiceに検索条件を渡す
+                search.Query.QueryString = _
+                  "SELECT * FROM Win32_Process WHERE " + _
+                  "Name='Ixvorio.exe' or Name='ePAPR.exe'"
 
-            'WmiServiceを起動/結果が渡される
-            pros = search.Get()
+                'WmiServiceを起動/結果が渡される
+                pros = search.Get()
 
-            For Each process As ManagementObject In pros
-                'Processを起動しているスレッドのユーザーを確認
-                process.InvokeMethod("GetOwner", returnValue)
+                Using pros
+                    For Each process As ManagementObject In pros
+                        Using process
+                            'Processを起動しているスレッドのユーザーを確認
+                            process.InvokeMethod("GetOwner", returnValue)
 
-                'windowsのユーザーが一致した場合は結果をTrue
-                If windowsAccount.ToUpper = CStr(returnValue(0)).ToUpper Then
-                    ret = True
-                    Exit For
-                End If
+                            'windowsのユーザーが一致した場合は結果をTrue
+                            If windowsAccount.ToUpper = CStr(returnValue(0)).ToUpper Then
+                                ret = True
+                                Exit For
+                            End If
+                        End Using
 
-            Next
+                    Next
+                End Using
+            End Using
 
         Catch ex As Exception
             Logger.Instance.WriteLine(LogLevel.Err, ex.ToString)
@@ -643,9 +648,10 @@ Public Class frmCmmClientConnectInfo
             Next
 
         Catch ex As Exception
-            ' Errors are only logged. The caller goes on to delete the login record and release
-            ' the locks either way.
+            ' Errors are logged and rethrown, so the caller does not delete the login record or
+            ' release the locks.
             Logger.Instance.WriteLine(LogLevel.Err, ex.ToString)
+            Throw
 
         End Try
     End Sub

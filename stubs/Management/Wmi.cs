@@ -61,7 +61,7 @@ namespace System.Management
         public void Dispose() { }
     }
 
-    public class ManagementObjectCollection : IEnumerable
+    public class ManagementObjectCollection : IEnumerable, IDisposable
     {
         private readonly List<ManagementObject> items;
 
@@ -70,9 +70,11 @@ namespace System.Management
         public int Count { get { return items.Count; } }
 
         public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
+
+        public void Dispose() { }
     }
 
-    public class ManagementObject
+    public class ManagementObject : IDisposable
     {
         private readonly Dictionary<string, object> values;
         private readonly string owner;
@@ -92,6 +94,8 @@ namespace System.Management
             if (args.Length > 0) args[0] = owner;
             return 0u;
         }
+
+        public void Dispose() { }
     }
 
     public class PropertyDataCollection
