@@ -127,9 +127,9 @@ Public Class frmCmmCloudKigyoMenu
             btnZai.Enabled = GetSubSytemPermission(SubSystemIDZaimu)
             btnKyu.Enabled = GetSubSytemPermission(SubSystemIDKyuyo)
             ' This runs after the checkmark block, so these assignments decide the final Enabled
-            ' state of both checkboxes.
+            ' state of both checkboxes. The payroll box also stays disabled if that block disabled it.
             chkZai.Enabled = btnZai.Enabled
-            chkKyu.Enabled = btnKyu.Enabled
+            chkKyu.Enabled = btnKyu.Enabled AndAlso chkKyu.Enabled
 
             'マイナンバー管理権限を料金プランによって他の権限に優先して判断する。
             Dim permitMyNumber As FwkConst.LicenceFuncPermissionKbn = AccessController.Instance.HasMyNumberLicenceFuncPermission(Me.UserContext, Me.UserContext.User.UserID)
@@ -198,9 +198,10 @@ Public Class frmCmmCloudKigyoMenu
                             vbCrLf &
                             "【期限切れ：" & Format(komonsakiKigen, "yyyy年MM月dd日") & "】"
             End Select
-            Dim frm As frmFwkMessageInfo = New frmFwkMessageInfo("ライセンスの有効期限を確認してください", title, MessageBoxButtons.OK, MessageBoxIcon.Warning, False)
+            Using frm As frmFwkMessageInfo = New frmFwkMessageInfo("ライセンスの有効期限を確認してください", title, MessageBoxButtons.OK, MessageBoxIcon.Warning, False)
 
-            frm.ShowDialog(Me)
+                frm.ShowDialog(Me)
+            End Using
         End If
     End Sub
 
@@ -794,8 +795,13 @@ Public Class frmCmmCloudKigyoMenu
                         ' Checkboxes and IDs are paired by index, so both arrays must keep the
                         ' same length and order. Only Checked is refreshed here, never Visible.
                         For loopFlg As Integer = 0 To subSystemBox.Length - 1
-                            subSystemBox(loopFlg).Checked _
-                                = m_NaibuIDCollection.GetKomonsakiValidNaibuIDData(subSystemIDBox(loopFlg)).ShorijokyoKbn
+                            If Not m_NaibuIDCollection.GetKomonsakiValidNaibuIDData(subSystemIDBox(loopFlg)) Is Nothing Then
+                                subSystemBox(loopFlg).Checked _
+                                    = m_NaibuIDCollection.GetKomonsakiValidNaibuIDData(subSystemIDBox(loopFlg)).ShorijokyoKbn
+                            Else
+                                subSystemBox(loopFlg).Checked = False
+                                subSystemBox(loopFlg).Enabled = False
+                            End If
                         Next
 
                         Me.Refresh()
