@@ -199,7 +199,7 @@ Public Class frmCmmFolderSetting
 
             ' 空白の場合、何もしない
             If folderPath = "" Then
-                Dim dialog As New Framework.UI.frmFwkMessageInfo("フォルダ指定エラー", _
+                Using dialog As New Framework.UI.frmFwkMessageInfo("フォルダ指定エラー", _
                                                                     "フォルダが指定されていません。" & vbCrLf & "編集をキャンセルして画面を閉じますか？", MessageBoxButtons.YesNo, MessageBoxIcon.Error, False)
 
                 ' Answering No keeps the screen open so the path can be edited.
@@ -207,6 +207,8 @@ Public Class frmCmmFolderSetting
                     e.Cancel = True
                     Exit Sub
                 End If
+                End Using
+                Exit Sub
 
             End If
 
@@ -240,7 +242,7 @@ Public Class frmCmmFolderSetting
             End If
 
             If isSuccessCheckPath = False Then
-                Dim dialog As New Framework.UI.frmFwkMessageInfo("フォルダ指定エラー", _
+                Using dialog As New Framework.UI.frmFwkMessageInfo("フォルダ指定エラー", _
                                                                     "指定されたパスが正しくありません。" & vbCrLf & "編集をキャンセルして画面を閉じますか？", MessageBoxButtons.YesNo, MessageBoxIcon.Error, False)
 
                 ' Either answer leaves without saving. Yes closes, and No keeps the screen open.
@@ -248,6 +250,7 @@ Public Class frmCmmFolderSetting
                     e.Cancel = True
 
                 End If
+                End Using
                 Exit Sub
             End If
 
@@ -259,22 +262,26 @@ Public Class frmCmmFolderSetting
                 ' that share's local path so the drive checks below can work. For example,
                 ' "\\PC1\Exp\Datalib" with share Exp at "D:\Exp" becomes "D:\Exp\datalib".
                 If check.StartsWith("\\") Then
-                    Dim searcher = New System.Management.ManagementObjectSearcher()
-                    searcher.Query.QueryString = "Select * From Win32_Share"
+                    Using searcher = New System.Management.ManagementObjectSearcher()
+                        searcher.Query.QueryString = "Select * From Win32_Share"
 
-                    Dim queryCollection As System.Management.ManagementObjectCollection = searcher.[Get]()
+                        Using queryCollection As System.Management.ManagementObjectCollection = searcher.[Get]()
 
-                    For Each share As System.Management.ManagementObject In queryCollection
-                        Dim tgtName As String = "\\" & Environment.MachineName & "\" & CStr(share("Name"))
-                        ' Backslashes are doubled so that the name matches literally as a regex
-                        ' prefix.
-                        Dim checkName As String = tgtName.Replace("\", "\\")
-                        If System.Text.RegularExpressions.Regex.IsMatch(check.ToLower(), "^" & checkName.ToLower()) Then
-                            check = check.ToLower().Replace(tgtName.ToLower(), CStr(share("Path")))
-                            isNet = True
-                            Exit For
-                        End If
-                    Next
+                            For Each share As System.Management.ManagementObject In queryCollection
+                                Using share
+                                    Dim tgtName As String = "\\" & Environment.MachineName & "\" & CStr(share("Name"))
+                                    ' The name is escaped so that it matches literally as a regex prefix
+                                    ' that ends at a separator or at the end of the path.
+                                    Dim checkName As String = System.Text.RegularExpressions.Regex.Escape(tgtName.ToLower())
+                                    If System.Text.RegularExpressions.Regex.IsMatch(check.ToLower(), "^" & checkName & "(\\|$)") Then
+                                        check = check.ToLower().Replace(tgtName.ToLower(), CStr(share("Path")))
+                                        isNet = True
+                                        Exit For
+                                    End If
+                                End Using
+                            Next
+                        End Using
+                    End Using
                     If isNet = False Then
                         UIUtil.ShowMessage(Me.UserContext, "Cmm_Err_FolderSet", "", "", "", "", "", "")
                         e.Cancel = True
@@ -358,7 +365,7 @@ Public Class frmCmmFolderSetting
     End Sub
     Private Function procStart(ByVal FileName As String,
                           ByVal Arguments As String) As Integer
-        'Exceptionを発生させた場合はゼロが戻されます
+        'Exceptionを発生させた場合は非ゼロが戻されます
         Dim intRet As Integer = 0
         Dim proc As System.Diagnostics.Process = Nothing
         Try
@@ -387,6 +394,7 @@ Public Class frmCmmFolderSetting
             Return intRet
         Catch ex As Exception
             Framework.Library.Logger.Instance.WriteLine(Framework.Library.LogLevel.Error, FileName & ":" & Arguments & ex.ToString())
+            Return If(intRet = 0, -1, intRet)
         Finally
             If proc IsNot Nothing Then
                 proc.Dispose()
