@@ -411,7 +411,7 @@ Partial Public Class frmCmmHojinMenu
             End If
 
             '完了チェック
-            chkZai.Enabled = btnZai.Enabled
+            chkZai.Enabled = btnZai.Enabled AndAlso chkZai.Enabled
             chkGsk.Enabled = btnGsk.Enabled
             chkKus.Enabled = btnKus.Enabled
             chkJgs.Enabled = btnJgs.Enabled
@@ -420,7 +420,7 @@ Partial Public Class frmCmmHojinMenu
             chkShz.Enabled = btnShz.Enabled
             chkNen.Enabled = btnNen.Enabled
             chkHcs.Enabled = btnHcs.Enabled
-            chkKyu.Enabled = btnKyu.Enabled
+            chkKyu.Enabled = btnKyu.Enabled AndAlso chkKyu.Enabled
 
 
             ' Greying runs before the expiry check. A client user's buttons disabled only by
