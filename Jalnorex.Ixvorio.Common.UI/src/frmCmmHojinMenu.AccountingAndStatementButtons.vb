@@ -219,6 +219,10 @@ Partial Public Class frmCmmHojinMenu
             '業務画面Open
             Dim success As Boolean = NextFormOpen(btnGsk.FormID, Nothing)
 
+            If Not success Then
+                UIUtil.ShowErrorMessage("減価償却メニュー画面を開けません。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
+            End If
+
         Catch ex As Framework.Library.Pap05AssemblyV11Exception
             Logger.Instance.WriteTrace(LogLevel.Info, ex.ToString)
             UIUtil.ShowMessage(Me.UserContext, "Cmm_Err_OldEnvironmentDll", "SystemName", "減価償却システム", "", "", "", "")
@@ -292,6 +296,10 @@ Partial Public Class frmCmmHojinMenu
 
             '業務画面Open
             Dim success As Boolean = NextFormOpen(btnKus.FormID, Nothing)
+
+            If Not success Then
+                UIUtil.ShowErrorMessage("勘定科目内訳書メニュー画面を開けません。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
+            End If
 
         Catch ex As Framework.Library.Pap05AssemblyV11Exception
             Logger.Instance.WriteTrace(LogLevel.Info, ex.ToString)
@@ -450,6 +458,10 @@ Partial Public Class frmCmmHojinMenu
 
             '業務画面Open
             Dim success As Boolean = NextFormOpen(btnHtt.FormID, Nothing)
+
+            If Not success Then
+                UIUtil.ShowErrorMessage("配当等支払調書メニュー画面を開けません。", MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
+            End If
 
         Catch ex As Framework.Library.Pap05AssemblyV11Exception
             Logger.Instance.WriteTrace(LogLevel.Info, ex.ToString)
