@@ -408,12 +408,17 @@ Public Class frmCmmInfo
     ''' <remarks></remarks>
     Private Sub frmCmmInfo_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
-            ' All steps share one Try. A failure while saving settings or read marks skips
-            ' releasing the mutex and the exclusion record.
-            Framework.Data.DwldServiceData.Instance.InfoOnlyMidokuFlg = Me.chkInfoMidoku.Checked
-            Framework.Data.DwldServiceData.Instance.Save()
-            ' Persists the read marks of the current rows.
-            DataBackup()
+            ' Saving settings and read marks has its own Try, so a failure there still lets the
+            ' mutex and the exclusion record be released.
+            Try
+                Framework.Data.DwldServiceData.Instance.InfoOnlyMidokuFlg = Me.chkInfoMidoku.Checked
+                Framework.Data.DwldServiceData.Instance.Save()
+                ' Persists the read marks of the current rows.
+                DataBackup()
+            Catch ex As Exception
+                Framework.UI.UIUtil.ShowErrorMessage("画面終了時にエラーが発生しました。", ex, _
+                                       MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            End Try
 
             If Not Me.dlMx Is Nothing Then
                 Me.dlMx.ReleaseMutex()
