@@ -133,8 +133,8 @@ Public Class frmCmmInfoMenu
                         SetIniFaileData(LocalFoloder, ServerFolder, LocalFoloder)
                         NetNaviPath = RegUtil.GetSettingString("ePAPFolder", "SystemInfo")
                         ' For LocalType "0" the ePAPFolder copy is used if present, else the copy
-                        ' under the serverName folder. When neither exists the user is told and
-                        ' nothing is launched.
+                        ' under serverName\ePAP, else the one under the serverName folder. When
+                        ' none exists the user is told and nothing is launched.
                         If systemLocalType = "0" Then
                             If File.Exists(NetNaviPath & "Jalnorex\ENetNavi\ENETNAVI.EXE") Then
                                 If NetNaviUpdate(NetNaviPath + "Jalnorex\ENetNavi\") Then
@@ -145,6 +145,9 @@ Public Class frmCmmInfoMenu
                                 ' Registry value names are not case-sensitive, so this reads the
                                 ' same value that Load reads as ServerName.
                                 Dim tmpNetNaviPath As String = RegUtil.GetSettingString("serverName", "SystemInfo")
+                                If File.Exists(tmpNetNaviPath & "\ePAP\JALNOREX\ENetNavi\ENETNAVI.EXE") Then
+                                    tmpNetNaviPath = tmpNetNaviPath & "\ePAP"
+                                End If
                                 If File.Exists(tmpNetNaviPath & "\JALNOREX\ENetNavi\ENETNAVI.EXE") Then
                                     If NetNaviUpdate(tmpNetNaviPath + "\JALNOREX\ENetNavi\") Then
                                         Logger.Instance.WriteLine(LogLevel.INFO, "ENetNavi起動パス: " + tmpNetNaviPath + "\JALNOREX\ENetNavi\ENETNAVI.EXE")
