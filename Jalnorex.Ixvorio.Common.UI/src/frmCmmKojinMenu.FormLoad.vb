@@ -187,7 +187,7 @@ Partial Public Class frmCmmKojinMenu
             End If
 
             'F11 - F1を使用不能
-            Me.uclBaseFunction.F11Enabled = False
+            Me.uclBaseFunction.F1Enabled = False
             Me.uclBaseFunction.F2Enabled = False
             Me.uclBaseFunction.F3Enabled = False
             Me.uclBaseFunction.F4Enabled = False
