@@ -43,7 +43,7 @@ Partial Public Class frmCmmKojinMenu
             CommonUIUtil.UpdateUserContext(UserContext, uclBaseHeader, Nothing)
             ' Header edits are written to InitialUserContext as well, so the Finally restore keeps
             ' them.
-            CommonUIUtil.UpdateUserContext(InitialUserContext, Nothing, Nothing)
+            CommonUIUtil.UpdateUserContext(InitialUserContext, uclBaseHeader, Nothing)
             '要件：ヘッダーの事業年度を操作した時に変更した事業年度を上書きする
             UserContext.Komonsaki.FromJigyoNendo = UserContext.Komonsaki.FromBasicJigyoNendo
             UserContext.Komonsaki.ToJigyoNendo = UserContext.Komonsaki.ToBasicJigyoNendo
