@@ -123,8 +123,9 @@ Partial Public Class frmCmmKojinMenu
             'Bug_No.4362 ADD END
             '処理年度更新パネル呼び出し
             If FormController.Instance.ShowDialog(frm, Me, Nothing) = DialogResult.Cancel Then
-                ' On cancel, Me.UserContext keeps the wizard's context rather than
-                ' bakUserContData.
+                ' On cancel, Me.UserContext is restored from bakUserContData.
+                Me.UserContext = FormController.Instance.Copy2NewUserContext(bakUserContData)
+                uclBaseHeader.RedrawByContextData()
                 Exit Sub
             End If
 
