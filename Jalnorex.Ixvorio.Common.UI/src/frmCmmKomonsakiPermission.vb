@@ -311,6 +311,9 @@ Public Class frmCmmKomonsakiPermission
 		Catch ex As Exception
 			'例外の場合
 			UIUtil.ShowErrorMessage("顧問先使用権限設定画面の表示に失敗しました。" + vbCrLf + ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+			ExclusionFlg = True
+			entryFlg = False
+			Me.CloseMe()
 		Finally
 			' Runs on every exit path, including the early returns. The progress dialog is created
 			' only after the lock is obtained, so it can be Nothing here.
@@ -1032,11 +1035,12 @@ Public Class frmCmmKomonsakiPermission
 			Dim data As MessageInfoData
 			Dim msgLogic As New FwkMessageInfoLogicGW
 			data = msgLogic.GetMessageInfoEX(UserContext, "Cmm_Wrn_OtherKomonsakiUsed", params)
-			Dim frm As frmFwkBigMessageInfo = New frmFwkBigMessageInfo( _
+			Using frm As frmFwkBigMessageInfo = New frmFwkBigMessageInfo( _
 			data.MessageTitle, data.MessageContents, MessageBoxButtons.YesNo, MessageBoxIcon.Warning, False, False, Nothing)
-			If frm.ShowDialog() = Windows.Forms.DialogResult.Yes Then
-				Return False
-			End If
+				If frm.ShowDialog() = Windows.Forms.DialogResult.Yes Then
+					Return False
+				End If
+			End Using
 
 		End If
 		Return True
@@ -1194,14 +1198,15 @@ Public Class frmCmmKomonsakiPermission
 			Dim data As MessageInfoData
 			Dim msgLogic As New FwkMessageInfoLogicGW
 			data = msgLogic.GetMessageInfoEX(UserContext, "Cmm_Wrn_ChangeUserType", Nothing)
-			Dim frm As frmFwkMessageInfo = New frmFwkMessageInfo( _
+			Using frm As frmFwkMessageInfo = New frmFwkMessageInfo( _
 															data.MessageTitle, data.MessageContents, MessageBoxButtons.YesNo, MessageBoxIcon.Warning, False, False, Nothing)
-			' Leaving the office-only filter needs confirmation. No sets the option back, which
-			' re-enters this handler with Checked True and hides the client user columns again.
-			If frm.ShowDialog() = System.Windows.Forms.DialogResult.No Then
-				Me.optGrpJimusho.Checked = True
-				Exit Sub
-			End If
+				' Leaving the office-only filter needs confirmation. No sets the option back, which
+				' re-enters this handler with Checked True and hides the client user columns again.
+				If frm.ShowDialog() = System.Windows.Forms.DialogResult.No Then
+					Me.optGrpJimusho.Checked = True
+					Exit Sub
+				End If
+			End Using
 		Else
 
 			Me.Sheet1.Redraw = False
