@@ -414,7 +414,9 @@ Partial Public Class frmCmmKomonsakiSelect
                 SetNendoList()
 
                 ' The combo item's Value is the year number, or 0 for "最新年度".
-                key4num = NullReplace.NInt(cboNendo.SelectedItem.Value)
+                If cboNendo.SelectedItem IsNot Nothing Then
+                    key4num = NullReplace.NInt(cboNendo.SelectedItem.Value)
+                End If
 
                 ' The list is allowed to rebuild only after both combos are filled.
                 komonIchiranFlg = True
@@ -574,17 +576,23 @@ Partial Public Class frmCmmKomonsakiSelect
         '戻った場合、元の番号を設定する
         If Me.m_NendoSelect <> "" Then
             cboNendo.Text = Me.m_NendoSelect
-            key4num = NullReplace.NInt(cboNendo.SelectedItem.Value)
+            If cboNendo.SelectedItem IsNot Nothing Then
+                key4num = NullReplace.NInt(cboNendo.SelectedItem.Value)
+            End If
         Else
             '親画面の場合
             If DirectCast(DataHolder, KomonsakiSelectDataHolder).ParentFlg Then
                 ' Index 0 is "最新年度" when NewestNendo is set. Otherwise it is the year from the
                 ' last returned row. key4num is then read in Load.
-                cboNendo.SelectedIndex = 0
+                If cboNendo.Items.Count > 0 Then
+                    cboNendo.SelectedIndex = 0
+                End If
             Else '子画面の場合
                 ' A child screen reuses the year its parent had selected, matched by display text.
                 cboNendo.Text = DirectCast(DataHolder, KomonsakiSelectDataHolder).SelectedNendo
-                key4num = NullReplace.NInt(cboNendo.SelectedItem.Value)
+                If cboNendo.SelectedItem IsNot Nothing Then
+                    key4num = NullReplace.NInt(cboNendo.SelectedItem.Value)
+                End If
             End If
         End If
 
