@@ -166,7 +166,7 @@ Partial Public Class frmCmmKomonsakiSelect
                 uc.Komonsaki.ShimebiDay = CmmKomonsakiSelectData.Komonsaki.ShimebiDay
 
                 ' ２回目の顧問先選択画面表示後に顧問先名の横のラジオボタンで年度選択した時にSubSystemVersionの値がクリアされる不具合に対応
-                If Not UserContext.Komonsaki.IsKomonsakiChange Then
+                If UserContext Is Nothing OrElse Not UserContext.Komonsaki.IsKomonsakiChange Then
                     uc.SubSystemVersion = 0
                 End If
 
