@@ -45,13 +45,22 @@ Partial Public Class frmCmmKomonsakiSelect
             ' Empty text returns here, before CInt is reached.
             If txtKomonsakiSelect.Text.Length = 0 Then
                 Return
-            ElseIf Format(CInt((txtKomonsakiSelect.Text)), "00000") = "00000" Then
+            End If
+
+            Dim komonsakiCode As Integer
+            Try
+                komonsakiCode = CInt((txtKomonsakiSelect.Text))
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                Return
+            End Try
+
+            If Format(komonsakiCode, "00000") = "00000" Then
                 Return
             End If
 
             ' The number is padded to five digits to match column 1, e.g. 42 becomes "00042". A
             ' number over five digits keeps all its digits.
-            Dim ret As Boolean = inputToSelectKomonsaki(Format(CInt((txtKomonsakiSelect.Text)), "00000"))
+            Dim ret As Boolean = inputToSelectKomonsaki(Format(komonsakiCode, "00000"))
 
             ' Processing starts only when a row matched. With no match, the current row is left as
             ' it was.
