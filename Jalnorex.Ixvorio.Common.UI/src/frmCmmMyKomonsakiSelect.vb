@@ -83,7 +83,7 @@ Public Class frmCmmMyKomonsakiSelect
             'ファンクション
             With Me.uclBaseFunction
                 ' Only F2, F3, F6, F8 and F12, the move, add, delete and close keys, stay active.
-                .F11Enabled = False
+                .F1Enabled = False
                 .F4Enabled = False
                 .F5Enabled = False
                 .F7Enabled = False
@@ -760,6 +760,12 @@ Public Class frmCmmMyKomonsakiSelect
                 End If
             Next
 
+            If RowIdx > ShtMyKomon.MaxRows Then
+                UIUtil.ShowWarningMessage("該当する顧問先がありません。", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, False)
+                txtKomonsakiSelect.Text = ""
+                Exit Sub
+            End If
+
             If RowIdx = 1 Then
                 Exit Sub
             End If
@@ -828,6 +834,12 @@ Public Class frmCmmMyKomonsakiSelect
                     Exit For
                 End If
             Next
+
+            If RowIdx > ShtMyKomon.MaxRows Then
+                UIUtil.ShowWarningMessage("該当する顧問先がありません。", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, False)
+                txtKomonsakiSelect.Text = ""
+                Exit Sub
+            End If
 
             ' RowIdx is 1-based, so equal to MaxRows means the matched client is already the last
             ' row.
