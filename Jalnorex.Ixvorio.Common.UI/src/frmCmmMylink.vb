@@ -51,6 +51,7 @@ Public Class frmCmmMylink
             ' or a shared file or folder in its own program.
             MyLinkJump = Process.Start(LinkAddress)
         Catch ex As Exception
+            UIUtil.ShowWarningMessage(LinkAddress & vbCrLf & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
