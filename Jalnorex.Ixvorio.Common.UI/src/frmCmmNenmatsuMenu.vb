@@ -394,10 +394,11 @@ Public Class frmCmmNenmatsuMenu
             End Select
 
             ' The completion boxes follow the final button state, which replaces the Enabled
-            ' values chosen in the completion block above.
+            ' values chosen in the completion block above, except that the payroll box also
+            ' keeps a disabled state set there.
             chkNen.Enabled = btnNen.Enabled
             chkHcs.Enabled = btnHcs.Enabled
-            chkKyu.Enabled = btnKyu.Enabled
+            chkKyu.Enabled = btnKyu.Enabled AndAlso chkKyu.Enabled
 
             If AccessController.Instance.IsKomonsakiUser(Me.UserContext, Me.UserContext.User.UserID) Then
                 If Not btnNen.Enabled Then
@@ -1393,7 +1394,12 @@ Public Class frmCmmNenmatsuMenu
                             ' ctl and SSID are walked with the same index, so the check box
                             ' order must stay Nen, Hcs, Nky.
                             For loopcnt = 0 To ctl.Length - 1
-                                ctl(loopcnt).Checked = NaibuIDCollection.GetKomonsakiValidNaibuIDData(SSID(loopcnt)).ShorijokyoKbn
+                                If Not NaibuIDCollection.GetKomonsakiValidNaibuIDData(SSID(loopcnt)) Is Nothing Then
+                                    ctl(loopcnt).Checked = NaibuIDCollection.GetKomonsakiValidNaibuIDData(SSID(loopcnt)).ShorijokyoKbn
+                                Else
+                                    ctl(loopcnt).Checked = False
+                                    ctl(loopcnt).Enabled = False
+                                End If
                             Next
                             Me.Refresh()
                         End If
