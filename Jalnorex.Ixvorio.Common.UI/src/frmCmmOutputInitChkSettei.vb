@@ -18,6 +18,9 @@ Public Class frmCmmOutputInitChkSettei
     Private m_ExclusionParam As Framework.Data.ExclusionResultData.ExclusionParameters
     Private m_ExclusionFlg As Boolean = False
 
+    'DocuWorks設定を読み込み済みかどうか
+    Private m_DocuWorksLoaded As Boolean = False
+
     'ガイド情報の取得用UserContext
     Private dummyUserContext As Framework.Data.UserContextData
 
@@ -145,6 +148,7 @@ Public Class frmCmmOutputInitChkSettei
                 gpbDocuWorksOutKbn.Enabled = False
 
             End If
+            m_DocuWorksLoaded = True
 
             '財務項目取得
             If AccessController.Instance.isZaimu(UserContext) <> Framework.Data.FwkConst.ZaiSystemKbn.ZaiSystemKbnNone Then
@@ -218,7 +222,8 @@ Public Class frmCmmOutputInitChkSettei
     Private Sub frmCmmOutputInitChkSettei_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Try
             ' The user default output is saved only after the lock taken on load succeeded. The
-            ' print-item, DocuWorks and font settings below are saved on every close.
+            ' print-item and font settings below are saved on every close; the DocuWorks settings
+            ' only once they were read on load.
             If m_ExclusionFlg Then
                 Dim logic As New ServiceGateway.CmmUserSetteiBusinessLogicGW
                 logic.SetOutputInitChk(Me.UserContext, CInt(optComp.Value))
@@ -230,17 +235,19 @@ Public Class frmCmmOutputInitChkSettei
 
             ' The checkbox is cleared whenever "not used" is chosen, so in that case this saves
             ' "0".
-            If chkDocuWorksOutKbn.Checked Then
-                Library.RegUtil.SaveSettingString("DocuWorksOutputKbn", "1", "SystemInfo")
-            Else
-                Library.RegUtil.SaveSettingString("DocuWorksOutputKbn", "0", "SystemInfo")
-            End If
+            If m_DocuWorksLoaded Then
+                If chkDocuWorksOutKbn.Checked Then
+                    Library.RegUtil.SaveSettingString("DocuWorksOutputKbn", "1", "SystemInfo")
+                Else
+                    Library.RegUtil.SaveSettingString("DocuWorksOutputKbn", "0", "SystemInfo")
+                End If
 
-            ' A Nothing value becomes "" and is saved as "0".
-            If NullReplace.NStr(optDocuWorks.Value) = "1" Then
-                Library.RegUtil.SaveSettingString("DocuWorksUseKbn", "1", "SystemInfo")
-            Else
-                Library.RegUtil.SaveSettingString("DocuWorksUseKbn", "0", "SystemInfo")
+                ' A Nothing value becomes "" and is saved as "0".
+                If NullReplace.NStr(optDocuWorks.Value) = "1" Then
+                    Library.RegUtil.SaveSettingString("DocuWorksUseKbn", "1", "SystemInfo")
+                Else
+                    Library.RegUtil.SaveSettingString("DocuWorksUseKbn", "0", "SystemInfo")
+                End If
             End If
 
             ' zaiSystemInfoDs stays non-Nothing only when the bold option was editable on load, so
