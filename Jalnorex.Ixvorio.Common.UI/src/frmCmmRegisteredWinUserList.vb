@@ -33,23 +33,26 @@ Partial Public Class frmCmmRegisteredWinUserList
 
 
             managementObjSearcher.Query.QueryString = "SELECT * FROM Win32_UserAccount"
-            Dim data As Management.ManagementObjectCollection = managementObjSearcher.Get
-            For Each ManagementObj As Management.ManagementObject In data
-                ' Administrator, Guest and ASPNET are skipped regardless of case, as are names
-                ' made only of SV or US plus digits. For example "sv01" and "US7" are skipped, but
-                ' "SV1A" is kept.
-                If Not "Administrator".ToUpper.Equals(ManagementObj("name").ToString.ToUpper) _
-                AndAlso Not "Guest".ToUpper.Equals(ManagementObj("name").ToString.ToUpper) _
-                AndAlso Not "ASPNET".ToUpper.Equals(ManagementObj("name").ToString.ToUpper) _
-                AndAlso Not System.Text.RegularExpressions.Regex.Match(ManagementObj("name").ToString, "^SV(\d)+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success _
-                AndAlso Not System.Text.RegularExpressions.Regex.Match(ManagementObj("name").ToString, "^US(\d)+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success Then
+            Using managementObjSearcher
+                Using data As Management.ManagementObjectCollection = managementObjSearcher.Get
+                    For Each ManagementObj As Management.ManagementObject In data
+                        ' Administrator, Guest and ASPNET are skipped regardless of case, as are names
+                        ' made only of SV or US plus digits. For example "sv01" and "US7" are skipped, but
+                        ' "SV1A" is kept.
+                        If Not "Administrator".ToUpper.Equals(ManagementObj("name").ToString.ToUpper) _
+                        AndAlso Not "Guest".ToUpper.Equals(ManagementObj("name").ToString.ToUpper) _
+                        AndAlso Not "ASPNET".ToUpper.Equals(ManagementObj("name").ToString.ToUpper) _
+                        AndAlso Not System.Text.RegularExpressions.Regex.Match(ManagementObj("name").ToString, "^SV(\d)+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success _
+                        AndAlso Not System.Text.RegularExpressions.Regex.Match(ManagementObj("name").ToString, "^US(\d)+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success Then
 
-                    newRow = dsRegisteredWinUserList.Tables("RegisteredWinUserList").NewRow()
-                    newRow("WindowsUserID") = ManagementObj("name").ToString
-                    newRow("Name") = ManagementObj("fullname").ToString
-                    dsRegisteredWinUserList.Tables("RegisteredWinUserList").Rows.Add(newRow)
-                End If
-            Next
+                            newRow = dsRegisteredWinUserList.Tables("RegisteredWinUserList").NewRow()
+                            newRow("WindowsUserID") = ManagementObj("name").ToString
+                            newRow("Name") = ManagementObj("fullname").ToString
+                            dsRegisteredWinUserList.Tables("RegisteredWinUserList").Rows.Add(newRow)
+                        End If
+                    Next
+                End Using
+            End Using
 
             ' Redraw is turned off while binding and turned back on in the Finally block, so the
             ' sheet repaints even after an error.
