@@ -147,6 +147,10 @@ Public Class frmCmmSpecialShoriMenu
         End If
         ' The holder filled by the copy dialog is passed on to the next form.
         Dim ret1 As Boolean = NextFormOpen(Me.btnKomonsakiDataInOut.FormID, cholder)
+        If ret1 = False Then
+            UIUtil.ShowErrorMessage("顧問先CSVデータ出力・取込画面を開くことができません。", MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            Return
+        End If
     End Sub
     ''' <summary>
     ''' 会計パッケージ仕訳情報原本作成ボタンを押下した時の処理
