@@ -56,9 +56,9 @@ Partial Public Class frmCmmTodokedeRenkei
         '届書フォーム定義の更新処理を行う事となったタイミングで行う(HP空き容量不足回避のため)
         'Update2018 届出システムでのみ使用していた定義を、rimeのインストールタイミングを変更したことによりローカルで行うように変更
         Dim cls As New DorveraUtil
-        ' The server version is fetched outside the Try, so a failure here is not caught by the
+        ' The server version is fetched inside the Try below, so a failure here is caught by the
         ' network error handler below.
-        Dim FormServerVersion As String = cls.GetServerFormUpdate(UserContext)
+        Dim FormServerVersion As String
 
         Dim cmmTodokedeLogicGW As New CmmTodokedeLogicGW
         Dim CategoryData As DataSet
@@ -67,6 +67,7 @@ Partial Public Class frmCmmTodokedeRenkei
         Dim FormClientVersion As String
 
         Try
+            FormServerVersion = cls.GetServerFormUpdate(UserContext)
             TagData = cmmTodokedeLogicGW.GetTodokedeFormUpdateInfo(UserContext)
 
             ' With no local record yet, the all-zero version is stored, so any server version
