@@ -151,6 +151,7 @@ Partial Public Class frmCmmTodokedeRenkei
                 End Select
             Catch ex As Exception
                 Logger.Instance.WriteTrace(LogLevel.DEBUG, ex.ToString)
+                UIUtil.ShowErrorMessage(ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, False)
             End Try
         End If
     End Sub
@@ -252,11 +253,9 @@ Partial Public Class frmCmmTodokedeRenkei
             End If
         End If
 
-        ' Only ":" and "\" are percent-encoded in the local path; other characters are passed as
-        ' they are, while FORM_ID is fully URL-encoded. Example: "C:\d\a.xml" becomes
+        ' The local path and FORM_ID are both fully URL-encoded. Example: "C:\d\a.xml" becomes
         ' "C%3A%5Cd%5Ca.xml". This must stay after Load, which needs the plain path.
-        strFName = Replace(strFName, ":", "%3A")
-        strFName = Replace(strFName, "\", "%5C")
+        strFName = Uri.EscapeDataString(strFName)
 
         strEncodeFullXftName = HttpUtility.UrlEncode(strFullXftName)
 
