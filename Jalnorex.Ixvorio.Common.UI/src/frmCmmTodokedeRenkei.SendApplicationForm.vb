@@ -170,15 +170,14 @@ Partial Public Class frmCmmTodokedeRenkei
             Todokedesaki_Zip2 = ""
 
             ' The test `> "-"` keeps an empty value, or a value that is "-" alone, out of the
-            ' split, so both parts stay empty. Any other value is assumed to hold a hyphen.
-            ' Without one, Split returns a single element, index (1) throws, and the Catch below
-            ' abandons the whole form. For example, "123-4567" gives "123" and "4567".
+            ' split, so both parts stay empty. A value without a hyphen goes whole into the
+            ' first part and the second stays empty. For example, "123-4567" gives "123" and "4567".
             If NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("ZipCode")) > "-" Then
 
                 Dim Todokedesaki_Zip As String = (NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("ZipCode")))
 
                 Todokedesaki_Zip1 = Split(Todokedesaki_Zip, "-")(0)
-                Todokedesaki_Zip2 = Split(Todokedesaki_Zip, "-")(1)
+                Todokedesaki_Zip2 = If(Split(Todokedesaki_Zip, "-").Length > 1, Split(Todokedesaki_Zip, "-")(1), "")
 
             End If
 
@@ -195,16 +194,15 @@ Partial Public Class frmCmmTodokedeRenkei
             Todokedesaki_Tel2 = ""
             Todokedesaki_Tel3 = ""
 
-            ' The phone value must hold at least two hyphens, or index (2) throws and the form is
-            ' abandoned. For example, "03-1234-5678" gives "03", "1234" and "5678". Any parts
-            ' after the third are dropped.
+            ' Parts missing from the phone value stay empty. For example, "03-1234-5678" gives
+            ' "03", "1234" and "5678". Any parts after the third are dropped.
             If NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("Tel1")) > "-" Then
 
                 Dim Tel As String = (NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("Tel1")))
 
                 Todokedesaki_Tel1 = Split(Tel, "-")(0)
-                Todokedesaki_Tel2 = Split(Tel, "-")(1)
-                Todokedesaki_Tel3 = Split(Tel, "-")(2)
+                Todokedesaki_Tel2 = If(Split(Tel, "-").Length > 1, Split(Tel, "-")(1), "")
+                Todokedesaki_Tel3 = If(Split(Tel, "-").Length > 2, Split(Tel, "-")(2), "")
 
             End If
 
@@ -220,7 +218,7 @@ Partial Public Class frmCmmTodokedeRenkei
                 Dim Dairi_Yubin As String = (NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("DaihyoshaZipCode")))
 
                 Daihyosha_Zip_Code1 = Split(Dairi_Yubin, "-")(0)
-                Daihyosha_Zip_Code2 = Split(Dairi_Yubin, "-")(1)
+                Daihyosha_Zip_Code2 = If(Split(Dairi_Yubin, "-").Length > 1, Split(Dairi_Yubin, "-")(1), "")
 
             End If
 
@@ -239,8 +237,8 @@ Partial Public Class frmCmmTodokedeRenkei
 
                 Dim DaihyoshaTel As String = (NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("DaihyoshaTel")))
                 Daihyosha_Tel1 = Split(DaihyoshaTel, "-")(0)
-                Daihyosha_Tel2 = Split(DaihyoshaTel, "-")(1)
-                Daihyosha_Tel3 = Split(DaihyoshaTel, "-")(2)
+                Daihyosha_Tel2 = If(Split(DaihyoshaTel, "-").Length > 1, Split(DaihyoshaTel, "-")(1), "")
+                Daihyosha_Tel3 = If(Split(DaihyoshaTel, "-").Length > 2, Split(DaihyoshaTel, "-")(2), "")
 
             End If
 
@@ -263,8 +261,8 @@ Partial Public Class frmCmmTodokedeRenkei
             If NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("KanyoZeirishiTel")) > "-" Then
                 Kanyo_Zeirishi_Tel_GET = (NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item("KanyoZeirishiTel")))
                 Kanyo_Zeirishi_Tel1 = Split(Kanyo_Zeirishi_Tel_GET, "-")(0)
-                Kanyo_Zeirishi_Tel2 = Split(Kanyo_Zeirishi_Tel_GET, "-")(1)
-                Kanyo_Zeirishi_Tel3 = Split(Kanyo_Zeirishi_Tel_GET, "-")(2)
+                Kanyo_Zeirishi_Tel2 = If(Split(Kanyo_Zeirishi_Tel_GET, "-").Length > 1, Split(Kanyo_Zeirishi_Tel_GET, "-")(1), "")
+                Kanyo_Zeirishi_Tel3 = If(Split(Kanyo_Zeirishi_Tel_GET, "-").Length > 2, Split(Kanyo_Zeirishi_Tel_GET, "-")(2), "")
 
             End If
 
@@ -304,7 +302,7 @@ Partial Public Class frmCmmTodokedeRenkei
                 Dim Dairinin_Zip As String = (NullReplace.NStr(rt_ds_Office_Info.Tables("OfficeInfo").Rows(0).Item("ZipCode")))
 
                 Dairinin_Address_Zip1 = Split(Dairinin_Zip, "-")(0)
-                Dairinin_Address_Zip2 = Split(Dairinin_Zip, "-")(1)
+                Dairinin_Address_Zip2 = If(Split(Dairinin_Zip, "-").Length > 1, Split(Dairinin_Zip, "-")(1), "")
 
             End If
 
@@ -1102,12 +1100,10 @@ Partial Public Class frmCmmTodokedeRenkei
                     ShowPdfRenkei(Temp)
 
                 Case "x"
-                    ' Only ":" and "\" are percent-encoded before the path goes into the query
-                    ' string. Other characters in the application-data path, such as spaces, "&"
-                    ' or non-ASCII letters, pass through unchanged. For example, "C:\Users"
+                    ' The whole path is percent-encoded before it goes into the query string,
+                    ' including spaces, "&" and non-ASCII letters. For example, "C:\Users"
                     ' becomes "C%3A%5CUsers".
-                    Temp = Replace(Temp, ":", "%3A")
-                    Temp = Replace(Temp, "\", "%5C")
+                    Temp = Uri.EscapeDataString(Temp)
                     FilePath = Temp
                     'ACE呼出
                     Clng_Mokuteki_boshu_form1 = "?REGIST_MODE=REG_ADDNEW&FORM_ID=" + Clng_Mokuteki_boshu_form2 + "&LOCAL_FILE=" + FilePath
