@@ -475,7 +475,9 @@ Partial Public Class frmCmmTodokedeRenkei
         ' Same key rule as in the editor branch of CreateRadioButton_CheckedChanged; both builds
         ' of this path must stay identical.
         CategoryTree.ActiveNode = CategoryTree.GetNodeByKey(TodokedeFolder)
-        CategoryTree.ActiveNode.Selected = True
+        If CategoryTree.ActiveNode IsNot Nothing Then
+            CategoryTree.ActiveNode.Selected = True
+        End If
 
         EditorRadioButton.Focus()
 
