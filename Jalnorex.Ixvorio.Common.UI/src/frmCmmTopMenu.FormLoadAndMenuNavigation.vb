@@ -188,23 +188,26 @@ Partial Public Class frmCmmTopMenu
                 Dim row As DataRow
 
                 'コンバートを実行する。
-                For Cnt = 0 To ConvertManagement.Tables("ConvertManagement").Rows.Count - 1
+                Try
+                    For Cnt = 0 To ConvertManagement.Tables("ConvertManagement").Rows.Count - 1
 
-                    row = ConvertManagement.Tables("ConvertManagement").Rows(Cnt)
+                        row = ConvertManagement.Tables("ConvertManagement").Rows(Cnt)
 
-                    ' NStr keeps a null ConvertName from breaking the progress message.
-                    PrgFrm.Message = vbNewLine & NullReplace.NStr(row.Item("ConvertName")) & "コンバート中．．．" & vbNewLine & "しばらくお待ちください。"
+                        ' NStr keeps a null ConvertName from breaking the progress message.
+                        PrgFrm.Message = vbNewLine & NullReplace.NStr(row.Item("ConvertName")) & "コンバート中．．．" & vbNewLine & "しばらくお待ちください。"
 
-                    ' Rows run one at a time in table order, and Result is overwritten each time,
-                    ' so only the last row's code is kept.
-                    Result = Me.ConvertControlGW.SetConvertControl(Me.UserContext, NullReplace.NInt(row.Item("ConvertID")), NullReplace.NStr(row.Item("ConvertDllName")), _
-                                                                   NullReplace.NStr(row.Item("ConvertLogicClassName")), NullReplace.NStr(row.Item("ConvertMethodName")), _
-                                                                   NullReplace.NStr(row.Item("SubSystemID")), NullReplace.NInt(row.Item("SubSystemVersion")))
+                        ' Rows run one at a time in table order, and Result is overwritten each time,
+                        ' so only the last row's code is kept.
+                        Result = Me.ConvertControlGW.SetConvertControl(Me.UserContext, NullReplace.NInt(row.Item("ConvertID")), NullReplace.NStr(row.Item("ConvertDllName")), _
+                                                                       NullReplace.NStr(row.Item("ConvertLogicClassName")), NullReplace.NStr(row.Item("ConvertMethodName")), _
+                                                                       NullReplace.NStr(row.Item("SubSystemID")), NullReplace.NInt(row.Item("SubSystemVersion")))
 
-                Next
-                CloseProgress()
-                'コンバートフラグを0に戻す
-                Me.ConvertControlGW.SetConvertFlg(Me.UserContext)
+                    Next
+                Finally
+                    CloseProgress()
+                    'コンバートフラグを0に戻す
+                    Me.ConvertControlGW.SetConvertFlg(Me.UserContext)
+                End Try
             Else
                 PrgFrm = New JalnorexProgressDialog
                 With PrgFrm
@@ -402,6 +405,7 @@ Partial Public Class frmCmmTopMenu
                                                                  MessageBoxIcon.Exclamation,
                                                                  False)
             msgboxform.ShowDialog(Me)
+            msgboxform.Dispose()
         End If
     End Sub
 #End Region
