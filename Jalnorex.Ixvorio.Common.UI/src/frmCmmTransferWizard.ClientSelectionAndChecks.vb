@@ -286,8 +286,9 @@ Partial Public Class frmCmmTransferWizard
                              DataHolder.GroupList(i).ParentNaibuID = delKomon(cntL).ParentNaibuID) Then
 
                             'ロック解除＆コレクションから削除
-                            cExclusionController.ExclusionRelease(UserContext, ExParam(i), False)
-                            cExclusionController.ExclusionRelease(UserContext, sharedParam(i), True)
+                            Dim exIdx As Integer = Array.FindIndex(ExParam, Function(p) p.NaibuID = DataHolder.GroupList(i).NaibuID)
+                            cExclusionController.ExclusionRelease(UserContext, ExParam(exIdx), False)
+                            cExclusionController.ExclusionRelease(UserContext, sharedParam(exIdx), True)
 
                             '親の分loopCntを減らす
                             If cntL = 0 OrElse
@@ -300,7 +301,7 @@ Partial Public Class frmCmmTransferWizard
 
                             For cnt As Integer = 0 To frm.KomonsakiSelectCollection.Count - 1
                                 With frm
-                                    If ExParam(i).NaibuID = .KomonsakiSelectCollection.GetKomonsakiSelectData(cnt).Komonsaki.NaibuID Then
+                                    If ExParam(exIdx).NaibuID = .KomonsakiSelectCollection.GetKomonsakiSelectData(cnt).Komonsaki.NaibuID Then
                                         ' Remove is followed at once by Exit For because the For
                                         ' bound was fixed when the loop began. Going on after a
                                         ' removal would index past the shrunken collection.
@@ -590,7 +591,7 @@ Partial Public Class frmCmmTransferWizard
                 systemName = SubSystemIDListSozokuZoyo
         End Select
 
-        For sNamecnt As Integer = 0 To UBound(systemName) - 1
+        For sNamecnt As Integer = 0 To UBound(systemName)
             ' Only neighbours in selection order are compared. For example, with three clients the
             ' pairs are (0,1) and (1,2), and a pair is skipped for a subsystem unless both clients
             ' use it.
