@@ -50,7 +50,7 @@ Partial Public Class frmCmmTransferWizard
 
         ' If no entry matches, index keeps its default of 0.
         For i As Integer = 0 To StrSubSystemNameID.Length - 1
-            If StrSubSystemNameID(i) Is subSystemID Then
+            If StrSubSystemNameID(i) = subSystemID Then
                 index = i
                 Exit For
             End If
@@ -446,7 +446,7 @@ Partial Public Class frmCmmTransferWizard
     ''' -----------------------------------------------------------------------------
     Friend Sub JalnorexFunctionControl1_F5KeyDown() Handles JalnorexFunctionControl1.F5KeyDown
 
-        Dim form As FormBase
+        Dim form As FormBase = Nothing
         Dim result As System.Windows.Forms.DialogResult = DialogResult.Cancel
         ' Copy of the context taken before MultiSelect, SubSystemID and NaibuID are changed below.
         ' The copy is written back in Finally, so those changes do not outlive this handler.
@@ -534,6 +534,9 @@ Partial Public Class frmCmmTransferWizard
         Finally
             '退避と比較
             Me.UserContext = FormController.Instance.Copy2NewUserContext(savedContext)
+            If form IsNot Nothing Then
+                form.Dispose()
+            End If
         End Try
 
     End Sub
