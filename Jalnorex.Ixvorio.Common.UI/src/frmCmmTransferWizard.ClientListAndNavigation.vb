@@ -89,6 +89,7 @@ Partial Public Class frmCmmTransferWizard
                     For j As Integer = 0 To subSystemID.Length - 1
                         ' Copies only the value of cell A1; the text is replaced below.
                         Sheet1.Copy(New Range("A1:A1"), New Position(j + 3, r), DataTransferMode.Value)
+                        yokunenJigyoNendoStr = "－"
 
                         If IsDispJigyonendo(subSystemID(j)) Then
                             tonenJigyoNendoStr = _
