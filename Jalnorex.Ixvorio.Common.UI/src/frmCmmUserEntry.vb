@@ -14,6 +14,7 @@ Public Class frmCmmUserEntry
 
     Private m_Check As Boolean
     Private m_EntryFlg As Boolean
+    Private m_MotoPassword As String
 
     Private UserSet As New UserSetteiData
 
@@ -127,7 +128,7 @@ Public Class frmCmmUserEntry
         txtUserID.Text = MotoUserSet.UserID
         txtUserName.Text = MotoUserSet.UserName
         txtUserRyakusyo.Text = MotoUserSet.UserNameRyakusyo
-        txtPassword.Text = MotoUserSet.Password
+        m_MotoPassword = MotoUserSet.Password
 
 
         If MotoUserSet.AdminiPermission = True Then
@@ -156,7 +157,11 @@ Public Class frmCmmUserEntry
             UserSet.UserID = txtUserID.Text
             UserSet.UserName = txtUserName.Text
             UserSet.UserNameRyakusyo = txtUserRyakusyo.Text
-            UserSet.Password = txtPassword.Text
+            If EntryFlg = False AndAlso txtPassword.Text = "" Then
+                UserSet.Password = m_MotoPassword
+            Else
+                UserSet.Password = txtPassword.Text
+            End If
 
             If optPermissionSelect.CheckedIndex = 0 Then
                 UserSet.AdminiPermission = True
@@ -172,7 +177,7 @@ Public Class frmCmmUserEntry
             End If
 
 
-            If txtPassword.Text = "" Then
+            If EntryFlg = True AndAlso txtPassword.Text = "" Then
                 UIUtil.ShowErrorMessage("パスワードを入力してください。", MessageBoxButtons.OK, MessageBoxIcon.Error, False)
                 Exit Sub
             End If
