@@ -1158,10 +1158,12 @@ Public Class frmCmmUserEntryWizard
         Dim isExists As Boolean = False
 
         ' 指定のユーザ名を含む情報登録数を取得
-        If 0 < (GetWindowsUserAccount(windowsUserName)).Count _
-                Then
-            isExists = True
-        End If
+        Using win32Accounts As ManagementObjectCollection = GetWindowsUserAccount(windowsUserName)
+            If 0 < win32Accounts.Count _
+                    Then
+                isExists = True
+            End If
+        End Using
 
         Return isExists
 
