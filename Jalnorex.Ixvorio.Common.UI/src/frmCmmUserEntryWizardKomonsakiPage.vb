@@ -733,7 +733,7 @@ Imports Jalnorex.Ixvorio.Framework.UI
             End If
             shtKomonsakiList.GridLine = New GridLine(CType(6, GridLineStyle), System.Drawing.Color.SteelBlue)
             For rowIndex As Integer = 1 To shtKomonsakiList.MaxRows - 1
-                shtKomonsakiList.Copy(New Range(0, 1, shtKomonsakiList.MaxColumns - 1, 0), New Position(0, rowIndex), CType(2, DataTransferMode))
+                shtKomonsakiList.Copy(New Range(0, 0, shtKomonsakiList.MaxColumns - 1, 0), New Position(0, rowIndex), CType(2, DataTransferMode))
                 shtKomonsakiList.RowHeaders.GetColumn(0).CaptionFormat = String.Empty
                 shtKomonsakiList.Rows(rowIndex).Height = RowHeight
             Next
