@@ -156,10 +156,11 @@ Imports Jalnorex.Ixvorio.Framework.Library.NullReplace
 
     Protected Overrides Function PageBeforeSelect() As Boolean
         Try
-            PageSave()
+            Return PageSave()
 
         Catch ex As Exception
             UIUtil.ShowErrorMessage("ページ遷移前の処理でエラーが発生しました。", ex, MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            Return True
         End Try
     End Function
 
