@@ -106,7 +106,7 @@ Partial Public Class frmCmmUserEntryWizardUserPage
 
             '編集中のユーザがログイン中の場合、ユーザiDとユーザ種別を編集不可に
             If MyParentForm.IsUpdate Then
-                If MyParentForm.LoginUserInfo.Tables("LoginUser").Select(String.Format("UserID='{0}'", MyParentForm.UserInfoData.UserID)).Length > 0 Then
+                If MyParentForm.LoginUserInfo.Tables("LoginUser").Select(String.Format("UserID='{0}'", NStr(MyParentForm.UserInfoData.UserID).Replace("'", "''"))).Length > 0 Then
                     pnlUserClassification.Enabled = False
                     txtUserID.Enabled = False
                 End If
