@@ -187,7 +187,10 @@ Public Class frmCmmUserEntryWizardWinUserPage
             End If
 
             '保存
-            PageSave()
+            If PageSave() Then
+                'キャンセル
+                Return True
+            End If
         Catch ex As Exception
             UIUtil.ShowErrorMessage("ページ遷移前の処理でエラーが発生しました。", ex, MessageBoxButtons.OK, MessageBoxIcon.Hand, False)
         End Try
