@@ -124,6 +124,7 @@ Public Class frmCmmZaiSelect
                 '見つかっていない場合には「一覧の１行目」から選択する
                 If shtPapKomonList.Rows.Count > 0 Then
                     '先頭の契約番号を選択状態にしておく
+                    inputToSelectKomonsaki(Format(CInt(shtPapKomonList(0, 0).Text), "000"))
                     txtKomonsakiSelect.Text = shtPapKomonList(0, 0).Text
                 Else
                     '該当レコード無し
