@@ -343,7 +343,7 @@ Exit_Loop:
                 For Each dtlInsertRow In dtlUpdateUser.Tables("FuncAll").Rows
                     ' A user for whom GetMobileState is True goes on the delete list and gets
                     ' no inserted rows. The flag is not updated for this user.
-                    If lUdac.GetMobileState(userContext.JimushoID, NStr(dtlInsertRow("UserID")), Nothing, Nothing, 0) Then
+                    If lUdac.GetMobileState(userContext.JimushoID, NStr(dtlInsertRow("UserID")), con, tran, 0) Then
                         dtlDeleteUserList.Add(dtlInsertRow("UserID").ToString)
                         dtlUpdateUser.Tables("FuncPermission").Columns.Remove(dtlInsertRow("UserID").ToString)
                     Else
@@ -354,10 +354,10 @@ Exit_Loop:
                             dtlDeleteUserList.Add(dtlInsertRow("UserID").ToString)
                             dtlUpdateUser.Tables("FuncPermission").Columns.Remove(dtlInsertRow("UserID").ToString)
 
-                            lUdac.FuncPsermissionUpdate(True, userContext.JimushoID, dtlInsertRow("UserID").ToString, Nothing, Nothing, 0)
+                            lUdac.FuncPsermissionUpdate(True, userContext.JimushoID, dtlInsertRow("UserID").ToString, con, tran, 0)
 
                         Else
-                            lUdac.FuncPsermissionUpdate(False, userContext.JimushoID, dtlInsertRow("UserID").ToString, Nothing, Nothing, 0)
+                            lUdac.FuncPsermissionUpdate(False, userContext.JimushoID, dtlInsertRow("UserID").ToString, con, tran, 0)
 
                         End If
                     End If
