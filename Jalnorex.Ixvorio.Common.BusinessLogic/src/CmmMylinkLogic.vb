@@ -38,6 +38,8 @@ Public Class CmmMylinkLogic
         'DBにマイリンクを登録
         Dac.InsertMylinkList(UserContext, ds)
 
+        Return ds
+
     End Function
 
     ''' <summary>
@@ -50,6 +52,8 @@ Public Class CmmMylinkLogic
 
         'DBのマイリンクを削除
         Dac.DeleteMylinkList(UserContext)
+
+        Return True
 
     End Function
 
