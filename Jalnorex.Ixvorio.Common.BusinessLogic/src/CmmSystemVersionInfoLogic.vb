@@ -178,7 +178,6 @@ Public Class CmmSystemVersionInfoLogic
                     drNew("SubSystemID") = subSystemID
                     drNew("SubSystemName") = "基本システム"
                     drNew("DssUmuKbn") = 0
-                    drNew("DisplayVersion") = NullReplace.NStr(drVersion("DisplayVersion")) & verSuffix
                     drNew("Revision") = NullReplace.NStr(drVersion("Revision"))
                     ' Fwk reads its file from GetBLAssemblyPath(True), while every other
                     ' subsystem uses GetBLAssemblyPath(False).
@@ -203,6 +202,7 @@ Public Class CmmSystemVersionInfoLogic
                     Else
                         verSuffix = "(" & verSuffix & ")"
                     End If
+                    drNew("DisplayVersion") = NullReplace.NStr(drVersion("DisplayVersion")) & verSuffix
                     dtSystemInfo.Rows.Add(drNew)
 
                 Case "Cmm"
