@@ -138,7 +138,7 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
             If Tran IsNot Nothing Then
                 Tran.Rollback()
             End If
-            Throw ex
+            Throw
         Finally
             If Tran IsNot Nothing Then
                 Tran.Dispose()
@@ -162,10 +162,10 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
         Dim UserInfoDac As New UserInfoDac
 
         Try
-            ' Any exception is discarded, so on failure the caller gets an empty
-            ' UserSetteiResultData rather than an error.
+            ' Any exception is passed on to the caller.
             ResultData = UserInfoDac.GetUserSettei(User)
         Catch ex As Exception
+            Throw
 
         Finally
 
@@ -186,9 +186,10 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
         Dim UserInfoDac As New UserInfoDac
 
         Try
-            ' As above, a failure yields an empty UserSetteiData instead of an exception.
+            ' As above, a failure is passed on to the caller as an exception.
             ResultData = UserInfoDac.GetUserPasswordChange(User)
         Catch ex As Exception
+            Throw
 
         Finally
 
