@@ -111,6 +111,8 @@ Imports System.Text
             Next
             sql = stbColumns.ToString & ") " & stbValues.ToString & ")"
 
+            DeleteCmmBackupInfo(User, BackupInfoData, con, trans)
+
             'レコード行
             For Each dr In BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows
                 'パラメタ設定
@@ -123,7 +125,6 @@ Imports System.Text
                         params("@p" & dc.Ordinal.ToString()).Value = dr(strColumnName)
                     End If
                 Next
-                DeleteCmmBackupInfo(User, BackupInfoData, con, trans)
 
                 '登録実行
                 insertCnt += Me.ExecInsert(con, trans, sql, params, DataVersion)
