@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Jalnorex.Ixvorio.Backup.Data
 Imports Jalnorex.Ixvorio.Backup.UI.ServiceGateway
+Imports Jalnorex.Ixvorio.Framework.Library
 Imports Xunit
 
 ''' <summary>The backup jobs as the screens run them, through Backup's gateways and DBRestore.exe.</summary>
@@ -48,6 +49,43 @@ Public Class BackupTests
         Assert.Equal("顧問先1411", Db.ClientName(1411))
         Assert.Equal(1, Db.ShoriKbnCount(1411))
         Assert.Equal("変更後", Db.ClientName(1412))
+    End Sub
+
+    ''' <summary>A client restore on a client-server install (LocalType 0) stages its files in the user's own folder and leaves another user's staged files alone.</summary>
+    <Fact>
+    Public Sub ClientRestoreLeavesAnotherUsersStagedFiles()
+        Db.Reset(1421)
+        Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "stubs", "SqlServer"))
+        Environment.SetEnvironmentVariable("PATH", stubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        Dim gw As New CmmImportExportLogicGW
+        Dim dir As String = Db.Folder("staged")
+        Assert.Equal(0, gw.CsvExport(Db.Ctx(), "BACKUP", "M_CmmKomonsakiInfo", {"1421"}, Path.Combine(dir, "M_CmmKomonsakiInfo.TXT")).Code)
+        Dim epap As String = Db.Folder("staged-epap") & Path.DirectorySeparatorChar
+        Dim other As String = Path.Combine(epap, "COM", "RCP", "TMP", "otheruser", "M_CmmKomonsakiInfo.TXT")
+        Directory.CreateDirectory(Path.GetDirectoryName(other))
+        File.WriteAllText(other, "")
+        Dim import As New CmmImportInfoCollection
+        import.Add("CMM")
+        With import("CMM")
+            .BackupNaibuID = {"1421"}
+            .UpdateNaibuID = {"1421"}
+            .MeltFolPath = dir
+        End With
+        import.DelKomonsakiID = "K1421"
+
+        Dim oldType As String = RegUtil.GetSettingString("LocalType", "SystemInfo")
+        Dim oldFolder As String = RegUtil.GetSettingString("ePAPFolder", "SystemInfo")
+        RegUtil.SaveSettingString("LocalType", "0", "SystemInfo")
+        RegUtil.SaveSettingString("ePAPFolder", epap, "SystemInfo")
+        Try
+            gw.CsvImport(Db.Ctx(), "RESTORE", import, Nothing)
+        Finally
+            RegUtil.SaveSettingString("LocalType", oldType, "SystemInfo")
+            RegUtil.SaveSettingString("ePAPFolder", oldFolder, "SystemInfo")
+        End Try
+
+        Assert.Equal("顧問先1421", Db.ClientName(1421))
+        Assert.True(File.Exists(other))
     End Sub
 
     ''' <summary>A whole-database job's history row, written as the job writes it, is counted by the history screen.</summary>
