@@ -297,12 +297,16 @@ Public Class frmAutoBackupData
                 ExecutionCheck()      '実行チェック
 
                 BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ExecutionChk") = True
-                BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
+                Dim intExeAutoBakSV As Integer
+                Try
+                    BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
 
-                Dim intExeAutoBakSV As Integer = ExeAutoBakSV()
+                    intExeAutoBakSV = ExeAutoBakSV()
 
-                BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ExecutionChk") = False
-                BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
+                Finally
+                    BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ExecutionChk") = False
+                    BackupInfoDataLogicGW.SetCmmBackupInfoLogic(UserContext, BackupInfoData)
+                End Try
 
                 If intExeAutoBakSV = 0 Then
                     If NBool(BackupInfoData.CmmBackupInfoDataDs.Tables(0).Rows(0).Item("ShutdownChk")) Then
