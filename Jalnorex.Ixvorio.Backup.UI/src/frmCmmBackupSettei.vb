@@ -947,7 +947,8 @@ Partial Public Class frmCmmBackupSettei
             ' Killing by process name first means the old instance does not keep running alongside
             ' the one started next. The whole step is skipped when ChkLocalTypeMB is true.
             PrvObjCommon.KillProcess(ArgSVName)
-            Process.Start(ArgExePath)
+            Using StartedProcess As Process = Process.Start(ArgExePath)
+            End Using
         Catch ex As Exception
             PrvObjCommon.PubSubWriteLog(ex, "")
             Throw ex
