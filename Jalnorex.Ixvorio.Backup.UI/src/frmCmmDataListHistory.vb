@@ -470,9 +470,14 @@ Imports Jalnorex.Ixvorio.Framework.Library.Attribute
 
         ' Enter reaches this handler only because the load handler removed it from the box's
         ' shortcuts, where the designer mapped it to moving to the next control.
-        If (e.KeyCode = Keys.Enter) Then
-            Call Me.txtJumpPagekeyDownEnter()
-        End If
+        Try
+            If (e.KeyCode = Keys.Enter) Then
+                Call Me.txtJumpPagekeyDownEnter()
+            End If
+        Catch ex As Exception
+            UIUtil.ShowErrorMessage("処理中にエラーが発生しました。", MessageBoxButtons.OK, MessageBoxIcon.Error, False)
+            PrvObjCommon.PubSubWriteLog(ex, "")
+        End Try
 
     End Sub
 
