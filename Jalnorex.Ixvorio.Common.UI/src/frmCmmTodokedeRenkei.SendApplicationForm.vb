@@ -684,8 +684,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                 End If
                             ' Numeric Y1/Y2 split on the first hyphen. "123-4567" gives Y1 "123"
-                            ' and Y2 "4567". Y2 needs a hyphen in the value, or the form is
-                            ' abandoned.
+                            ' and Y2 "4567". Without a hyphen, Y2 stays empty.
                             Case Jalnorex.Ixvorio.Framework.ValueObject.ColumnTypes.Numeric
                                 If Microsoft.VisualBasic.Trim(NullReplace.NStr(dr.Item("ePAPFieldAttribute2"))) = "Y1" Then
 
@@ -712,7 +711,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                         Dim Tel2 As String = NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item(kyotuTagValue))
 
-                                        TelY2 = Split(Tel2, "-")(1)
+                                        TelY2 = If(Split(Tel2, "-").Length > 1, Split(Tel2, "-")(1), "")
 
                                         kyotuTag.InnerText = NullReplace.NStr(TelY2)
 
@@ -720,8 +719,8 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                 End If
                             ' Tel T1/T2/T3 take the first, second and third hyphen-separated
-                            ' parts. "03-1234-5678" gives "03", "1234" and "5678". T3 needs two
-                            ' hyphens in the value, or the form is abandoned.
+                            ' parts. "03-1234-5678" gives "03", "1234" and "5678". A part missing
+                            ' from the value stays empty.
                             Case Jalnorex.Ixvorio.Framework.ValueObject.ColumnTypes.Tel
 
                                 If Microsoft.VisualBasic.Trim(NullReplace.NStr(dr.Item("ePAPFieldAttribute2"))) = "T1" Then
@@ -748,7 +747,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                         Dim Tel As String = NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item(kyotuTagValue))
 
-                                        TelT2 = Split(Tel, "-")(1)
+                                        TelT2 = If(Split(Tel, "-").Length > 1, Split(Tel, "-")(1), "")
 
                                         kyotuTag.InnerText = NullReplace.NStr(TelT2)
 
@@ -764,7 +763,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                         Dim Tel As String = NullReplace.NStr(rt_ds_Cmm_Todokede_KomonsakiInfo.Tables("KomonsakiInfo").Rows(0).Item(kyotuTagValue))
 
-                                        TelT3 = Split(Tel, "-")(2)
+                                        TelT3 = If(Split(Tel, "-").Length > 2, Split(Tel, "-")(2), "")
 
                                         kyotuTag.InnerText = NullReplace.NStr(TelT3)
 
@@ -915,7 +914,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                         Dim Tel2 As String = NullReplace.NStr(rt_ds_Office_Info.Tables("OfficeInfo").Rows(0).Item(kyotuTagValue))
 
-                                        TelY2 = Split(Tel2, "-")(1)
+                                        TelY2 = If(Split(Tel2, "-").Length > 1, Split(Tel2, "-")(1), "")
 
                                         kyotuTag.InnerText = NullReplace.NStr(TelY2)
 
@@ -949,7 +948,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                         Dim Tel As String = NullReplace.NStr(rt_ds_Office_Info.Tables("OfficeInfo").Rows(0).Item(kyotuTagValue))
 
-                                        TelT2 = Split(Tel, "-")(1)
+                                        TelT2 = If(Split(Tel, "-").Length > 1, Split(Tel, "-")(1), "")
 
                                         kyotuTag.InnerText = NullReplace.NStr(TelT2)
 
@@ -965,7 +964,7 @@ Partial Public Class frmCmmTodokedeRenkei
 
                                         Dim Tel As String = NullReplace.NStr(rt_ds_Office_Info.Tables("OfficeInfo").Rows(0).Item(kyotuTagValue))
 
-                                        TelT3 = Split(Tel, "-")(2)
+                                        TelT3 = If(Split(Tel, "-").Length > 2, Split(Tel, "-")(2), "")
 
                                         kyotuTag.InnerText = NullReplace.NStr(TelT3)
 
