@@ -177,7 +177,9 @@ Partial Public Class frmCmmTodokedeRenkei
             ' The key must equal the FullName that LoadSubFolders stored for the form folder node,
             ' so this path is built without a trailing backslash.
             CategoryTree.ActiveNode = CategoryTree.GetNodeByKey(TodokedeFolder)
-            CategoryTree.ActiveNode.Selected = True
+            If CategoryTree.ActiveNode IsNot Nothing Then
+                CategoryTree.ActiveNode.Selected = True
+            End If
 
             EditorRadioButton.Focus()
         End If
