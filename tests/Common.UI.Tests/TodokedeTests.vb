@@ -22,6 +22,30 @@ Public Class TodokedeTests
         Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, HojinKojinKbn, FromJigyoNendo, ToJigyoNendo, ParentKbn) " &
              "VALUES (@p0, 2501, '25001', N'届出法人', 0, '2026-04-01', '2027-03-31', 1)", Office)
         Exec("INSERT INTO M_CmmTodokedeFormTaginfo (TodokedeFormID, TodokedeFormTagName, ePAPMasterName, ePAPFieldName, ePAPFieldAttribute) VALUES ('T01010001', N'法人名', 'M_CmmKomonsakiInfo', 'KomonsakiName', 1)")
+        Dim form As XElement = CreateFormFile()
+        Assert.Equal("届出法人", form.Element("OFFICE_NM").Value)
+        Assert.Equal("届出法人", form.Element("kyotutag").Element("法人名").Value)
+    End Sub
+
+    ' A postcode and a phone number stored without hyphens go whole into their first parts, in the
+    ' fixed fields and in a tag field alike; the parts after them stay empty.
+    <Fact>
+    Public Sub APostcodeAndPhoneWithoutHyphensStillGiveTheFormFile()
+        Exec("DELETE FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmJimushoInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmTodokedeFormTaginfo WHERE TodokedeFormID = 'T01010001'")
+        Exec("INSERT INTO M_CmmJimushoInfo (JimushoID, JimushoName) VALUES (@p0, N'H25事務所')", Office)
+        Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, HojinKojinKbn, FromJigyoNendo, ToJigyoNendo, ParentKbn, ZipCode, Tel1) " &
+             "VALUES (@p0, 2501, '25001', N'届出法人', 0, '2026-04-01', '2027-03-31', 1, '1234567', '0312345678')", Office)
+        Exec("INSERT INTO M_CmmTodokedeFormTaginfo (TodokedeFormID, TodokedeFormTagName, ePAPMasterName, ePAPFieldName, ePAPFieldAttribute, ePAPFieldAttribute2) VALUES ('T01010001', N'電話3', 'M_CmmKomonsakiInfo', 'Tel1', 4, 'T3')")
+        Dim form As XElement = CreateFormFile()
+        Assert.Equal({"1234567", "", "0312345678", "", ""},
+                     {"OFFICE_YUUBIN1", "OFFICE_YUUBIN2", "OFFICE_TEL1", "OFFICE_TEL2", "OFFICE_TEL3"}.Select(Function(name) form.Element(name).Value).ToArray())
+        Assert.Equal("", form.Element("kyotutag").Element("電話3").Value)
+    End Sub
+
+    ' Creates the form file of T01010001 for client 25001 as the screen does, and reads it back.
+    Private Shared Function CreateFormFile() As XElement
         ' The screen's Load makes the folder; the form file goes there.
         Dim created As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "JalnorexSoftware", "ePAP", "Temp", "Create.xfd")
         Directory.CreateDirectory(Path.GetDirectoryName(created))
@@ -45,9 +69,7 @@ Public Class TodokedeTests
             RegUtil.SaveSettingString("ePAPFolder", old, "SystemInfo")
         End Try
 
-        Dim form As XElement = XDocument.Load(created).Root
-        Assert.Equal("届出法人", form.Element("OFFICE_NM").Value)
-        Assert.Equal("届出法人", form.Element("kyotutag").Element("法人名").Value)
-    End Sub
+        Return XDocument.Load(created).Root
+    End Function
 
 End Class
