@@ -1,4 +1,5 @@
 Imports Jalnorex.Ixvorio.Framework.Data
+Imports Jalnorex.Ixvorio.Framework.Library
 Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
@@ -37,6 +38,35 @@ Public Class SettingScreenTests
         OpenAndClose("frmCmmFolderSetting", Sub(frm) frm.Controls.Find("txtFolderPath", True)(0).Text = folder)
         Assert.Equal(folder, Scalar("SELECT ExportFolderPath FROM M_CmmJimushoInfo WHERE JimushoID = @p0", Office))
         Assert.True(IO.Directory.Exists(folder))
+    End Sub
+
+    ' Another sign-in holds the output settings' lock: the screen closes by itself and leaves the
+    ' DocuWorks settings, which it never read, as they were.
+    <Fact>
+    Public Sub TheLockedOutputSettingsKeepTheDocuWorksSettings()
+        Exec("INSERT INTO T_FwkExclusion (ExclusionGuid, JimushoID, UserID, NaibuID, SubSystemID, DetailesFuncID, TerminalGuid) VALUES (@p0, @p1, 'admin', 0, 'Cmm', 'UstF', @p2)",
+             Guid.NewGuid().ToString(), Office, Guid.NewGuid().ToString())
+        Dim keys As String() = {"DocuWorksUseKbn", "DocuWorksOutputKbn"}
+        Dim old As String() = keys.Select(Function(key) RegUtil.GetSettingString(key, "SystemInfo")).ToArray()
+        Try
+            For Each key As String In keys
+                RegUtil.SaveSettingString(key, "1", "SystemInfo")
+            Next
+            Using opener As New FormBase With {.UserContext = Ctx()}, timer As Timer = AnswerYes(New List(Of String), DialogResult.OK)
+                FormController.Instance.Open("frmCmmOutputInitChkSettei", opener, Nothing)
+                Dim frm As Form = FormController.Instance.OpenForms.Single(Function(f) f.GetType().Name = "frmCmmOutputInitChkSettei")
+                Dim until As Date = Now.AddSeconds(10)
+                Do Until frm.IsDisposed OrElse Now > until
+                    Application.DoEvents()
+                Loop
+                Assert.True(frm.IsDisposed)
+            End Using
+            Assert.Equal({"1", "1"}, keys.Select(Function(key) RegUtil.GetSettingString(key, "SystemInfo")).ToArray())
+        Finally
+            For i As Integer = 0 To keys.Length - 1
+                RegUtil.SaveSettingString(keys(i), old(i), "SystemInfo")
+            Next
+        End Try
     End Sub
 
     Private Shared Sub OpenAndClose(ByVal formID As String, ByVal edit As Action(Of Form))
