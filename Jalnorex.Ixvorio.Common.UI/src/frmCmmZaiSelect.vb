@@ -196,11 +196,17 @@ Public Class frmCmmZaiSelect
         If txtKomonsakiSelect.Text.Length = 0 Then
             Exit Sub
         End If
-        If Format(CInt(txtKomonsakiSelect.Text), "000") = "000" Then
+        Dim komonsakiCode As Integer
+        Try
+            komonsakiCode = CInt(txtKomonsakiSelect.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            Exit Sub
+        End Try
+        If Format(komonsakiCode, "000") = "000" Then
             Exit Sub
         End If
 
-        If inputToSelectKomonsaki(Format(CInt(txtKomonsakiSelect.Text), "000")) = False Then
+        If inputToSelectKomonsaki(Format(komonsakiCode, "000")) = False Then
             UIUtil.ShowWarningMessage("入力された番号に該当する顧問先は存在しません。", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, False)
             Exit Sub
         End If
