@@ -162,7 +162,6 @@ Partial Public Class frmCmmUserEntryWizardUserPage
                 txtUserID.Text = MyParentForm.UserInfoData.UserID
                 txtUserName.Text = MyParentForm.UserInfoData.UserName
                 txtUserRyakusyo.Text = MyParentForm.UserInfoData.UserNameRyakusyo
-                txtPassword.Text = MyParentForm.UserInfoData.Password
 
                 For i = 0 To cboKomonsakiKeiri.Items.Count - 1
                     If NInt(cboKomonsakiKeiri.Items.Item(i).Value) = NInt(MyParentForm.UserInfoData.KeiriSystemKbn) Then
@@ -460,7 +459,10 @@ Partial Public Class frmCmmUserEntryWizardUserPage
         MyParentForm.UserInfoData.UserID = txtUserID.Text
         MyParentForm.UserInfoData.UserName = txtUserName.Text
         MyParentForm.UserInfoData.UserNameRyakusyo = txtUserRyakusyo.Text
-        MyParentForm.UserInfoData.Password = txtPassword.Text
+        ' When editing, an empty password keeps the stored one.
+        If Not (MyParentForm.IsUpdate AndAlso String.Empty.Equals(txtPassword.Text)) Then
+            MyParentForm.UserInfoData.Password = txtPassword.Text
+        End If
 
         '顧問先経理が見えている時は選択されている値から取得
         If cboKomonsakiKeiri.Visible Then
@@ -564,13 +566,13 @@ Partial Public Class frmCmmUserEntryWizardUserPage
             IsValid = False
 
             'パスワードが必須
-        ElseIf String.Empty.Equals(txtPassword.Text) Then
+        ElseIf String.Empty.Equals(txtPassword.Text) AndAlso Not MyParentForm.IsUpdate Then
 
             UIUtil.ShowMessage(UserContext, "Cmm_User_InputPassword", "", "", "", "", "", "")
             txtPassword.SetError()
             txtPassword.Focus()
             IsValid = False
-        ElseIf Not System.Text.RegularExpressions.Regex.IsMatch(txtPassword.Text, "^[a-zA-Z0-9]+$") Then
+        ElseIf Not String.Empty.Equals(txtPassword.Text) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(txtPassword.Text, "^[a-zA-Z0-9]+$") Then
             '半角英数字以外の時
 
             UIUtil.ShowMessage(UserContext, "Cmm_User_NotEisuuPassword", "", "", "", "", "", "")
