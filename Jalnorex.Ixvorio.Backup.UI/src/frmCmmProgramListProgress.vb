@@ -1462,29 +1462,34 @@ Public Class frmCmmProgramListProgress
         PrvObjEsmPrgDlog.Show()
 
 
-        ' This runs until the thread is aborted: the bar steps from 1 to 10 every 500 ms and
-        ' starts over when Message changes.
-        While True
-            For intLoops = 0 To 10
+        Try
+            ' This runs until the thread is aborted: the bar steps from 1 to 10 every 500 ms and
+            ' starts over when Message changes.
+            While True
+                For intLoops = 0 To 10
 
-                If strDummy <> PrvObjEsmPrgDlog.Message Then
+                    If strDummy <> PrvObjEsmPrgDlog.Message Then
 
-                    strDummy = PrvObjEsmPrgDlog.Message
+                        strDummy = PrvObjEsmPrgDlog.Message
 
-                    Exit For
+                        Exit For
 
-                Else
+                    Else
 
-                    PrvObjEsmPrgDlog.Value = intLoops + 1
-                    Application.DoEvents()
-                    Thread.Sleep(500)
+                        PrvObjEsmPrgDlog.Value = intLoops + 1
+                        Application.DoEvents()
+                        Thread.Sleep(500)
 
 
-                End If
+                    End If
 
-            Next
+                Next
 
-        End While
+            End While
+        Finally
+            ' The dialog is disposed on the thread that showed it.
+            PrvObjEsmPrgDlog.Dispose()
+        End Try
     End Sub
 
     ''' <summary>プログレスバーを表示するためのメソッドをスレッドで開始</summary>
