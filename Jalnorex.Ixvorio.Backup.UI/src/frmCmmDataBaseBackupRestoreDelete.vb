@@ -1684,6 +1684,8 @@ Loop_End:
                 End If
 
             Else
+                ' GetDriveType needs the root with its trailing backslash, e.g. "D:\" for "D:".
+                If Not ArgChkDrv.EndsWith("\") Then ArgChkDrv = ArgChkDrv & "\"
                 'ドライブの種類を取得
                 Select Case GetDriveType(ArgChkDrv)
                     Case 3
