@@ -355,16 +355,17 @@ Partial Public Class frmCmmKojinMenu
             End If
 
             ' Checkboxes mirror the final permission result. This replaces any Enabled value set
-            ' in the completion block. It runs before the client deadline check, so that check
+            ' in the completion block, except that the finance and payroll boxes keep a disabled
+            ' state set there. It runs before the client deadline check, so that check
             ' leaves the checkboxes as they are.
-            Me.chkZai.Enabled = Me.btnZai.Enabled
+            Me.chkZai.Enabled = Me.btnZai.Enabled AndAlso Me.chkZai.Enabled
             Me.chkGsk.Enabled = Me.btnGsk.Enabled
             Me.chkKoj.Enabled = Me.btnKoj.Enabled
             Me.chkKkt.Enabled = Me.btnKkt.Enabled
             Me.chkShz.Enabled = Me.btnShz.Enabled
             Me.chkNen.Enabled = Me.btnNen.Enabled
             Me.chkHcs.Enabled = Me.btnHcs.Enabled
-            Me.chkKyu.Enabled = Me.btnKyu.Enabled
+            Me.chkKyu.Enabled = Me.btnKyu.Enabled AndAlso Me.chkKyu.Enabled
 
             '顧問先ユーザの場合は、押下できないボタンを活性化にしない
             If AccessController.Instance.IsKomonsakiUser(Me.UserContext, Me.UserContext.User.UserID) = True Then
