@@ -698,8 +698,8 @@ Public Class frmCmmCloudKigyoMenu
             ''詳細操作パネル機能なし
             CommonUIUtil.UpdateUserContext(m_initialUserContext, uclBaseHeader, Nothing)
 
-            ' The Using block disposes the wizard. On Cancel the method returns and UserContext
-            ' keeps the copy built inside this block, because nothing here restores it.
+            ' The Using block disposes the wizard. On Cancel UserContext is restored from
+            ' backupUserContext and the method returns.
             Using getkanryo As New frmCmmTransferWizard()
 
                 UserContext = FormController.Instance.Copy2NewUserContext(m_initialUserContext)
@@ -716,6 +716,8 @@ Public Class frmCmmCloudKigyoMenu
                 ' The value is 1 for a corporate client and 2 otherwise.
                 getkanryo.CallGyomuShoriMenu = If(Me.IsHojinKomonsaki(Me.UserContext), 1, 2)
                 If FormController.Instance.ShowDialog(getkanryo, Me) = Windows.Forms.DialogResult.Cancel Then
+                    UserContext = FormController.Instance.Copy2NewUserContext(backupUserContext)
+                    uclBaseHeader.RedrawByContextData()
                     Exit Sub
                 End If
             End Using

@@ -182,8 +182,13 @@ Partial Public Class frmCmmHojinMenu
             uclBaseHeader.RedrawByContextData()
             frm.CallGyomuShoriMenu = 1
             Dim rc As DialogResult = FormController.Instance.ShowDialog(frm, Me)
-            ' On Cancel nothing is reloaded and the checkboxes keep their state.
-            If (rc = Windows.Forms.DialogResult.Cancel) Then Exit Sub
+            ' On Cancel nothing is reloaded and the checkboxes keep their state. The context is
+            ' restored from clsUserContext.
+            If (rc = Windows.Forms.DialogResult.Cancel) Then
+                UserContext = FormController.Instance.Copy2NewUserContext(clsUserContext)
+                uclBaseHeader.RedrawByContextData()
+                Exit Sub
+            End If
 
             Try
                 progressForm = New JalnorexProgressDialog
