@@ -69,6 +69,19 @@ Public Class SettingScreenTests
         End Try
     End Sub
 
+    ' A path left blank: closing asks once whether to leave without editing, and Yes closes.
+    <Fact>
+    Public Sub TheFolderSettingLeftBlankAsksOnceOnClose()
+        Dim shown As New List(Of String)
+        Using opener As New FormBase With {.UserContext = Ctx()}, timer As Timer = AnswerYes(shown)
+            FormController.Instance.Open("frmCmmFolderSetting", opener, Nothing)
+            Dim frm As Form = FormController.Instance.OpenForms.OfType(Of frmCmmFolderSetting)().Single()
+            Find(frm, "txtFolderPath").Text = ""
+            frm.Close()
+        End Using
+        Assert.Equal({"フォルダが指定されていません。" & vbCrLf & "編集をキャンセルして画面を閉じますか？"}, shown.ToArray())
+    End Sub
+
     Private Shared Sub OpenAndClose(ByVal formID As String, ByVal edit As Action(Of Form))
         Using opener As New FormBase With {.UserContext = Ctx()}, timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()

@@ -38,6 +38,15 @@ Public Class UserWizardTests
         Assert.Equal(1, Exec("SELECT COUNT(*) FROM T_FwkFuncPermission WHERE JimushoID = @p0 AND UserID = 'w22' AND FuncID = 'NewF'"))
     End Sub
 
+    ' The wizard's Windows account, asked for while no window of the program is active: the account tool
+    ' still runs, and its refusal (stubs/Programs/ePAPUsers: no Windows accounts here) is the message.
+    <Fact>
+    Public Sub TheWindowsAccountIsAskedForWithNoActiveWindow()
+        Pap05Main.Program.ImportRegistry(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.reg"))
+        Assert.Null(Form.ActiveForm)
+        Assert.Equal("Windowsユーザに登録できませんでした。" & vbCrLf, CommonUIUtil.AddWindowsAccount(False, "w22", "abc123", "Wizard 22", False))
+    End Sub
+
     Private Shared Function Exec(ByVal sql As String) As Integer
         Using con As SqlConnection = Connection.Create("Pap05DB")
             con.Open()
