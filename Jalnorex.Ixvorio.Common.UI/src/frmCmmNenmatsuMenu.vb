@@ -1323,9 +1323,11 @@ Public Class frmCmmNenmatsuMenu
                     '業務メニュー（顧問メニュー）から呼び出されたと判断する
                     BaseForm.CallGyomuShoriMenu = 3
                     Dim rDia As DialogResult = FormController.Instance.ShowDialog(BaseForm, Me, Nothing)
-                    ' Cancelling the wizard leaves the menu on the old year, and the Finally
-                    ' block still resets the cursor.
+                    ' Cancelling the wizard leaves the menu on the old year with its context
+                    ' restored from tmpUserContext, and the Finally block still resets the cursor.
                     If rDia = Windows.Forms.DialogResult.Cancel Then
+                        Me.UserContext = FormController.Instance.Copy2NewUserContext(tmpUserContext)
+                        Me.uclBaseHeader.RedrawByContextData()
                         Exit Sub
                     End If
 
