@@ -246,8 +246,8 @@ Public Class frmCmmClientConnectInfo
                     'e-PAPログイン情報テーブルのデータを削除する
                     Dim clientLogin As New FwkLoginLogicGW
                     ' This runs even if KillProcess found or killed nothing. An error in
-                    ' KillProcess is logged and rethrown, so this is skipped. The login record is removed by
-                    ' terminal GUID from column 7.
+                    ' KillProcess is logged and rethrown, so this is skipped. The login record
+                    ' is removed by terminal GUID from column 7.
                     clientLogin.DeleteLoginUser(Me.UserContext, ter)
 
                     ''''''''''''
