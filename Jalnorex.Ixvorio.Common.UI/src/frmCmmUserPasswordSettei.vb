@@ -247,7 +247,7 @@ Public Class frmCmmUserPasswordSettei
                 Return True
             End If
 
-            If txtPreviousPassword.Text.ToUpper <> UserInfo.Password.ToUpper Then
+            If txtPreviousPassword.Text <> UserInfo.Password Then
                 If UIUtil.ShowErrorMessage("変更前パスワードが違います。" & vbCrLf & "変更を取り消して終了しますか？", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = DialogResult.Yes Then 'これで落ちないようにしている。
                     Return True
                 Else
@@ -288,7 +288,7 @@ Public Class frmCmmUserPasswordSettei
                 End If
             End If
 
-            If txtChangePassword.Text.ToUpper = txtPassword.Text.ToUpper Then
+            If txtChangePassword.Text = txtPassword.Text Then
             Else
                 If UIUtil.ShowErrorMessage("変更後パスワードと確認用パスワードが異なります再度入力して下さい。" & vbCrLf & _
                                            "変更を取り消して終了しますか？", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = DialogResult.Yes Then
