@@ -99,19 +99,19 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
         Try
             Con = Connection.Create("Pap05DB")
             Con.Open()
-            ' The user master row and login permission rows are deleted by calls not given Con
-            ' and Tran. Only the steps that take Con and Tran share its commit or rollback.
+            ' Every step, the user master row and login permission rows included, shares
+            ' Tran's commit or rollback.
             Tran = Con.BeginTransaction
 
             '--ユーザー差し替えは入出力状況はすでに削除済
             'Mod Start 2012/05/17 [委任状住所者紐付作業]
-            ResultData = UserInfoDac.DeleteUserSettei(User, DeleteID)
+            ResultData = UserInfoDac.DeleteUserSettei(Con, Tran, User, DeleteID)
             messageBoardLogic.DeleteUser(User, DeleteID, Con, Tran)
 
             CmmSideMenuInfoDac.DeleteInfo(User.JimushoID, DeleteID, Con, Tran, 0)
 
             'ログイン権限テーブルの削除を行う
-            UserInfoDac.DeleteUserPermission(User, DeleteID, Nothing, Nothing)
+            UserInfoDac.DeleteUserPermission(User, DeleteID, Con, Tran)
 
 
             logic = InstanceUtil.CreateInstance("GyomuShoribo.BusinessLogic.dll", "CmmGyomuShoriboCommonLogic", Nothing)

@@ -161,9 +161,9 @@ Namespace DataAccess
             Return result
         End Function
 
-        Public Function DeleteUserSettei(ByVal user As UserContextData, ByVal userID As String) As UserSetteiResultData
+        Public Function DeleteUserSettei(ByVal con As SqlConnection, ByVal trans As SqlTransaction, ByVal user As UserContextData, ByVal userID As String) As UserSetteiResultData
             Dim result As New UserSetteiResultData
-            Dim count As Integer = ExecDelete("DELETE FROM M_FwkUser WHERE JimushoID = @JimushoID AND UserID = @UserID", UserParams(user.JimushoID, userID), 0)
+            Dim count As Integer = ExecDelete(con, trans, "DELETE FROM M_FwkUser WHERE JimushoID = @JimushoID AND UserID = @UserID", UserParams(user.JimushoID, userID), 0)
             result.Code = If(count > 0, 0, 1)
             Return result
         End Function
