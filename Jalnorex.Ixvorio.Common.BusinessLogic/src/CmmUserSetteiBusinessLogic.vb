@@ -18,12 +18,18 @@ Public Class CmmUserSetteiBusinessLogic : Inherits BusinessLogicBase
     Public Function SetUserSettei(ByVal user As UserContextData, ByVal UpdateUser As UserSetteiData) As UserSetteiResultData
         Dim ResultData As New UserSetteiResultData
         Dim UserInfoDac As New UserInfoDac
-        ' No connection is passed. The user update and the permission update, keyed by the new
-        ' and previous IDs, run as separate database calls.
-        ResultData = UserInfoDac.SetUserSettei(user, UpdateUser)
+        ' The user update and the permission update, keyed by the new and previous IDs, share
+        ' one transaction; left uncommitted by a failure, it is rolled back when disposed.
+        Using Con As SqlClient.SqlConnection = Connection.Create("Pap05DB")
+            Con.Open()
+            Using Tran As SqlClient.SqlTransaction = Con.BeginTransaction
+                ResultData = UserInfoDac.SetUserSettei(Con, Tran, user, UpdateUser)
 
-        'ログイン権限テーブルの更新を行う
-        UserInfoDac.UpdateUserPermission(user, UpdateUser.UserID, UpdateUser.MotoUserID, Nothing, Nothing)
+                'ログイン権限テーブルの更新を行う
+                UserInfoDac.UpdateUserPermission(user, UpdateUser.UserID, UpdateUser.MotoUserID, Con, Tran)
+                Tran.Commit()
+            End Using
+        End Using
 
         Return ResultData
     End Function
