@@ -33,7 +33,8 @@ Public Class frmCmmePAPJohmonMaintenance
         Dim userSetteiLogic As New CmmUserSetteiBusinessLogicGW
         'ユーザ設定をDBから取得
         Dim uSData As UserSetteiData = userSetteiLogic.GetUserPasswordChange(Me.UserContext)
-        ' Without user settings the load stops here, and JohData is never loaded.
+        ' Without user settings the load stops here, and JohData is never loaded; the handlers
+        ' below then leave it alone.
         If uSData Is Nothing Then
             Exit Sub
         End If
@@ -69,6 +70,7 @@ Public Class frmCmmePAPJohmonMaintenance
     ''' FingerInfoテーブルの更新
     ''' </summary>
     Private Sub FingerInfoUpdate()
+        If JohData Is Nothing Then Exit Sub
         Dim userLogic As New FwkJomonLogicGW
 
         ' Templates come from JohData but comments come from the ten text boxes. Any save
@@ -165,6 +167,7 @@ Public Class frmCmmePAPJohmonMaintenance
     ''' nothing is saved.
     ''' </summary>
     Private Sub Test()
+        If JohData Is Nothing Then Exit Sub
 
         Dim Informationfingerveins As String = ""
         ' Only the checked slot's template is tested. Because each check overwrites the last, the
@@ -309,6 +312,7 @@ Public Class frmCmmePAPJohmonMaintenance
     ''' Captures a template into the selected slot and saves it together with all comments.
     ''' </summary>
     Private Sub Start()
+        If JohData Is Nothing Then Exit Sub
         Dim FingerLogic As New FwkJomonLogicGW
 
         ' Every template returned by GetJomonList is sent with the capture request, not just this
@@ -603,6 +607,7 @@ Public Class frmCmmePAPJohmonMaintenance
     ''' FingerinfoSet reads the slot as unregistered. The row is saved at once.
     ''' </summary>
     Private Sub JalnorexFunctionControl1_F8KeyDown() Handles JalnorexFunctionControl1.F8KeyDown
+        If JohData Is Nothing Then Exit Sub
         Dim recodresult As DialogResult = UIUtil.ShowConfirmMessage("選択された指情報を削除します。よろしいですか？", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, False)
         If recodresult <> Windows.Forms.DialogResult.OK Then
             Exit Sub
@@ -683,8 +688,8 @@ Public Class frmCmmePAPJohmonMaintenance
     End Sub
 
     ''' <summary>
-    ''' Every close path saves the row, which writes whatever comments are in the text boxes at that
-    ''' moment.
+    ''' Every close path saves the row once it was loaded, which writes whatever comments are in the
+    ''' text boxes at that moment.
     ''' </summary>
     Private Sub frmCmmePAPJohmonMaintenance_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         FingerInfoUpdate()
