@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports System.Xml.Linq
 Imports Jalnorex.Ixvorio.Framework.Data
 Imports Jalnorex.Ixvorio.Framework.Library
+Imports Jalnorex.Ixvorio.Framework.UI
 Imports Xunit
 
 ''' <summary>
@@ -42,6 +43,30 @@ Public Class TodokedeTests
         Assert.Equal({"1234567", "", "0312345678", "", ""},
                      {"OFFICE_YUUBIN1", "OFFICE_YUUBIN2", "OFFICE_TEL1", "OFFICE_TEL2", "OFFICE_TEL3"}.Select(Function(name) form.Element(name).Value).ToArray())
         Assert.Equal("", form.Element("kyotutag").Element("電話3").Value)
+    End Sub
+
+    ' An export folder setting that names a file leaves the client's form folder unmade: 作成済みの
+    ' 帳表を呼び出す then shows an empty library tree.
+    <Fact>
+    Public Sub TheLibraryOpensEmptyWhenTheFormFolderCannotBeMade()
+        Dim export As String = Path.Combine(Path.GetTempPath(), "TestH25-export-file")
+        File.WriteAllText(export, "")
+        Exec("DELETE FROM M_CmmKomonsakiInfo WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_CmmJimushoInfo WHERE JimushoID = @p0", Office)
+        Exec("INSERT INTO M_CmmJimushoInfo (JimushoID, JimushoName, ExportFolderPath) VALUES (@p0, N'H25事務所', @p1)", Office, export)
+        Exec("INSERT INTO M_CmmKomonsakiInfo (JimushoID, NaibuID, KomonsakiID, KomonsakiName, HojinKojinKbn, FromJigyoNendo, ToJigyoNendo, ParentKbn) " &
+             "VALUES (@p0, 2501, '25001', N'届出法人', 0, '2026-04-01', '2027-03-31', 1)", Office)
+        Dim ctx As UserContextData = AdminContext(Office)
+        ctx.Komonsaki.KomonsakiID = "25001"
+        ctx.Komonsaki.NaibuID = 2501
+        Using opener As New FormBase With {.UserContext = ctx}, timer As Timer = AnswerYes(New List(Of String), DialogResult.No)
+            opener.Show()
+            FormController.Instance.Open("frmCmmTodokedeRenkei", opener, Nothing)
+            Dim frm As Form = FormController.Instance.OpenForms.Single(Function(f) f.Name = "frmCmmTodokedeRenkei")
+            DirectCast(Find(frm, "EditorRadioButton"), RadioButton).Checked = True
+            Assert.Equal(0, DirectCast(Find(frm, "CategoryTree"), Infragistics.Win.UltraWinTree.UltraTree).Nodes.Count)
+            frm.Close()
+        End Using
     End Sub
 
     ' Creates the form file of T01010001 for client 25001 as the screen does, and reads it back.
