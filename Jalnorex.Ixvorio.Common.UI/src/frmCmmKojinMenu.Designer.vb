@@ -641,7 +641,7 @@ Partial Class frmCmmKojinMenu
         Me.btnKomonsakiLibrary.ButtonStyle = Infragistics.Win.UIElementButtonStyle.Borderless
         Me.btnKomonsakiLibrary.ExecuteEnterClick = False
         Me.btnKomonsakiLibrary.Font = New System.Drawing.Font("ＭＳ ゴシック", 11.0!, System.Drawing.FontStyle.Bold)
-        Me.btnKomonsakiLibrary.FormID = "frmCmmMyNumberKanriJTMenu"
+        Me.btnKomonsakiLibrary.FormID = "frmCmmKomonsakiLibrary"
         btnKomonsakiLibraryのHotTrackAppearance.ImageBackground = Global.Jalnorex.Ixvorio.Common.UI.My.Resources.Resources.kojin_on_25
         Me.btnKomonsakiLibrary.HotTrackAppearance = btnKomonsakiLibraryのHotTrackAppearance
         Me.btnKomonsakiLibrary.Location = New System.Drawing.Point(16, 216)
