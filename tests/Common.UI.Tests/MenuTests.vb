@@ -134,6 +134,22 @@ Public Class MenuTests
         Assert.True(CBool(Scalar("SELECT ShorijokyoKbn FROM M_CmmKomonsakiShoriKbn WHERE JimushoID = @p0 AND NaibuID = 2101 AND SubSystemID = 'Zai'", Office)))
     End Sub
 
+    <Fact>
+    Public Sub AConversionThatFailsOnTheTopMenusLoadClearsTheFlagAndClosesItsProgress()
+        Exec("DELETE FROM M_FwkConvertManagement WHERE JimushoID = @p0", Office)
+        Exec("DELETE FROM M_FwkSystemInfo WHERE JimushoID = @p0", Office)
+        Exec("INSERT INTO M_FwkSystemInfo (JimushoID, ConvertFlg) VALUES (@p0, 0)", Office)
+        Exec("INSERT INTO M_FwkConvertManagement (JimushoID, ConvertID, ConvertName, ConvertDllName, ConvertLogicClassName, ConvertMethodName, SubSystemID, SubSystemVersion, ConvertFlg, ConvertOrder) " &
+             "VALUES (@p0, 1, N'試験', 'NoSuchConvert.dll', 'NoSuchConvertLogic', 'Convert', 'Cmm', 1, 0, 1)", Office)
+        Pap05Main.Program.ImportRegistry(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.reg"))
+        Using menu As New frmCmmTopMenu With {.UserContext = Ctx()}
+            ' The conversion's assembly is not found: the load fails.
+            Assert.ThrowsAny(Of Exception)(Sub() Handler(menu, "frmTopMenu_Load", Nothing, EventArgs.Empty))
+        End Using
+        Assert.False(CBool(Scalar("SELECT ConvertFlg FROM M_FwkSystemInfo WHERE JimushoID = @p0", Office)))
+        Assert.Empty(Application.OpenForms.OfType(Of JalnorexProgressDialog)())
+    End Sub
+
     Private Shared Function Ctx() As UserContextData
         Return AdminContext(Office)
     End Function
