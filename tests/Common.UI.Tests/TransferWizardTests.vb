@@ -5,7 +5,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The fiscal-year rollover wizard (frmCmmTransferWizard) of office TestH64W, not shown: its client
-''' list of several clients, built as the wizard builds it on the year-end adjustment step.
+''' list of several clients, built as the wizard builds it on the year-end adjustment step, and the
+''' locks it keeps when clients picked on the client selection are held by another sign-in.
 ''' </summary>
 Public Class TransferWizardTests
 
@@ -32,6 +33,39 @@ Public Class TransferWizardTests
             Handler(wizard, "m_wizard_CheckChange", "Hcs", True)
             Assert.EndsWith("－", shown)
             Assert.Equal(shown, sheet(4, 0).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientsOfTwoFamiliesDroppedForOthersLocksLeaveOnlyTheKeptClientLocked()
+        Exec("DELETE FROM T_FwkExclusion WHERE JimushoID = @p0", Office)
+        ' Another sign-in rolls over the two children.
+        For Each child As Integer In {6412, 6415}
+            Exec("INSERT INTO T_FwkExclusion (ExclusionGuid, JimushoID, UserID, NaibuID, SubSystemID, DetailesFuncID, TerminalGuid) VALUES (@p1, @p0, 'other', @p2, 'Cmm', 'SnkF', 'elsewhere')", Office, Guid.NewGuid().ToString(), child)
+        Next
+        Dim shown As New List(Of String)
+        Using wizard As New frmCmmTransferWizard With {.UserContext = AdminContext(Office)}, boxes As Timer = AnswerYes(shown, DialogResult.OK), timer As New Timer With {.Interval = 100}
+            ' Picked on the client selection: family 6411 (child 6412), the single client 6413 and
+            ' family 6414 (child 6415).
+            AddHandler timer.Tick, Sub()
+                                       Dim selection = Application.OpenForms.OfType(Of frmCmmKomonsakiSelect)().FirstOrDefault()
+                                       If selection Is Nothing Then Return
+                                       timer.Stop()
+                                       For Each c As Integer() In {({6411, 0}), ({6412, 6411}), ({6413, -1}), ({6414, 0}), ({6415, 6414})}
+                                           Dim ctx As UserContextData = AdminContext(Office)
+                                           ctx.Komonsaki.NaibuID = c(0)
+                                           ctx.Komonsaki.KomonsakiID = CStr(c(0))
+                                           selection.KomonsakiSelectCollection.Add(ctx)
+                                           selection.KomonsakiGroupCollection.Add(New Common.Data.KomonsakiGroupData With {.NaibuID = c(0), .FukusuJigyoKbn = c(1) >= 0, .ParentKbn = c(1) = 0, .ParentNaibuID = Math.Max(c(1), 0)})
+                                       Next
+                                       selection.DialogResult = DialogResult.OK
+                                   End Sub
+            timer.Start()
+            Handler(wizard, "CallKomonsakiSelect", "H", True)
+            ' The client carried on keeps its lock and its share; the dropped families hold none.
+            Dim held As String = "SELECT COUNT(*) FROM T_FwkExclusion WHERE JimushoID = @p0 AND UserID = 'admin'"
+            Assert.Equal(2, CInt(Scalar(held, Office)))
+            Assert.Equal(2, CInt(Scalar(held & " AND (NaibuID = 6413 OR DetailesFuncID = '6413')", Office)))
         End Using
     End Sub
 
