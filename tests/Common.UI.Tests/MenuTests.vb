@@ -7,7 +7,8 @@ Imports Xunit
 ''' Client selection and a client menu on the display, joined as the top menu joins them (office
 ''' TestH21): the filters of frmCmmKomonsakiSelect (its staff combo is filled by data binding) and
 ''' the client its F10 writes to the opener's context; frmCmmHojinMenu saving its completion flags
-''' on close; the history cell of the info menu's version screen.
+''' on close; the history cell of the info menu's version screen; a conversion that fails on the
+''' top menu's load.
 ''' </summary>
 Public Class MenuTests
 
