@@ -105,11 +105,9 @@ Public Class FwkSaibanUpdateDac
             If RetDs IsNot Nothing Then
                 RetDs = Nothing
             End If
-            ' A passed-in connection is closed here even when the update succeeds, so the caller
-            ' cannot keep using con or trans afterwards. Setting con to Nothing only clears this
-            ' method's ByVal copy.
+            ' A passed-in connection belongs to the caller and stays open, so the caller can go on
+            ' with con and commit trans. Setting con to Nothing only clears this method's ByVal copy.
             If con IsNot Nothing Then
-                con.Close()
                 con = Nothing
             End If
         End Try

@@ -95,7 +95,7 @@ Public Class FwkSystemControlDac
                     Optional ByVal trans As SqlClient.SqlTransaction = Nothing, _
                     Optional ByVal DataVersion As Integer = Nothing) As FwkSystemControlData
         ' When con is given, the read runs on the caller's connection and transaction, so it sees
-        ' that transaction's uncommitted changes. Unlike UpdateSaibanList, this method leaves the
+        ' that transaction's uncommitted changes. Like UpdateSaibanList, this method leaves the
         ' connection open for the caller.
         Dim SysCtlData As New FwkSystemControlData
         Dim SqlParams As New DacBase.ParameterCollection

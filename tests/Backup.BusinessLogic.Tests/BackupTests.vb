@@ -1,6 +1,9 @@
+Imports System.Data.SqlClient
 Imports System.IO
 Imports Jalnorex.Ixvorio.Backup.Data
+Imports Jalnorex.Ixvorio.Backup.DataAccess
 Imports Jalnorex.Ixvorio.Backup.UI.ServiceGateway
+Imports Jalnorex.Ixvorio.Framework.DataAccess
 Imports Jalnorex.Ixvorio.Framework.Library
 Imports Xunit
 
@@ -108,6 +111,20 @@ Public Class BackupTests
         Assert.Equal(1, CInt(count))
         Dim written As DataRow() = gw.GetAllDataHistory(Db.Ctx()).DataHistoryDS.Tables(0).Select("JimushoID = '" & Db.Office & "'")
         Assert.Equal("データベースのバックアップ", written(0)("KomonsakiName"))
+    End Sub
+
+    ''' <summary>The restore's internal-ID counter raised on the caller's connection and transaction is kept when the caller commits.</summary>
+    <Fact>
+    Public Sub CounterRaisedInTheCallersTransactionIsCommitted()
+        Db.Exec("DELETE FROM M_FwkSaibanList WHERE JimushoID = @p0", Db.Office)
+        Db.Exec("INSERT INTO M_FwkSaibanList (JimushoID, NumberKey, CurrentNumber) VALUES (@p0, 'NaibuID', 120)", Db.Office)
+        Using con As SqlConnection = Connection.Create("Pap05DB")
+            con.Open()
+            Dim trans As SqlTransaction = con.BeginTransaction()
+            Assert.True(New FwkSaibanUpdateDac().UpdateSaibanList(Db.Ctx(), 150, con, trans))
+            trans.Commit()
+        End Using
+        Assert.Equal(150, CInt(Db.Exec("SELECT CurrentNumber FROM M_FwkSaibanList WHERE JimushoID = @p0 AND NumberKey = 'NaibuID'", Db.Office)))
     End Sub
 
 End Class
