@@ -112,9 +112,9 @@ namespace Jalnorex.Ixvorio.Pckaikei.Data
 		/// <returns></returns>
 		public void Remove(PckaikeiShiwakeDtl value)
 		{
-			// Goes through InnerList, so OnRemoveComplete is not raised and the item is not put on
-			// the delete list; only IList.Remove or RemoveAt do that.
-			this.InnerList.Remove(value);
+			// Goes through List, as RemoveAt does, so OnRemoveComplete marks the item deleted and
+			// puts a saved one on the delete list.
+			this.List.Remove(value);
 		}
 
 		/// <summary>

@@ -184,5 +184,18 @@ namespace Pckaikei.BusinessLogic.Tests
                 Assert.Equal(2, table.Rows.Count);
             }
         }
+
+        /// <summary>A saved part removed from its rule by Remove is marked deleted and kept for the save to delete.</summary>
+        [Fact]
+        public void SavedPartRemovedIsKeptOnTheDeleteList()
+        {
+            PckaikeiShiwakeDefText text = new PckaikeiShiwakeDefText(1001, 36);
+            PckaikeiShiwakeDtl saved = Part(1, null);
+            saved.ResetDataState();
+            text.DtlList.Add(saved);
+            text.DtlList.Remove(saved);
+            Assert.Equal(PckaikeiDataStateEnum.Delete, saved.DataState);
+            Assert.Same(saved, text.DtlList.DeleteList[0]);
+        }
     }
 }
