@@ -177,13 +177,22 @@ namespace Jalnorex.Ixvorio.Pckaikei.BusinessLogic
         /// <param name="packageDef">パッケージ定義</param>
         public void InsertPackageAll(UserContextData userContext, PckaikeiPackageDef packageDef)
         {
-            // Details are inserted before the header, and each call runs on its own with no shared
-            // transaction. A failure partway leaves the details already written.
-            foreach (DataRow row in packageDef.DataSource.Rows)
+            // Details are inserted before the header, all in one transaction. A failure partway
+            // rolls back the details already written.
+            using (SqlConnection con = Connection.Create("Pap05DB"))
             {
-                InsertPackageDtl(userContext, packageDef.PackageID, row);
+                con.Open();
+                using (SqlTransaction tran = con.BeginTransaction())
+                {
+                    PckaikeiPackageQueryDac packageDac = new PckaikeiPackageQueryDac();
+                    foreach (DataRow row in packageDef.DataSource.Rows)
+                    {
+                        packageDac.InsertPackageDtl(userContext, packageDef.PackageID, row, con, tran);
+                    }
+                    packageDac.InsertPackageDef(userContext, packageDef, con, tran);
+                    tran.Commit();
+                }
             }
-            InsertPackageDef(userContext, packageDef);
         }
 
         /// <summary>
@@ -193,8 +202,8 @@ namespace Jalnorex.Ixvorio.Pckaikei.BusinessLogic
         /// <param name="packageDef">パッケージ定義</param>
         public void DeletePackageAll(UserContextData userContext, PckaikeiPackageDef packageDef)
         {
-            // Details are deleted before the header, again without a transaction around the whole
-            // set.
+            // Details are deleted before the header, each call on its own, without a transaction
+            // around the whole set.
             foreach (DataRow row in packageDef.DataSource.Rows)
             {
                 DeletePackageDtl(userContext, packageDef.PackageID, row);

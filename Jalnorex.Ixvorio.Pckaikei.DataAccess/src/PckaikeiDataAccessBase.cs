@@ -56,13 +56,16 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
         /// </summary>
         /// <param name="tableName">テーブル名</param>
         /// <param name="parameters">パラメータ</param>
+        /// <param name="con">呼び出し元のコネクション（省略時は単独で確認）</param>
+        /// <param name="tran">呼び出し元のトランザクション</param>
         /// <returns>true:存在　false:存在しない</returns>
-        protected bool ExistRecord(string tableName, DacBase.ParameterCollection parameters)
+        protected bool ExistRecord(string tableName, DacBase.ParameterCollection parameters, System.Data.SqlClient.SqlConnection con = null, System.Data.SqlClient.SqlTransaction tran = null)
         {
             StringBuilder sql = new StringBuilder();
             
-            // The count query runs through the base class on its own, without the connection or
-            // transaction of this class.
+            // Without con, the count query runs through the base class on its own, without the
+            // connection or transaction of this class; with con, it runs in the caller's
+            // transaction and so sees the rows that transaction has written.
             sql.Append("SELECT COUNT(*) FROM ").Append(tableName);
 
             string where = string.Empty;
@@ -81,7 +84,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
 
             // COUNT(*) returns an int in SQL Server, so the cast holds. Any matching row makes
             // this true.
-            return ((int)this.ExecScalar(sql.ToString(), parameters, 0) > 0);
+            return ((int)this.ExecScalar(con, tran, sql.ToString(), parameters, 0) > 0);
         }
 
         /// <summary>

@@ -83,7 +83,9 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
 		/// パッケージ定義登録
 		/// </summary>
 		/// <param name="packageDef">パッケージ定義</param>
-		public void InsertPackageDef(UserContextData userContext, PckaikeiPackageDef packageDef)
+		/// <param name="con">呼び出し元のコネクション（省略時は単独で登録）</param>
+		/// <param name="tran">呼び出し元のトランザクション</param>
+		public void InsertPackageDef(UserContextData userContext, PckaikeiPackageDef packageDef, SqlConnection con = null, SqlTransaction tran = null)
 		{
 			string sql;
 			ParameterCollection parameterCollection;
@@ -97,7 +99,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
 
 				// The duplicate check is made on PackageID alone, before the office ID is added to
 				// the parameters.
-				if(ExistRecord("M_CmmPckaikeiPackageDef", parameterCollection))
+				if(ExistRecord("M_CmmPckaikeiPackageDef", parameterCollection, con, tran))
 				{
 					throw new Exception(PckaikeiMessage.Message("E008",
 						"会計パッケージ定義"));
@@ -117,7 +119,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
 				}			
 				sql = PckaikeiDacUtil.MakeSimpleInsertQuery("M_CmmPckaikeiPackageDef", names);
 			
-				ExecInsert(sql, parameterCollection);
+				ExecInsert(con, tran, sql, parameterCollection);
 			}
 			catch(Exception ex)
 			{
@@ -273,7 +275,9 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
         /// </summary>
         /// <param name="packageID">パッケージID</param>
         /// <param name="row">登録対象の行</param>
-        public void InsertPackageDtl(UserContextData userContext, int packageID, DataRow row)
+        /// <param name="con">呼び出し元のコネクション（省略時は単独で登録）</param>
+        /// <param name="tran">呼び出し元のトランザクション</param>
+        public void InsertPackageDtl(UserContextData userContext, int packageID, DataRow row, SqlConnection con = null, SqlTransaction tran = null)
         {
             try
             {
@@ -285,7 +289,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 parameterCollection.Add("@TorikomiFileColumnNumber", row[columnName]);
 
                 // The duplicate check uses package ID and column number only.
-                if (ExistRecord("M_CmmPckaikeiPackageDefDtl", parameterCollection))
+                if (ExistRecord("M_CmmPckaikeiPackageDefDtl", parameterCollection, con, tran))
                 {
                     throw new Exception(PckaikeiMessage.Message("E008", "会計パッケージ定義詳細"));
                 }
@@ -302,7 +306,7 @@ namespace Jalnorex.Ixvorio.Pckaikei.DataAccess
                 }
                 string sql = PckaikeiDacUtil.MakeSimpleInsertQuery("M_CmmPckaikeiPackageDefDtl", names);
 
-                ExecInsert(sql, parameterCollection);
+                ExecInsert(con, tran, sql, parameterCollection);
             }
             catch (Exception ex)
             {

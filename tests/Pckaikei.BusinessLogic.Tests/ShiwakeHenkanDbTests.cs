@@ -120,5 +120,29 @@ namespace Pckaikei.BusinessLogic.Tests
             Assert.Equal(1, Count("M_CmmPckaikeiShiwakeColGenpon", "EPAPShiwakeColumnNumber = 3"));
             Assert.Equal(1, Count("M_CmmPckaikeiShiwakeColDtlGenpon", "TorikomiFileColumnNumber = 4"));
         }
+
+        /// <summary>A package whose header fails to be stored (its ID is taken) leaves none of its details stored.</summary>
+        [Fact]
+        public void PackageWhoseHeaderFailsLeavesNoDetails()
+        {
+            Sql("DELETE FROM M_CmmPckaikeiPackageDefDtl WHERE JimushoID = @J AND PackageID = 1503");
+            Sql("DELETE FROM M_CmmPckaikeiPackageDef WHERE JimushoID = @J AND PackageID = 1503");
+            Sql("INSERT INTO M_CmmPckaikeiPackageDef (JimushoID, PackageID, PackageName) VALUES (@J, 1503, N'既存')");
+            UserContextData ctx = new UserContextData { JimushoID = Office, SubSystemID = "Zai" };
+            ctx.User.UserID = "h15";
+            PckaikeiPackageDef package = new PckaikeiPackageDef(1503) { PackageName = "新規", TorikomiFileColumnCount = 1, TorikomiKaishiRowNumber = 1 };
+            package.DataSource = new PckaikeiPackageQueryLogicGW().SelectPackageDtl(ctx, 1503).Tables[0];
+            package.DataSource.Rows.Add("日付", 1);
+
+            Assert.ThrowsAny<System.Exception>(() => new PckaikeiPackageQueryLogicGW().InsertPackageAll(ctx, package));
+            using (SqlConnection con = Connection.Create("Pap05DB"))
+            {
+                con.Open();
+                SqlCommand cmd = new SqlCommand("SELECT COUNT(*) FROM M_CmmPckaikeiPackageDefDtl WHERE JimushoID = @J AND PackageID = 1503", con);
+                cmd.Parameters.AddWithValue("@J", Office);
+                Assert.Equal(0, (int)cmd.ExecuteScalar());
+            }
+            Sql("DELETE FROM M_CmmPckaikeiPackageDef WHERE JimushoID = @J AND PackageID = 1503");
+        }
     }
 }
