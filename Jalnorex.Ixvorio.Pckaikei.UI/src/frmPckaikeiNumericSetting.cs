@@ -593,10 +593,10 @@ namespace Jalnorex.Ixvorio.Pckaikei.UI
 				if(!opsMarume.Enabled)
 				{
 					opsMarume.Enabled = true;
+					opsMarume.CheckedIndex = 0;
 				}
 
 				shtCalculate[3,e.Span.Start].Enabled = false;
-				opsMarume.CheckedIndex = 0;
 
 				if(e.Span.Start == 0)
 				{
