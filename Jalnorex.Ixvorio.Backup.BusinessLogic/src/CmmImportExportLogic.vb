@@ -721,7 +721,7 @@ Public Class CmmImportExportLogic
             End Select
         Next
 
-        ' マイナンバー基本情報の方が番号情報より後ろにある場合、入れ替える
+        ' マイナンバー基本情報の方が番号情報より前にある場合、入れ替える（番号情報を先に取り込む）
         If iNumBasic >= 0 AndAlso iNumInfo >= 0 AndAlso iNumBasic < iNumInfo Then
             ' The swap runs only when both files exist and the basic-info file comes first. This
             ' puts M_CmmNumberInfo ahead of M_CmmNumberBasicInfo, e.g. {Basic, X, Info} becomes
