@@ -43,7 +43,7 @@ Partial Public Class frmCmmDataListProgress
         Dim tableNames() As String
         Dim intTblCnt As Integer
         Dim blnNoTable As Boolean = True
-        Dim blnImpErr As Boolean = True
+        Dim blnImpErr As Boolean = False
 
         Try
             existDBDS = InstDBBakResDelGW.GetDBTableList(UserContext).IsExistDBDS
@@ -100,14 +100,14 @@ Partial Public Class frmCmmDataListProgress
                         Next
 
                         ' One DBRestore call is made per pass. A failure is logged and swallowed
-                        ' so the remaining passes still run, and blnImpErr is cleared if any
-                        ' single pass succeeds.
+                        ' so the remaining passes still run, and blnImpErr is set if any single
+                        ' pass fails.
                         If restoreDSs IsNot Nothing Then
                             Try
                                 Application.DoEvents()
                                 InstDBBakResDelGW.DBRestore(UserContext, restoreDSs, tableNames, intDataVersion)
-                                blnImpErr = False
                             Catch exRestore As Exception
+                                blnImpErr = True
                                 PrvObjCommon.PubSubWriteLog(exRestore, "")
                                 exRestore = Nothing
                             End Try
@@ -116,7 +116,7 @@ Partial Public Class frmCmmDataListProgress
                 End If
             Next
 
-            ' Checked in order: no table found in any pass, then no rows, then no successful
+            ' Checked in order: no table found in any pass, then no rows, then a failed
             ' restore. On success PrvStrErrMsg is left untouched, so the caller has to set it
             ' beforehand.
             If blnNoTable Then
