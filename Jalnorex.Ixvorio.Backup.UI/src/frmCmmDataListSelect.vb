@@ -133,7 +133,7 @@ Public Class frmCmmDataListSelect
  Private lKanaKey As Integer
 
  '終了ステータス
- Private Status As Integer
+ Private Status As Integer = StatusCancel
 
  ''' <summary>
  ''' 一覧で選択された顧問先情報（行数）
@@ -699,7 +699,7 @@ Public Class frmCmmDataListSelect
              Handles Me.Closing
 
    Try
-     ' Status starts at 0, which equals StatusOK, so a close that never sets it reports StatusOK.
+     ' Status starts at StatusCancel, so a close that never sets it (the title bar's button) cancels as F12 does.
      CType(DataHolder, DataBackupDataHolder).Status = Status
    Catch ex As Exception
      CType(DataHolder, DataBackupDataHolder).Status = StatusErr
