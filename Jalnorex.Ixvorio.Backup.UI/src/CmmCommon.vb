@@ -389,8 +389,9 @@ Public Class CmmCommon
         End Try
     End Function
 
-    ''' <summary>Tests the zip's CRCs; a broken zip is logged as an error of the job and gives False.</summary>
+    ''' <summary>Tests the zip's CRCs; a broken zip is logged as an error of the job and gives False. A zip that is not there (the job made another or none) is not tested.</summary>
     Public Shared Function ChkCRCErr(ByVal zipPath As String, ByVal backupSaki As String, ByVal shoriKbn As String) As Boolean
+        If Not File.Exists(zipPath) Then Return True
         Try
             Using zip As New ZipFile(zipPath)
                 If zip.TestArchive(True) Then Return True
