@@ -1635,6 +1635,18 @@ Public Class frmCmmProgramListProgress
                     Case "RESTORE"
                         ResultCode = FilePressMelt(BackupRoute, FileNameTo, FileRoute, Nothing, True)
                 End Select
+
+                ' A failed common archive is returned and reported on its subsystem's rows, as a
+                ' row's own failure is. A missing file is named as in the rows' reports: the DLL
+                ' for a backup, the archive for a restore.
+                If ResultCode <> 0 Then
+                    PressMeltCmmPGAPP = ResultCode
+                    For intRow As Integer = 0 To m_subsystem.Length - 1
+                        If UCase(CStr(shtProgramList.Item(4, intRow).Value)) = UCase(staSubSuspotFrom) Then
+                            Call PrvSubErrMsg(ResultCode, If(ResultCode = 3 AndAlso m_shorikbn = "BACKUP", FileNameFrom, FileNameTo), intRow)
+                        End If
+                    Next
+                End If
             Next
         End If
 
