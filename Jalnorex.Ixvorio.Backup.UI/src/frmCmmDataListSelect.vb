@@ -1444,6 +1444,7 @@ Public Class frmCmmDataListSelect
      If CmmCommon.ShowMessage(Me.UserContext, "DSS_CONFIRM_003", MessageParam, strShoriKbn) = _
                DialogResult.Cancel Then
        ' キャンセル時
+       decidedrow = -1
        Me.Show()
        Exit Sub
      End If
@@ -1524,7 +1525,7 @@ Public Class frmCmmDataListSelect
    ArrayCnt = 0
 
    Try
-     ' decidedrow of -1 means no ID was typed, so every selected row range is collected.
+     ' decidedrow of -1 means no typed ID awaits confirmation, so every selected row range is collected.
      If decidedrow = -1 Then
        ObjGCGRPS = shtKomonsakiSelect.GetBlocks(BlocksType.InnerRows)
 
